@@ -1,0 +1,51 @@
+Imports Framework.Business
+Imports Framework.Parameters
+Imports Framework.DataAccess
+Imports TorreNex.Data
+Imports TorreNex.DataAccess
+Imports TorreNex.Parameters
+
+''' <summary>
+''' Binds the framework business object to PredecessoreDataSet. Its constructor is Friend, so
+''' only classes in this assembly can derive from it.
+''' </summary>
+Public MustInherit Class PredecessoreBaseBusiness
+	Inherits Framework.Business.Business
+'##Tipizzazione
+	Friend Sub New(ByVal Parameter As PredecessoreDataSetBaseParameter)
+		MyBase.New(Parameter)
+	End Sub
+
+	Public Overridable Shadows Property Data() As PredecessoreDataSet
+		Get
+			' Throws InvalidCastException if F_Data holds any other dataset type.
+			Return CType(MyBase.F_Data, PredecessoreDataSet)
+		End Get
+		Set(ByVal value As PredecessoreDataSet)
+			MyBase.F_Data = value
+		End Set
+	End Property
+
+	Public Overridable Shadows Property Parameter() As PredecessoreDataSetBaseParameter
+		Get
+			Return CType(MyBase.F_Parameter, PredecessoreDataSetBaseParameter)
+		End Get
+		Set(ByVal value As PredecessoreDataSetBaseParameter)
+			MyBase.F_Parameter = value
+		End Set
+	End Property
+
+	Protected Overrides Sub Init()
+		MyBase.F_Data = New PredecessoreDataSet
+	End Sub
+
+
+	Protected Overrides Function GetDataSetDA() As DataSetDataAccess
+		Return New PredecessoreDataSetDA(F_Data, F_Parameter)
+	End Function
+
+	' METODI AGGIUNTI AL GENERATO - INIZIO
+
+	' METODI AGGIUNTI AL GENERATO - FINE
+
+End Class

@@ -1,0 +1,8 @@
+#If _MyType <> "Empty" Then
+
+Namespace My
+    Partial Module MyExtensions
+    End Module
+End Namespace
+
+#End If
