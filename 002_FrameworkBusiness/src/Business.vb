@@ -390,4 +390,8 @@ Public Enum BusinessLoadEnum
     Cache = 1
     Session = 2
     Application = 3
+    Standard = 0
+    Normal = 0
+    [Default] = 0
+    None = 0
 End Enum

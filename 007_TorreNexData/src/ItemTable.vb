@@ -215,22 +215,3 @@ Public Class ItemTable : Inherits BaseDataTable
 
 End Class
 
-Public Class ItemTypedRowCollection : Inherits clsDataRowCollection
-
-	Public Sub New(ByVal tprwcRecords As DataRowCollection)
-		MyBase.New()
-		F_Records = tprwcRecords
-	End Sub
-
-	Default Public ReadOnly Property Item(ByVal intIndex As Integer) As ItemTypedRow
-		Get
-			' Throws InvalidCastException if the row at intIndex is not an ItemTypedRow.
-			Return CType(F_Records(intIndex), ItemTypedRow)
-		End Get
-	End Property
-
-	Private Overloads Sub Add(ByVal Record As ItemTypedRow)
-		F_Records.Add(Record)
-	End Sub
-
-End Class

@@ -3,7 +3,7 @@
 ''' once.
 ''' </summary>
 Public Class ViewReportCertificatoTypedRowCollection
-	Inherits TorreNex.Framework.Data.clsDataRowCollection
+	Inherits Framework.Data.clsDataRowCollection
 
 #Region " Constructors "
 

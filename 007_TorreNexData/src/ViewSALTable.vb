@@ -4,7 +4,7 @@
 ''' column it stands for.
 ''' </summary>
 Public Class ViewSALTable
-	Inherits TorreNex.Framework.Data.BaseDataTable
+	Inherits Framework.Data.BaseDataTable
 
 	'*************************************************
 	'	NomeTabella: ViewSAL
@@ -23,7 +23,7 @@ Public Class ViewSALTable
 	''' not an error.
 	''' </summary>
 	Public Class ViewSALTypedColumns
-		Inherits TorreNex.Framework.Data.clsDataColumns
+		Inherits Framework.Data.clsDataColumns
 
 		Public Sub New(ByVal dttbTabella As Data.ViewSALTable)
 

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 ''' property.
 ''' </summary>
 Public Class ViewSALTypedRow
-	Inherits TorreNex.Framework.Data.clsDataRow
+	Inherits Framework.Data.clsDataRow
 
 #Region " IsNull "
 
@@ -14,7 +14,7 @@ Public Class ViewSALTypedRow
 	''' ArgumentException.
 	''' </summary>
 	Public Class ViewSALIsNull
-		Inherits TorreNex.Framework.Data.DataRowIsNullItem
+		Inherits Framework.Data.DataRowIsNullItem
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -69,7 +69,7 @@ Public Class ViewSALTypedRow
 	''' wrapper has a setter for it.
 	''' </summary>
 	Public Class ViewSALSetNull
-		Inherits TorreNex.Framework.Data.DataRowSetNullItem
+		Inherits Framework.Data.DataRowSetNullItem
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -125,7 +125,7 @@ Public Class ViewSALTypedRow
 	''' InvalidCastException.
 	''' </summary>
 	Public Class ViewSALTypedRowItems
-		Inherits TorreNex.Framework.Data.clsDataRowTypedItems
+		Inherits Framework.Data.clsDataRowTypedItems
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -205,7 +205,7 @@ Public Class ViewSALTypedRow
 	''' the column type cannot hold throws ArgumentException.
 	''' </summary>
 	Public Class ViewSALNoTypedRowItems
-		Inherits TorreNex.Framework.Data.clsDataRowItems
+		Inherits Framework.Data.clsDataRowItems
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 

@@ -4,7 +4,7 @@
 ''' tables can change independently.
 ''' </summary>
 Public Class ViewSpalmaturaOrdinatoTable
-	Inherits TorreNex.Framework.Data.BaseDataTable
+	Inherits Framework.Data.BaseDataTable
 
 	'*************************************************
 	'	NomeTabella: ViewSpalmaturaOrdinato
@@ -23,7 +23,7 @@ Public Class ViewSpalmaturaOrdinatoTable
 	''' not an error.
 	''' </summary>
 	Public Class ViewSpalmaturaOrdinatoTypedColumns
-		Inherits TorreNex.Framework.Data.clsDataColumns
+		Inherits Framework.Data.clsDataColumns
 
 		Public Sub New(ByVal dttbTabella As Data.ViewSpalmaturaOrdinatoTable)
 

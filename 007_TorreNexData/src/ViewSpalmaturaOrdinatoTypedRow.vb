@@ -4,7 +4,7 @@ Imports System.ComponentModel
 ''' casts in TypedItems, NoTypedItems, IsNull and SetNull, or those properties throw.
 ''' </summary>
 Public Class ViewSpalmaturaOrdinatoTypedRow
-	Inherits TorreNex.Framework.Data.clsDataRow
+	Inherits Framework.Data.clsDataRow
 
 #Region " IsNull "
 
@@ -13,7 +13,7 @@ Public Class ViewSpalmaturaOrdinatoTypedRow
 	''' ArgumentException.
 	''' </summary>
 	Public Class ViewSpalmaturaOrdinatoIsNull
-		Inherits TorreNex.Framework.Data.DataRowIsNullItem
+		Inherits Framework.Data.DataRowIsNullItem
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -67,7 +67,7 @@ Public Class ViewSpalmaturaOrdinatoTypedRow
 	''' Clears a field by writing DBNull.Value to it.
 	''' </summary>
 	Public Class ViewSpalmaturaOrdinatoSetNull
-		Inherits TorreNex.Framework.Data.DataRowSetNullItem
+		Inherits Framework.Data.DataRowSetNullItem
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -123,7 +123,7 @@ Public Class ViewSpalmaturaOrdinatoTypedRow
 	''' throws InvalidCastException.
 	''' </summary>
 	Public Class ViewSpalmaturaOrdinatoTypedRowItems
-		Inherits TorreNex.Framework.Data.clsDataRowTypedItems
+		Inherits Framework.Data.clsDataRowTypedItems
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 
@@ -209,7 +209,7 @@ Public Class ViewSpalmaturaOrdinatoTypedRow
 	''' the column type cannot hold throws ArgumentException.
 	''' </summary>
 	Public Class ViewSpalmaturaOrdinatoNoTypedRowItems
-		Inherits TorreNex.Framework.Data.clsDataRowItems
+		Inherits Framework.Data.clsDataRowItems
 
 		Friend Sub New(ByVal dtrwRecord As System.Data.DataRow)
 

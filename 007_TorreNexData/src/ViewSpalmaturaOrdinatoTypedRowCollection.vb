@@ -2,7 +2,7 @@
 ''' Wraps the table's own Rows collection, not a copy, so changes there show here at once.
 ''' </summary>
 Public Class ViewSpalmaturaOrdinatoTypedRowCollection
-	Inherits TorreNex.Framework.Data.clsDataRowCollection
+	Inherits Framework.Data.clsDataRowCollection
 
 #Region " Constructors "
 
