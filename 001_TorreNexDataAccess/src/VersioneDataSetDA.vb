@@ -96,11 +96,9 @@ Public Class VersioneDataSetDA
                 cmd.ExecuteNonQuery()
                 cmd.CommandText = "DROP VIEW ViewListSubItem2;"
                 cmd.ExecuteNonQuery()
-                ' The joins nest on the left: on SQLite a join nested on the right renames
-                ' IDSubitem1 and CostoPrevisto and makes step 7's DROP COLUMN fail.
                 cmd.CommandText = "CREATE VIEW ViewListSubItem2 AS " +
                                   "SELECT Item.IDProgetto, Subitem1.IDItem, Subitem2.IDSubitem1, Subitem2.IDSubitem2, Subitem2.CostoPrevisto, Subitem2.NonOrdinato " +
-                                  "FROM (Item INNER JOIN Subitem1 ON Item.IDItem = Subitem1.IDItem) INNER JOIN Subitem2 ON Subitem1.IDSubitem1 = Subitem2.IDSubitem1;"
+                                  "FROM Item INNER JOIN (Subitem1 INNER JOIN Subitem2 ON Subitem1.IDSubitem1 = Subitem2.IDSubitem1) ON Item.IDItem = Subitem1.IDItem;"
                 cmd.ExecuteNonQuery()
                 cmd.CommandText = "DROP VIEW ViewListNonOrdinato;"
                 cmd.ExecuteNonQuery()
