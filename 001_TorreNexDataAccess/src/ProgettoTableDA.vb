@@ -29,7 +29,8 @@ Public Class ProgettoTableDA
         ' GetType Is compares exact types, so an unlisted parameter type returns Nothing. Every
         ' load reads the stored Progetto columns only; the table has no computed columns.
         ' The project list leaves out the ModelloBase template, as the Item and Subitem2 lists do.
-        If F_Parameter.GetType Is GetType(ProgettoLoadTableParameter) Then cmdSelect = cmdGeneraCommand("SELECT * FROM Progetto WHERE ModelloBase = False", CommandType.Text)
+        ' A project whose flag is Null is not the template, so it is listed.
+        If F_Parameter.GetType Is GetType(ProgettoLoadTableParameter) Then cmdSelect = cmdGeneraCommand("SELECT * FROM Progetto WHERE ModelloBase IS NULL OR ModelloBase = False", CommandType.Text)
         If F_Parameter.GetType Is GetType(ProgettoLoadByIdProgettoTableParameter) Then
             cmdSelect = cmdGeneraCommand("SELECT * FROM Progetto WHERE IDProgetto = @IDProgetto", CommandType.Text)
             cmdSelect.Parameters.AddWithValue("@IDProgetto", DirectCast(F_Parameter, ProgettoLoadByIdProgettoTableParameter).intIDProgetto)
