@@ -26,7 +26,7 @@ Public Class ImpostazioniDataSetDA
       If F_Parameter Is Nothing Then
         Return New ImpostazioniTableDA(Nothing)
       Else
-        ' F_Parameter must be a ImpostazioniDataSetBaseParameter, or this conversion fails at
+        ' F_Parameter must be an ImpostazioniDataSetBaseParameter, or this conversion fails at
         ' run time.
         Dim P As ImpostazioniDataSetBaseParameter = F_Parameter
         Return New ImpostazioniTableDA(P.Impostazioni)

@@ -26,7 +26,7 @@ Public Class IncassoDataSetDA
       If F_Parameter Is Nothing Then
         Return New IncassoTableDA(Nothing)
       Else
-        ' F_Parameter must be a IncassoDataSetBaseParameter, or this conversion fails at run time.
+        ' F_Parameter must be an IncassoDataSetBaseParameter, or this conversion fails at run time.
         Dim P As IncassoDataSetBaseParameter = F_Parameter
         Return New IncassoTableDA(P.Incasso)
       End If

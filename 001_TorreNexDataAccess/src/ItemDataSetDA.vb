@@ -26,7 +26,7 @@ Public Class ItemDataSetDA
       If F_Parameter Is Nothing Then
         Return New ItemTableDA(Nothing)
       Else
-        ' F_Parameter must be a ItemDataSetBaseParameter, or this conversion fails at run time.
+        ' F_Parameter must be an ItemDataSetBaseParameter, or this conversion fails at run time.
         Dim P As ItemDataSetBaseParameter = F_Parameter
         Return New ItemTableDA(P.Item)
       End If

@@ -27,7 +27,7 @@ Public Class OSMDataSetDA
       If F_Parameter Is Nothing Then
         Return New ItemTableDA(Nothing)
       Else
-        ' F_Parameter must be a OSMDataSetBaseParameter, or this conversion fails at run time.
+        ' F_Parameter must be an OSMDataSetBaseParameter, or this conversion fails at run time.
         Dim P As OSMDataSetBaseParameter = F_Parameter
         Return New ItemTableDA(P.Item)
       End If

@@ -26,7 +26,7 @@ Public Class OrdineDataSetDA
       If F_Parameter Is Nothing Then
         Return New ProgettoTableDA(Nothing)
       Else
-        ' F_Parameter must be a OrdineDataSetBaseParameter, or this conversion fails at run time.
+        ' F_Parameter must be an OrdineDataSetBaseParameter, or this conversion fails at run time.
         Dim P As OrdineDataSetBaseParameter = F_Parameter
         Return New ProgettoTableDA(P.Progetto)
       End If
