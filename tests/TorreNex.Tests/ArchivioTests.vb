@@ -1,0 +1,107 @@
+Imports Framework.Data
+Imports TorreNex.Business
+Imports TorreNex.Data
+Imports TorreNex.Parameters
+Imports Xunit
+
+''' <summary>
+''' The archive jobs of MainWindow and NuovoProgettoWindow: start-up check, new project, list,
+''' export and import, delete, error log.
+''' </summary>
+Public Class ArchivioTests
+
+    <Fact>
+    Public Sub StartupCheckBringsANewArchiveToVersion12AndPassesAgain()
+        Assert.Equal("", Archivio.Nuovo())
+        Assert.Equal(12, CInt(Archivio.Scalare("SELECT MAX(NumeroVersione) FROM Versione")))
+        ' The next start finds the archive current.
+        Assert.Equal("", Archivio.ControlloVersione())
+    End Sub
+
+    <Fact>
+    Public Sub NewProjectFromTemplateGetsDatabaseIdsAndIsListed()
+        Archivio.Nuovo()
+        Dim id As Integer = Archivio.NuovoProgetto("Residenza")
+        Assert.True(id > 0)
+        Dim ds As ProgettoDataSet = Archivio.CaricaProgetto(id).Data
+        Assert.True(ds.TypedTables.Item.Rows.Count > 0)
+        Assert.True(ds.TypedTables.Subitem2.Rows.Count > 0)
+        For Each riga As Subitem1TypedRow In ds.TypedTables.Subitem1.Rows
+            Assert.True(riga.TypedItems.IDSubitem1 > 0)
+            Assert.NotNull(ds.TypedTables.Item.FindByIDItem(riga.TypedItems.IDItem))
+        Next
+        ' MainWindow.CaricaComboProgetti
+        Dim elenco As New ProgettoBusiness(New ProgettoLoadDatasetParameter())
+        Assert.True(elenco.Fill())
+        Assert.Equal(1, elenco.Data.TypedTables.Progetto.Select("Progetto = 'Residenza' AND IDProgetto = " & id).Length)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedProjectImportsBackWithTheSameStructure()
+        Archivio.Nuovo()
+        Dim id As Integer = Archivio.NuovoProgetto("Scuola")
+        Dim file As String = IO.Path.GetTempFileName()
+        ' MainWindow.menuEsportaProgetto_Click
+        Dim esporta As New ProgettoImportExportBusiness(New ProgettoImportExportLoadByIDProgettoDatasetParameter(id))
+        Assert.True(esporta.Fill())
+        esporta.Data.WriteXml(file, XmlWriteMode.DiffGram)
+        ' MainWindow.menuImportaProgetto_Click: read, mark added, delete the same-name project, save.
+        Dim importa As New ProgettoImportExportBusiness(New ProgettoImportExportLoadNuovoDatasetParameter)
+        Assert.True(importa.Fill())
+        Using lettore As System.Xml.XmlReader = System.Xml.XmlReader.Create(file)
+            importa.Data.ReadXml(lettore, XmlReadMode.IgnoreSchema)
+        End Using
+        For Each tabella As DataTable In importa.Data.Tables
+            For Each riga As DataRow In tabella.Rows
+                If riga.RowState = DataRowState.Unchanged Then riga.SetAdded()
+            Next
+        Next
+        EliminaProgetto(id)
+        Assert.True(importa.Update(), If(importa.DBException Is Nothing, "", importa.DBException.Message))
+        Dim nuovoId As Integer = importa.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto
+        Assert.NotEqual(id, nuovoId)
+        Dim prima As DataSet = esporta.Data
+        Dim dopo As ProgettoDataSet = Archivio.CaricaProgetto(nuovoId).Data
+        Assert.Equal("Scuola", dopo.TypedTables.Progetto.TypedRows(0).TypedItems.Progetto)
+        Assert.Equal(prima.Tables("Item").Rows.Count, dopo.TypedTables.Item.Rows.Count)
+        Assert.Equal(prima.Tables("Subitem1").Rows.Count, dopo.TypedTables.Subitem1.Rows.Count)
+        Assert.Equal(prima.Tables("Subitem2").Rows.Count, dopo.TypedTables.Subitem2.Rows.Count)
+        Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Progetto WHERE Progetto = 'Scuola'")))
+    End Sub
+
+    ''' <summary>
+    ''' MainWindow.menuEliminaProgetto_Click: the children are cleared from the set, the archive
+    ''' removes them with the project.
+    ''' </summary>
+    Private Shared Sub EliminaProgetto(ByVal id As Integer)
+        Dim aProgettoBusiness As ProgettoBusiness = Archivio.CaricaProgetto(id)
+        aProgettoBusiness.Data.TypedTables.Subitem2.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Subitem1.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Item.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Progetto.TypedRows(0).Delete()
+        Assert.True(aProgettoBusiness.Update(), If(aProgettoBusiness.DBException Is Nothing, "", aProgettoBusiness.DBException.Message))
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAProjectRemovesEveryRowBelowIt()
+        Archivio.Nuovo()
+        Dim id As Integer = Archivio.NuovoProgetto("Ponte")
+        EliminaProgetto(id)
+        Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Item WHERE IDProgetto = " & id)))
+        Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Subitem1 WHERE IDItem NOT IN (SELECT IDItem FROM Item)")))
+        Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Subitem2 WHERE IDSubitem1 NOT IN (SELECT IDSubitem1 FROM Subitem1)")))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedFillWritesAnErrorLogRow()
+        Archivio.Nuovo()
+        Archivio.Scalare("DROP TABLE Festivo")
+        BaseProjectSettings.LogEnabled = True
+        Dim aFestiviBusiness As New FestiviBusiness(New FestiviLoadByIDProgettoDatasetParameter(1))
+        Assert.False(aFestiviBusiness.Fill())
+        Assert.NotNull(aFestiviBusiness.DBException)
+        BaseProjectSettings.LogEnabled = False
+        Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM FrameworkErrorLog WHERE Message LIKE '%Festivo%'")))
+    End Sub
+
+End Class
