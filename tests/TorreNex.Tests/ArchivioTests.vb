@@ -93,15 +93,23 @@ Public Class ArchivioTests
     End Sub
 
     <Fact>
-    Public Sub AFailedFillWritesAnErrorLogRow()
+    Public Sub AFailedFillIsLoggedInTheTableOrElseInTheTextFile()
         Archivio.Nuovo()
         Archivio.Scalare("DROP TABLE Festivo")
         BaseProjectSettings.LogEnabled = True
         Dim aFestiviBusiness As New FestiviBusiness(New FestiviLoadByIDProgettoDatasetParameter(1))
         Assert.False(aFestiviBusiness.Fill())
         Assert.NotNull(aFestiviBusiness.DBException)
-        BaseProjectSettings.LogEnabled = False
         Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM FrameworkErrorLog WHERE Message LIKE '%Festivo%'")))
+        ' Without the log table the entry goes to the text file.
+        Archivio.Scalare("DROP TABLE FrameworkErrorLog")
+        BaseProjectSettings.TextLogPath = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), "log.txt")
+        Assert.False(New FestiviBusiness(New FestiviLoadByIDProgettoDatasetParameter(1)).Fill())
+        Dim righe As String() = IO.File.ReadAllLines(BaseProjectSettings.TextLogPath)
+        BaseProjectSettings.LogEnabled = False
+        BaseProjectSettings.TextLogPath = ""
+        Assert.Equal("Date" & vbTab & "Message" & vbTab & "Source" & vbTab & "StackTrace", righe(0))
+        Assert.Contains("Festivo", righe(1))
     End Sub
 
 End Class
