@@ -252,6 +252,7 @@ Public Class VisteTests
         With riga.TypedItems
             Assert.Equal("Rossi", .Fornitore)
             Assert.Equal("1/2024", .NumeroOrdine)
+            Assert.Equal(12000.0, .TotaleOrdine)
             Assert.Equal("7", .IDCP)
             Assert.Equal(#3/15/2024#, .Data)
             ' SAL 5500 + 1000; guarantee 5%; advance 1200 / 12000 of the SAL.

@@ -580,6 +580,7 @@ LEFT JOIN ViewItemSILCumulato ON Item.IDItem = ViewItemSILCumulato.IDItem) AS R)
 --  CP  the amount of this certificate, TotAttuale - TotPrecedente - somDeprezzamento -
 --      Detrazioni (as CertificatoWindow shows it)
 --  IDCP  the certificate's number (Codice)
+--  TotaleOrdine  the order's lines, ValoreOrdine + ValoreVariante - ValoreScorporo (as MacroOrdineTableDA's Totale)
 CREATE VIEW ViewReportCertificato AS
 SELECT T.IDCertificato, T.Intestazione, T.Cantiere, T.NumeroOrdine, T.DataOrdine, T.Fornitore, T.MesiPagamento, T.Acconto, T.Garanzia, T.TotaleOrdine,
 T.CodiceCommessa, T.IDCP, T.somSALPrecedente, T.somRitAccPrecedente, T.PenalePrecedente, T.somSALAttuale, T.somRitGaranzia, T.somRitAccAttuale, T.PenaleAttuale,
@@ -588,7 +589,9 @@ T.TotPrecedente, T.somDeprezzamento, T.Detrazioni,
 T.somSALAttuale - T.somRitGaranzia - T.somRitAccAttuale - IIf(T.PenaleAttuale IS NULL, 0, T.PenaleAttuale) - T.TotPrecedente - T.somDeprezzamento - IIf(T.Detrazioni IS NULL, 0, T.Detrazioni) AS CP,
 T.Codice, T.IDprogetto, T.IDMacroOrdine, T.Data, T.Percentuale, T.Chiuso, T.Notes, T.Descrizione, T.NoteCP, T.Progetto, T.NoteDetrazioni, T.SvincoloGaranzia
 FROM (SELECT Certificato.IDCertificato, Progetto.Intestazione, Progetto.Cantiere, MacroOrdine.NumeroOrdine, MacroOrdine.DataOrdine, MacroOrdine.Fornitore,
-MacroOrdine.MesiPagamento, MacroOrdine.Acconto, MacroOrdine.Garanzia, MacroOrdine.TotaleOrdine, Progetto.CodiceCommessa, Certificato.Codice AS IDCP,
+MacroOrdine.MesiPagamento, MacroOrdine.Acconto, MacroOrdine.Garanzia,
+(SELECT SUM(IIf(Ordine.ValoreOrdine IS NULL, 0, Ordine.ValoreOrdine) + IIf(Ordine.ValoreVariante IS NULL, 0, Ordine.ValoreVariante) - IIf(Ordine.ValoreScorporo IS NULL, 0, Ordine.ValoreScorporo)) FROM Ordine WHERE Ordine.IDMacroOrdine = MacroOrdine.IDMacroOrdine) AS TotaleOrdine,
+Progetto.CodiceCommessa, Certificato.Codice AS IDCP,
 IIf(M.SALPrec IS NULL, 0, M.SALPrec) AS somSALPrecedente,
 IIf(M.RitAccPrec IS NULL, 0, M.RitAccPrec) AS somRitAccPrecedente,
 Certificato.PenalePrecedente,
