@@ -13,8 +13,8 @@ Public MustInherit Class OrdineDataSetBaseParameter
 
 End Class
 ''' <summary>
-''' Loads the macro-orders and the project row for one project. Ordine, Certificato and
-''' AvanzamentoOrdine return Nothing.
+''' Loads the macro-orders, their order lines and the project row for one project. Certificato
+''' and AvanzamentoOrdine return Nothing.
 ''' </summary>
 Public Class OrdineLoadByIDProgettoDatasetParameter
     Inherits OrdineDataSetBaseParameter
@@ -49,7 +49,7 @@ Public Class OrdineLoadByIDProgettoDatasetParameter
 
     Public Overrides ReadOnly Property Ordine() As OrdineTableBaseParameter
         Get
-            Return Nothing
+            Return New OrdineLoadByIDProgettoTableParameter(IDProgetto)
         End Get
     End Property
 
