@@ -332,13 +332,13 @@ Public Class LavoriTests
         Dim idProgettoFestivi As Integer = spalma.Data.TypedTables.Item.TypedRows(0).TypedItems.IDProgetto
         For mese As Integer = 0 To 1
             Dim Valore As Double = 0
-            Dim DataFineIntervallo As Date = periodo.AddMonths(mese)
-            Dim DataInizioIntervallo As Date = periodo.AddMonths(mese + 1).AddDays(-1).AddHours(23).AddMinutes(59).AddSeconds(59)
-            If s1.TypedItems.DataInizio <= DataInizioIntervallo AndAlso s1.TypedItems.DataFine >= DataFineIntervallo Then
-                If s1.TypedItems.DataInizio > DataFineIntervallo Then DataFineIntervallo = s1.TypedItems.DataInizio
-                If s1.TypedItems.DataFine < DataInizioIntervallo Then DataInizioIntervallo = s1.TypedItems.DataFine
-                Dim GiorniLavorativi As Integer = s1.TypedItems.DataFine.Subtract(s1.TypedItems.DataInizio).TotalDays + 1 - NonLavorativi(idProgettoFestivi, s1.TypedItems.DataInizio, s1.TypedItems.DataFine)
-                Dim GiorniLavorativiSpalmare As Integer = DataInizioIntervallo.Subtract(DataFineIntervallo).TotalDays + 1 - NonLavorativi(idProgettoFestivi, DataFineIntervallo, DataInizioIntervallo)
+            Dim DataInizioIntervallo As Date = periodo.AddMonths(mese)
+            Dim DataFineIntervallo As Date = periodo.AddMonths(mese + 1).AddDays(-1).AddHours(23).AddMinutes(59).AddSeconds(59)
+            If s1.TypedItems.DataInizio <= DataFineIntervallo AndAlso s1.TypedItems.DataFine >= DataInizioIntervallo Then
+                If s1.TypedItems.DataInizio > DataInizioIntervallo Then DataInizioIntervallo = s1.TypedItems.DataInizio
+                If s1.TypedItems.DataFine < DataFineIntervallo Then DataFineIntervallo = s1.TypedItems.DataFine
+                Dim GiorniLavorativi As Integer = s1.TypedItems.DataFine.Date.Subtract(s1.TypedItems.DataInizio.Date).TotalDays + 1 - NonLavorativi(idProgettoFestivi, s1.TypedItems.DataInizio, s1.TypedItems.DataFine)
+                Dim GiorniLavorativiSpalmare As Integer = DataFineIntervallo.Date.Subtract(DataInizioIntervallo.Date).TotalDays + 1 - NonLavorativi(idProgettoFestivi, DataInizioIntervallo, DataFineIntervallo)
                 Valore = If(GiorniLavorativiSpalmare = 0, 0, s1.TypedItems.CostoPrevisto / GiorniLavorativi * GiorniLavorativiSpalmare)
             End If
             For Each rBudget As BudgetTypedRow In spalma.Data.TypedTables.Budget.Rows
@@ -381,12 +381,11 @@ Public Class LavoriTests
         ricarica.Data = dsPiano
         Assert.True(ricarica.Fill(BusinessLoadEnum.Standard, "", True, 0), Messaggio(ricarica))
 
-        ' 59 working days in all (61 less 2 holidays). The screen counts March from the 1st to
-        ' the 31st at 23:59:59 plus one day, which rounds to 32, so 31 with the holiday: 3,100;
+        ' 59 working days in all (61 less 2 holidays): March 31 days less the 15th, 3,000;
         ' April ends with the activity on the 30th, 30 days less 25 April: 2,900.
         Dim budgetMesi As BudgetTypedRow() = dsPiano.TypedTables.Budget.Select("", "Giorno").Cast(Of BudgetTypedRow).ToArray()
         Assert.Equal({#3/1/2024#, #4/1/2024#}, budgetMesi.Select(Function(b) b.TypedItems.Giorno).ToArray())
-        Assert.Equal(3100.0, budgetMesi(0).TypedItems.Valore, 6)
+        Assert.Equal(3000.0, budgetMesi(0).TypedItems.Valore, 6)
         Assert.Equal(2900.0, budgetMesi(1).TypedItems.Valore, 6)
         Assert.Equal(1450.0, CDbl(dsPiano.TypedTables.NonOrdinato.Compute("SUM(Valore)", "Giorno = #04/01/2024#")), 6)
 
