@@ -310,7 +310,7 @@ Partial Public Class CertificatoWindow
       _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).BeginEdit()
       _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.PenaleAttuale = CDbl(txtPenale.Text)
       _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.Detrazioni = CDbl(txtDetrazioniAggiunte.Text)
-      If txtNoteDetrazioniAggiunte.Visibility = Windows.Visibility.Visible Then
+      If txtNoteDetrazioniAggiunte.Visibility = System.Windows.Visibility.Visible Then
         _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.NoteDetrazioni = txtNoteDetrazioniAggiunte.Text
       Else
         _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.NoteDetrazioni = ""

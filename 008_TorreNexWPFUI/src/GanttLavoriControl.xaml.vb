@@ -113,12 +113,12 @@ Public Class GanttLavoriControl
                         ' the timeline. Without either date the load stops here before the
                         ' schedule or any task is set. The Finally below still restores the
                         ' cursor.
-                        TimelinePageStart = New Date(MyProgetto.InizioLavori.Year, MyProgetto.InizioLavori.Month, MyProgetto.InizioLavori.Day, 0, 0, 0)
+                        TimelinePageStart = New Date(MyProgetto.TypedItems.InizioLavori.Year, MyProgetto.TypedItems.InizioLavori.Month, MyProgetto.TypedItems.InizioLavori.Day, 0, 0, 0)
                     Else
                         Exit Sub
                     End If
                     If Not MyProgetto.IsNull.Consegna Then
-                        TimelinePageFinish = New Date(MyProgetto.Consegna.Year, MyProgetto.Consegna.Month, MyProgetto.Consegna.Day, 23, 59, 59)
+                        TimelinePageFinish = New Date(MyProgetto.TypedItems.Consegna.Year, MyProgetto.TypedItems.Consegna.Month, MyProgetto.TypedItems.Consegna.Day, 23, 59, 59)
                     Else
                         Exit Sub
                     End If

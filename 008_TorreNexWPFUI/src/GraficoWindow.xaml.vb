@@ -62,8 +62,8 @@ Partial Public Class GraficoWindow
             _IsPianoFinanziario = value
             ' Exactly one of the two toolbars is visible: the financial one for a financial
             ' plan, the works one otherwise.
-            pnlFinanziario.Visibility = CType(IIf(value, Windows.Visibility.Visible, Windows.Visibility.Collapsed), Windows.Visibility)
-            pnlLavori.Visibility = CType(IIf(Not value, Windows.Visibility.Visible, Windows.Visibility.Collapsed), Windows.Visibility)
+            pnlFinanziario.Visibility = CType(IIf(value, System.Windows.Visibility.Visible, System.Windows.Visibility.Collapsed), System.Windows.Visibility)
+            pnlLavori.Visibility = CType(IIf(Not value, System.Windows.Visibility.Visible, System.Windows.Visibility.Collapsed), System.Windows.Visibility)
         End Set
     End Property
 

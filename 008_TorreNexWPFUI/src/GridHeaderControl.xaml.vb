@@ -40,17 +40,17 @@ Public Class GridHeaderControl
             'Nascondo tutti gli elementi leftmost a partire dalle statiche
             For i = 5 To pnlDati.Children.Count - 1
                 If i - 5 < value Then
-                    pnlDati.Children(i).Visibility = Windows.Visibility.Collapsed
+                    pnlDati.Children(i).Visibility = System.Windows.Visibility.Collapsed
                 Else
-                    pnlDati.Children(i).Visibility = Windows.Visibility.Visible
+                    pnlDati.Children(i).Visibility = System.Windows.Visibility.Visible
                 End If
             Next
             ' The "<<" cell at index 4 shows only while some month is hidden. Databind must
             ' run first, or index 4 does not exist.
             If value = 0 Then
-                pnlDati.Children(4).Visibility = Windows.Visibility.Collapsed
+                pnlDati.Children(4).Visibility = System.Windows.Visibility.Collapsed
             Else
-                pnlDati.Children(4).Visibility = Windows.Visibility.Visible
+                pnlDati.Children(4).Visibility = System.Windows.Visibility.Visible
             End If
         End Set
     End Property
@@ -63,7 +63,7 @@ Public Class GridHeaderControl
 
         Dim lblCollapse = New GridCellControl
         lblCollapse.Valore = "<<"
-        lblCollapse.Visibility = Windows.Visibility.Collapsed
+        lblCollapse.Visibility = System.Windows.Visibility.Collapsed
         ' Added before the months so it always sits at index 4. New columns start visible
         ' whatever the scroll position.
         pnlDati.Children.Add(lblCollapse)

@@ -111,9 +111,9 @@ Partial Public Class GridSubItemControl
                     If value = 0 Then
                         ' Not scrolled, so nothing is hidden: the "<<" cell is collapsed and adds
                         ' no width.
-                        pnlDati.Children(3).Visibility = Windows.Visibility.Collapsed
+                        pnlDati.Children(3).Visibility = System.Windows.Visibility.Collapsed
                     Else
-                        pnlDati.Children(3).Visibility = Windows.Visibility.Visible
+                        pnlDati.Children(3).Visibility = System.Windows.Visibility.Visible
                         ' A collapsed element has ActualWidth 0, so the layout pass refreshes the
                         ' width of the newly shown "<<" cell before it is added.
                         pnlDati.Children(3).UpdateLayout()
@@ -135,16 +135,16 @@ Partial Public Class GridSubItemControl
                         Else
                             Contatore += CType(pnlDati.Children(i), GridCellControl).ValoreNumerico 'Aggiorno il contatore per calcolare l'SPI
                         End If
-                        pnlDati.Children(i).Visibility = Windows.Visibility.Collapsed
+                        pnlDati.Children(i).Visibility = System.Windows.Visibility.Collapsed
                     Else
-                        pnlDati.Children(i).Visibility = Windows.Visibility.Visible
+                        pnlDati.Children(i).Visibility = System.Windows.Visibility.Visible
                     End If
 
                     ' Walks the visible cells left to right, adding widths until one no longer
                     ' fits in Padre.ActualWidth. CompletatoCaricamentoVisibile makes this happen
                     ' once per set.
                     If FullLoad And Not CompletatoCaricamentoVisibile Then
-                        If pnlDati.Children(i).Visibility = Windows.Visibility.Visible Then
+                        If pnlDati.Children(i).Visibility = System.Windows.Visibility.Visible Then
                             Dim TMPLarguezza = BaseLarghezza
                             BaseLarghezza += CType(pnlDati.Children(i), GridCellControl).ActualWidth
                             If BaseLarghezza > Padre.ActualWidth Then
@@ -344,7 +344,7 @@ Partial Public Class GridSubItemControl
             ' the row is scrolled.
             Dim Prima As New GridCellControl
             Prima.Valore = "<<"
-            Prima.Visibility = Windows.Visibility.Collapsed
+            Prima.Visibility = System.Windows.Visibility.Collapsed
             pnlDati.Children.Add(Prima)
 
             Dim DataWork As DateTime = DataInizio   'devo partire dal primo giorno del mese altrimenti potrebbe pescarmi  e conteggiare delle spalmature poi cancellate !!!!!!!!!!!

@@ -32,14 +32,14 @@ Partial Public Class HeaderControl
             If Not IsDBNull(CType(_Data.TypedTables.Progetto, DataTable).Rows(0)("Logo")) Then
                 Dim imagerawdata() As Byte = CType(CType(_Data.TypedTables.Progetto, DataTable).Rows(0)("Logo"), Byte())
                 'convert to image
-                Dim myBitmapImage As New Windows.Media.Imaging.BitmapImage()
+                Dim myBitmapImage As New System.Windows.Media.Imaging.BitmapImage()
                 Dim ms As New System.IO.MemoryStream(imagerawdata)
                 myBitmapImage.BeginInit()
                 myBitmapImage.StreamSource = ms
                 myBitmapImage.EndInit()
                 imgLogo.Source = myBitmapImage
             Else
-                imgLogo.Visibility = Windows.Visibility.Collapsed
+                imgLogo.Visibility = System.Windows.Visibility.Collapsed
             End If
 
         End Set

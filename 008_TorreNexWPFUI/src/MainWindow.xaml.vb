@@ -32,7 +32,7 @@ Partial Public Class MainWindow
         Dim errore As String = ""
 
         If aBusVer.Fill() Then
-            errore = aBusVer.AggiornaVersione(aBusVer.Data.Versione(0).NumeroVersione)
+            errore = aBusVer.AggiornaVersione(aBusVer.Data.TypedTables.Versione.TypedRows(0).TypedItems.NumeroVersione)
         Else
             errore = aBusVer.DBException.Message
         End If
@@ -45,13 +45,13 @@ Partial Public Class MainWindow
 
         aProgettoBusiness.Fill()
 
-        cmbProgetto.ItemsSource = aProgettoBusiness.Data.Progetto.DefaultView
-        cmbProgetto.DisplayMemberPath = aProgettoBusiness.Data.Progetto.Progetto.ColumnName
-        cmbProgetto.SelectedValuePath = aProgettoBusiness.Data.Progetto.IDProgetto.ColumnName
+        cmbProgetto.ItemsSource = aProgettoBusiness.Data.TypedTables.Progetto.DefaultView
+        cmbProgetto.DisplayMemberPath = aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName
+        cmbProgetto.SelectedValuePath = aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.IDProgetto.ColumnName
 
-        cmbProgettoMenu.ItemsSource = aProgettoBusiness.Data.Progetto.DefaultView
-        cmbProgettoMenu.DisplayMemberPath = aProgettoBusiness.Data.Progetto.Progetto.ColumnName
-        cmbProgettoMenu.SelectedValuePath = aProgettoBusiness.Data.Progetto.IDProgetto.ColumnName
+        cmbProgettoMenu.ItemsSource = aProgettoBusiness.Data.TypedTables.Progetto.DefaultView
+        cmbProgettoMenu.DisplayMemberPath = aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName
+        cmbProgettoMenu.SelectedValuePath = aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.IDProgetto.ColumnName
 
         ' Zero means no project is selected and every project command is disabled. An ID that is
         ' not in the list also leaves the selection at -1.
@@ -233,10 +233,10 @@ Partial Public Class MainWindow
                 aProgettoBusiness.Fill()
 
                 'se esiste cerco l'IDProgetto con cui è presente nella tabella progetto
-                If aProgettoBusiness.Data.Progetto.Select(aProgettoBusiness.Data.Progetto.Progetto.ColumnName & " = '" & aProgettoImportExportBusiness.Data.Progetto(0).Progetto.Replace("'", "''") & "'").Length > 0 Then
-                    If MessageBox.Show("Esiste già un progetto '" & aProgettoImportExportBusiness.Data.Progetto(0).Progetto & "' in archivio: importando il progetto selezionato " & _
+                If aProgettoBusiness.Data.TypedTables.Progetto.Select(aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName & " = '" & aProgettoImportExportBusiness.Data.TypedTables.Progetto.TypedRows(0).TypedItems.Progetto.Replace("'", "''") & "'").Length > 0 Then
+                    If MessageBox.Show("Esiste già un progetto '" & aProgettoImportExportBusiness.Data.TypedTables.Progetto.TypedRows(0).TypedItems.Progetto & "' in archivio: importando il progetto selezionato " & _
                         "tutti i dati del progetto esistente verranno sovrascritti." & vbCrLf & _
-                        "Procedere all'importazione del progetto?", "Importa progetto", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = Windows.MessageBoxResult.No Then
+                        "Procedere all'importazione del progetto?", "Importa progetto", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = System.Windows.MessageBoxResult.No Then
 
                         MessageBox.Show("Importazione del progetto annullata dall'utente", "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Information)
 
@@ -244,7 +244,7 @@ Partial Public Class MainWindow
                     End If
                     ' The same filter runs again and takes the first match. If several projects
                     ' share the name, only that one is replaced.
-                    aIDProgettoEsistente = CType(aProgettoBusiness.Data.Progetto.Select(aProgettoBusiness.Data.Progetto.Progetto.ColumnName & " = '" & aProgettoImportExportBusiness.Data.Progetto(0).Progetto.Replace("'", "''") & "'")(0), ProgettoRow).IDProgetto
+                    aIDProgettoEsistente = CType(aProgettoBusiness.Data.TypedTables.Progetto.Select(aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName & " = '" & aProgettoImportExportBusiness.Data.TypedTables.Progetto.TypedRows(0).TypedItems.Progetto.Replace("'", "''") & "'")(0), ProgettoTypedRow).TypedItems.IDProgetto
                 End If
 
                 'modificare lo stato dei dati caricati: da Unchanged in Added (per inserire le modifiche sul DB) con una chiamata a SetAdded()
@@ -276,10 +276,10 @@ Partial Public Class MainWindow
                     ' Rows.Clear detaches the child rows instead of marking them deleted, so
                     ' Update sends only the Progetto row as a deletion. Removing the children from
                     ' the database is left to the AutoDelete named in the comments.
-                    aProgettoBusinessDelete.Data.Subitem2.Rows.Clear()
-                    aProgettoBusinessDelete.Data.Subitem1.Rows.Clear()
-                    aProgettoBusinessDelete.Data.Item.Rows.Clear()
-                    aProgettoBusinessDelete.Data.Progetto(0).Delete()
+                    aProgettoBusinessDelete.Data.TypedTables.Subitem2.Rows.Clear()
+                    aProgettoBusinessDelete.Data.TypedTables.Subitem1.Rows.Clear()
+                    aProgettoBusinessDelete.Data.TypedTables.Item.Rows.Clear()
+                    aProgettoBusinessDelete.Data.TypedTables.Progetto.TypedRows(0).Delete()
 
                     If aProgettoBusinessDelete.Update() = False Then
                         MessageBox.Show("Eliminazione del vecchio progetto non riuscita:" & vbCr & aProgettoBusinessDelete.DBException.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -360,7 +360,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub menuEliminaProgetto_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
-        If MessageBox.Show("Eliminare definitivamente il progetto attivo " & cmbProgetto.Text & "?", "Conferma", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = Windows.MessageBoxResult.No Then
+        If MessageBox.Show("Eliminare definitivamente il progetto attivo " & cmbProgetto.Text & "?", "Conferma", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = System.Windows.MessageBoxResult.No Then
             Exit Sub
         End If
 
@@ -380,11 +380,11 @@ Partial Public Class MainWindow
         End Try
 
         'cancellare l'intero progetto (con AutoDelete)
-        aProgettoBusiness.Data.Subitem2.Rows.Clear()
-        aProgettoBusiness.Data.Subitem1.Rows.Clear()
-        aProgettoBusiness.Data.Item.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Subitem2.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Subitem1.Rows.Clear()
+        aProgettoBusiness.Data.TypedTables.Item.Rows.Clear()
         ' This assumes the project was found, since row 0 is deleted.
-        aProgettoBusiness.Data.Progetto(0).Delete()
+        aProgettoBusiness.Data.TypedTables.Progetto.TypedRows(0).Delete()
 
         'salvare
         If aProgettoBusiness.Update = False Then
@@ -404,7 +404,7 @@ Partial Public Class MainWindow
         'chiudere eventuali form aperti
         Me.ChiudiControlliAttivi()
 
-        imgIntro.Visibility = Windows.Visibility.Collapsed
+        imgIntro.Visibility = System.Windows.Visibility.Collapsed
         Summary1 = New SummaryControl(cmbProgetto.SelectedValue)
         dhkpnlControllo.Children.Add(Summary1)            'metterlo nel menu principale e aggiungerlo al pannello
 
@@ -420,7 +420,7 @@ Partial Public Class MainWindow
         'chiudere eventuali form aperti
         Me.ChiudiControlliAttivi()
 
-        imgIntro.Visibility = Windows.Visibility.Collapsed
+        imgIntro.Visibility = System.Windows.Visibility.Collapsed
         GanttLavoriControl1 = New GanttLavoriControl(cmbProgetto.SelectedValue)
         dhkpnlControllo.Children.Add(GanttLavoriControl1)
 
@@ -435,10 +435,10 @@ Partial Public Class MainWindow
         aProgettoBusiness = New ProgettoBusiness(New ProgettoLoadByIDProgettoDatasetParameter(cmbProgetto.SelectedValue))
 
         'verifica le date di consegna e inizio lavori
-        If aProgettoBusiness.Fill AndAlso aProgettoBusiness.Data.Progetto.Rows.Count > 0 Then
+        If aProgettoBusiness.Fill AndAlso aProgettoBusiness.Data.TypedTables.Progetto.Rows.Count > 0 Then
             ' The check runs before the open view is closed, so a failed check leaves the current
             ' view on screen. If Fill fails or finds no row, the view opens without the check.
-            With aProgettoBusiness.Data.Progetto(0)
+            With aProgettoBusiness.Data.TypedTables.Progetto.TypedRows(0)
                 If .IsNull.DataControllo OrElse .IsNull.InizioLavori OrElse .IsNull.Agibilita OrElse .IsNull.Consegna OrElse _
                     .IsNull.CUModCalcoloOreStandard OrElse .IsNull.ModCalcoloOreStandard Then
                     MessageBox.Show("Impossibile visualizzare il controllo costi senza aver impostato le date caratteristiche del progetto ed i valori per 'MOD%' e 'C.U.MOD'.", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
@@ -453,7 +453,7 @@ Partial Public Class MainWindow
         'chiudere eventuali form aperti
         Me.ChiudiControlliAttivi()
 
-        imgIntro.Visibility = Windows.Visibility.Collapsed
+        imgIntro.Visibility = System.Windows.Visibility.Collapsed
 
         ProgrammaLavori1 = New PianoLavoriControl(cmbProgetto.SelectedValue)
         dhkpnlControllo.Children.Add(ProgrammaLavori1)

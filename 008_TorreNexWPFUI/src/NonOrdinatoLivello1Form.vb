@@ -27,7 +27,7 @@ Public Class NonOrdinatoLivello1Form
 
         ' Rows stay read-only while ApprovazioneBudget is null. Progetto(0) requires at least one
         ' project row.
-        _IsReadOnly = dsProgetto.Progetto(0).IsNull(_dsProgetto.Progetto.ApprovazioneBudgetColumn)
+        _IsReadOnly = dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.ApprovazioneBudget
 
     End Sub
 
@@ -35,20 +35,20 @@ Public Class NonOrdinatoLivello1Form
 
         Dim Totale As Double = 0
 
-        For Each Riga As Data.ProgettoDataSet.Subitem2Row In _dsProgetto.Subitem2.Select(_dsProgetto.Subitem2.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)
+        For Each Riga As Data.Subitem2TypedRow In _dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)
 
-            If Not Riga.IsNull(_dsProgetto.Subitem2.CostoPrevistoColumn) Then _
-                    Totale += Riga.Item(_dsProgetto.Subitem2.CostoPrevistoColumn)
+            If Not Riga.IsNull.CostoPrevisto Then _
+                    Totale += Riga.TypedItems.CostoPrevisto
 
         Next
 
         ' Select(...)(0) requires a Subitem1 row with this ID and throws if there is none. The row
         ' total is the Subitem2 child costs plus the Subitem1 row's own cost, with nulls skipped.
         ' For example, children 100 and null plus own 50 give 150.
-        If Not CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), _
-               Data.ProgettoDataSet.Subitem1Row).IsNull(_dsProgetto.Subitem1.CostoPrevistoColumn) Then _
-                    Totale += CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), _
-               Data.ProgettoDataSet.Subitem1Row).Item(_dsProgetto.Subitem1.CostoPrevistoColumn)
+        If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), _
+               Data.Subitem1TypedRow).IsNull.CostoPrevisto Then _
+                    Totale += CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), _
+               Data.Subitem1TypedRow).TypedItems.CostoPrevisto
 
         Return Totale
 
@@ -59,9 +59,9 @@ Public Class NonOrdinatoLivello1Form
         Dim Totale As Double = 0
 
         ' Summation order does not matter. With no Subitem1 rows for the item, the total is 0.
-        For i As Integer = _dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
+        For i As Integer = _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
 
-            Totale += CalcolaTotaleRigaBudget(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.Subitem1.IDSubitem1Column))
+            Totale += CalcolaTotaleRigaBudget(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1))
 
         Next
 
@@ -73,17 +73,17 @@ Public Class NonOrdinatoLivello1Form
 
         Dim Totale As Double = 0
 
-        For Each Riga As Data.ProgettoDataSet.Subitem2Row In _dsProgetto.Subitem2.Select(_dsProgetto.Subitem2.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)
+        For Each Riga As Data.Subitem2TypedRow In _dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)
 
-            If Not Riga.IsNull(_dsProgetto.Subitem2.NonOrdinatoColumn) Then _
-                    Totale += Riga.Item(_dsProgetto.Subitem2.NonOrdinatoColumn)
+            If Not Riga.IsNull.NonOrdinato Then _
+                    Totale += Riga.TypedItems.NonOrdinato
 
         Next
 
-        If Not CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), _
-               Data.ProgettoDataSet.Subitem1Row).IsNull(_dsProgetto.Subitem1.NonOrdinatoColumn) Then _
-                    Totale += CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), _
-               Data.ProgettoDataSet.Subitem1Row).Item(_dsProgetto.Subitem1.NonOrdinatoColumn)
+        If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), _
+               Data.Subitem1TypedRow).IsNull.NonOrdinato Then _
+                    Totale += CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), _
+               Data.Subitem1TypedRow).TypedItems.NonOrdinato
 
         Return Totale
 
@@ -94,9 +94,9 @@ Public Class NonOrdinatoLivello1Form
 
         Dim Totale As Double = 0
 
-        For i As Integer = _dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
+        For i As Integer = _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
 
-            Totale += CalcolaTotaleRigaNonOrdinato(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.Subitem1.IDSubitem1Column))
+            Totale += CalcolaTotaleRigaNonOrdinato(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1))
 
         Next
 
@@ -130,9 +130,9 @@ Public Class NonOrdinatoLivello1Form
 
         ' Rows are added last to first because each new Dock.Top control takes the top slot. This
         ' leaves the first selected row at the top, and TabIndex i keeps tab order top to bottom.
-        For i As Integer = _dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
+        For i As Integer = _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
 
-            Dim r As New RigaNonOrdinatoLivello1Control(_dsProgetto, _dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.Subitem1.IDSubitem1Column), _IsReadOnly)
+            Dim r As New RigaNonOrdinatoLivello1Control(_dsProgetto, _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1), _IsReadOnly)
             ' Offset ends as the height of the last row built. The panel height assumes every row
             ' is that tall, so 5 rows of 22 give 110. With no rows the panel height is 0.
             Offset = r.Height
@@ -152,7 +152,7 @@ Public Class NonOrdinatoLivello1Form
         'non ordinato
         txtTotaleNonOrdinato.Text = (Me.CalcolaTotaleFormNonOrdinato).ToString("#,##0.00")
 
-        pnlRighe.Height = Offset * _dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDItemColumn.ColumnName & " = " & _IDItem).Length
+        pnlRighe.Height = Offset * _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length
 
 
         ' The form height follows the sum of the toolbar, header, totals and rows panels.

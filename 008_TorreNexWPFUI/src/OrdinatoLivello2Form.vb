@@ -156,12 +156,12 @@ Public Class OrdinatoLivello2Form
         ' Moving focus away first lets the row being edited run its Leave and Validating before
         ' the dialog closes.
         Me.txtTotaleBudget.Focus()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
     Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 End Class

@@ -194,7 +194,7 @@ Public Class OrdinatoMacroForm
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _sysProgetto.Update Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Else
             MessageBox.Show("Errore durante l'aggiornamento dati nel database:" + _
@@ -205,7 +205,7 @@ Public Class OrdinatoMacroForm
     End Sub
 
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 

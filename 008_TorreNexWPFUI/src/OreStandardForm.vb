@@ -22,13 +22,13 @@ Public Class OreStandardForm
         _IDSubitem2 = IDSubitem2
         If IDSubitem1 = 0 Then
             ' Identificazione IDSubitem1 e IDItem dell'attività
-            _IDSubitem1 = CType(dsProgetto.Subitem2.Select(dsProgetto.Subitem2.IDSubitem2Column.ColumnName & " = " & _IDSubitem2)(0), Data.ProgettoDataSet.Subitem2Row).IDSubitem1
+            _IDSubitem1 = CType(dsProgetto.TypedTables.Subitem2.Select(dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).TypedItems.IDSubitem1
         Else
             _IDSubitem1 = IDSubitem1
         End If
         ' Select(...)(0) throws IndexOutOfRangeException when no row matches, so the IDs must
         ' exist in the dataset passed in.
-        _IDItem = CType(dsProgetto.Subitem1.Select(dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), Data.ProgettoDataSet.Subitem1Row).IDItem
+        _IDItem = CType(dsProgetto.TypedTables.Subitem1.Select(dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.IDItem
     End Sub
 
     Private Sub ModificaImprevistoForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -78,12 +78,12 @@ Public Class OreStandardForm
         If rdoStandard.Checked Then
             ' Abort keeps the standard choice apart from OK, which means custom values, and from
             ' Cancel.
-            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             Me.Close()
         ElseIf IsNumeric(txtK.Text) AndAlso IsNumeric(txtMOD.Text) AndAlso (CDbl(txtMOD.Text) <= 100 And CDbl(txtMOD.Text) >= 0) AndAlso IsNumeric(txtCUMOD.Text) Then
 
             ' Ok
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Else
             ' Custom values that fail the check keep the dialog open. K and CUMOD must be numeric
@@ -95,7 +95,7 @@ Public Class OreStandardForm
 
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
         ' Esci senza salvare
         Me.Close()
@@ -111,21 +111,21 @@ Public Class OreStandardForm
             ' The dataset row is edited as soon as the option is picked, before OK or Cancel.
             ' Nulling K, MOD and CUMOD is what makes CaricaDati take the standard branch, and the
             ' same holds for the sub-activity row below.
-            Dim SubItem1Dr As Data.ProgettoDataSet.Subitem1Row = CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), Data.ProgettoDataSet.Subitem1Row)
+            Dim SubItem1Dr As Data.Subitem1TypedRow = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow)
             ' Dati standard
-            SubItem1Dr.SetKCalcoloOreStandardNull()
-            SubItem1Dr.SetModCalcoloOreStandardNull()
-            SubItem1Dr.SetCUModCalcoloOreStandardNull()
-            SubItem1Dr.SetPercentualeUtileLordoNull()
-            SubItem1Dr.SetPercentualeCostiIndirettiNull()
+            SubItem1Dr.SetNull.KCalcoloOreStandard()
+            SubItem1Dr.SetNull.ModCalcoloOreStandard()
+            SubItem1Dr.SetNull.CUModCalcoloOreStandard()
+            SubItem1Dr.SetNull.PercentualeUtileLordo()
+            SubItem1Dr.SetNull.PercentualeCostiIndiretti()
         Else
-            Dim SubItem2Dr As Data.ProgettoDataSet.Subitem2Row = CType(_dsProgetto.Subitem2.Select(_dsProgetto.Subitem2.IDSubitem2Column.ColumnName & " = " & _IDSubitem2)(0), Data.ProgettoDataSet.Subitem2Row)
+            Dim SubItem2Dr As Data.Subitem2TypedRow = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow)
             ' Dati standard
-            SubItem2Dr.SetKCalcoloOreStandardNull()
-            SubItem2Dr.SetModCalcoloOreStandardNull()
-            SubItem2Dr.SetCUModCalcoloOreStandardNull()
-            SubItem2Dr.SetPercentualeUtileLordoNull()
-            SubItem2Dr.SetPercentualeCostiIndirettiNull()
+            SubItem2Dr.SetNull.KCalcoloOreStandard()
+            SubItem2Dr.SetNull.ModCalcoloOreStandard()
+            SubItem2Dr.SetNull.CUModCalcoloOreStandard()
+            SubItem2Dr.SetNull.PercentualeUtileLordo()
+            SubItem2Dr.SetNull.PercentualeCostiIndiretti()
         End If
         Call CaricaDati()
         ' Interfaccia configurata
@@ -141,28 +141,28 @@ Public Class OreStandardForm
         ' Project defaults seed the override, and a null project value is stored as 0. Writing
         ' non-null K, MOD and CUMOD makes CaricaDati take the custom branch. Progetto(0) needs at
         ' least one row in the table.
-        If Not _dsProgetto.Progetto(0).IsKCalcoloOreStandardNull Then K = _dsProgetto.Progetto(0).KCalcoloOreStandard
-        If Not _dsProgetto.Progetto(0).IsModCalcoloOreStandardNull Then [MOD] = _dsProgetto.Progetto(0).ModCalcoloOreStandard
-        If Not _dsProgetto.Progetto(0).IsCUModCalcoloOreStandardNull Then CUMOD = _dsProgetto.Progetto(0).CUModCalcoloOreStandard
-        If Not _dsProgetto.Progetto(0).IsPercentualeUtileLordoNull Then utile = _dsProgetto.Progetto(0).PercentualeUtileLordo
-        If Not _dsProgetto.Progetto(0).IsPercentualeCostiIndirettiNull Then indiretti = _dsProgetto.Progetto(0).PercentualeCostiIndiretti
+        If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.KCalcoloOreStandard Then K = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
+        If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.ModCalcoloOreStandard Then [MOD] = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard
+        If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.CUModCalcoloOreStandard Then CUMOD = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.CUModCalcoloOreStandard
+        If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeUtileLordo Then utile = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeUtileLordo
+        If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeCostiIndiretti Then indiretti = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeCostiIndiretti
         ' Applicazione dati
         If _IDSubitem2 = 0 Then
-            Dim SubItem1Dr As Data.ProgettoDataSet.Subitem1Row = CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), Data.ProgettoDataSet.Subitem1Row)
+            Dim SubItem1Dr As Data.Subitem1TypedRow = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow)
             ' Salvataggio dati
-            SubItem1Dr.KCalcoloOreStandard = K
-            SubItem1Dr.ModCalcoloOreStandard = [MOD]
-            SubItem1Dr.CUModCalcoloOreStandard = CUMOD
-            SubItem1Dr.PercentualeUtileLordo = utile
-            SubItem1Dr.PercentualeCostiIndiretti = indiretti
+            SubItem1Dr.TypedItems.KCalcoloOreStandard = K
+            SubItem1Dr.TypedItems.ModCalcoloOreStandard = [MOD]
+            SubItem1Dr.TypedItems.CUModCalcoloOreStandard = CUMOD
+            SubItem1Dr.TypedItems.PercentualeUtileLordo = utile
+            SubItem1Dr.TypedItems.PercentualeCostiIndiretti = indiretti
         Else
-            Dim SubItem2Dr As Data.ProgettoDataSet.Subitem2Row = CType(_dsProgetto.Subitem2.Select(_dsProgetto.Subitem2.IDSubitem2Column.ColumnName & " = " & _IDSubitem2)(0), Data.ProgettoDataSet.Subitem2Row)
+            Dim SubItem2Dr As Data.Subitem2TypedRow = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow)
             ' Salvataggio dati
-            SubItem2Dr.KCalcoloOreStandard = K
-            SubItem2Dr.ModCalcoloOreStandard = [MOD]
-            SubItem2Dr.CUModCalcoloOreStandard = CUMOD
-            SubItem2Dr.PercentualeUtileLordo = utile
-            SubItem2Dr.PercentualeCostiIndiretti = indiretti
+            SubItem2Dr.TypedItems.KCalcoloOreStandard = K
+            SubItem2Dr.TypedItems.ModCalcoloOreStandard = [MOD]
+            SubItem2Dr.TypedItems.CUModCalcoloOreStandard = CUMOD
+            SubItem2Dr.TypedItems.PercentualeUtileLordo = utile
+            SubItem2Dr.TypedItems.PercentualeCostiIndiretti = indiretti
         End If
         ' Caricamento dati forzato
         Call CaricaDati()
@@ -174,31 +174,31 @@ Public Class OreStandardForm
         ' TextChanged handlers still run during the load.
         _Loading = True
         ' Caricamento dati attivita
-        Dim ItemDr As Data.ProgettoDataSet.ItemRow = CType(_dsProgetto.Item.Select(_dsProgetto.Item.IDItemColumn.ColumnName & " = " & _IDItem)(0), Data.ProgettoDataSet.ItemRow)
+        Dim ItemDr As Data.ItemTypedRow = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow)
         ' Macroattività (descrizione dell'Item)
-        If Not ItemDr.IsDescrizioneNull Then
-            txtMacroAttivita.Text = ItemDr.Descrizione
+        If Not ItemDr.IsNull.Descrizione Then
+            txtMacroAttivita.Text = ItemDr.TypedItems.Descrizione
         Else
             txtMacroAttivita.Clear()
         End If
         If _IDSubitem2 = 0 Then
             ' Caricamento di uno Subitem1 -> attivita'
-            Dim SubItem1Dr As Data.ProgettoDataSet.Subitem1Row = CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), Data.ProgettoDataSet.Subitem1Row)
+            Dim SubItem1Dr As Data.Subitem1TypedRow = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow)
             ' Descrizione attivita'
-            If Not SubItem1Dr.IsDescrizioneNull Then
-                txtAttivita.Text = SubItem1Dr.Descrizione
+            If Not SubItem1Dr.IsNull.Descrizione Then
+                txtAttivita.Text = SubItem1Dr.TypedItems.Descrizione
             Else
                 txtAttivita.Clear()
             End If
             ' Budget attivita'
-            If Not SubItem1Dr.IsCostoPrevistoNull Then
-                txtBudget.Text = SubItem1Dr.CostoPrevisto.ToString("#,##0.00")
+            If Not SubItem1Dr.IsNull.CostoPrevisto Then
+                txtBudget.Text = SubItem1Dr.TypedItems.CostoPrevisto.ToString("#,##0.00")
             Else
                 txtBudget.Clear()
             End If
             ' Standard mode is chosen when any one of K, MOD or CUMOD is null on the row. The two
             ' percentages do not decide it.
-            If SubItem1Dr.IsKCalcoloOreStandardNull Or SubItem1Dr.IsModCalcoloOreStandardNull Or SubItem1Dr.IsCUModCalcoloOreStandardNull Then
+            If SubItem1Dr.IsNull.KCalcoloOreStandard Or SubItem1Dr.IsNull.ModCalcoloOreStandard Or SubItem1Dr.IsNull.CUModCalcoloOreStandard Then
                 ' Abilitato uso impostazione standard progetto, qui e' gestita la grafica
                 rdoStandard.Checked = True
                 txtK.ReadOnly = True
@@ -213,36 +213,36 @@ Public Class OreStandardForm
                 txtCostiIndirettiPercentuale.BackColor = SystemColors.Control
                 ' Mostro i dati del progetto
                 ' Coefficente K
-                If Not _dsProgetto.Progetto(0).IsKCalcoloOreStandardNull Then
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.KCalcoloOreStandard Then
                     ' K is written before the two percentages, here and in the other three
                     ' branches. Whenever the text of either percentage changes, the handler at the
                     ' end of the class replaces this K with 1 + their sum / 100. If neither text
                     ' changes, the stored K stays shown.
-                    txtK.Text = _dsProgetto.Progetto(0).KCalcoloOreStandard.ToString("#,##0.00")
+                    txtK.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtK.Clear()
                 End If
                 ' MOD%
-                If Not _dsProgetto.Progetto(0).IsModCalcoloOreStandardNull Then
-                    txtMOD.Text = _dsProgetto.Progetto(0).ModCalcoloOreStandard.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.ModCalcoloOreStandard Then
+                    txtMOD.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtMOD.Clear()
                 End If
                 ' Costo Unitario MOD%
-                If Not _dsProgetto.Progetto(0).IsCUModCalcoloOreStandardNull Then
-                    txtCUMOD.Text = _dsProgetto.Progetto(0).CUModCalcoloOreStandard.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.CUModCalcoloOreStandard Then
+                    txtCUMOD.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.CUModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtCUMOD.Clear()
                 End If
                 ' % utile lordo
-                If Not _dsProgetto.Progetto(0).IsPercentualeUtileLordoNull Then
-                    txtUtileLordoPercentuale.Text = _dsProgetto.Progetto(0).PercentualeUtileLordo.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeUtileLordo Then
+                    txtUtileLordoPercentuale.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeUtileLordo.ToString("#,##0.00")
                 Else
                     txtUtileLordoPercentuale.Clear()
                 End If
                 ' % costi indiretti
-                If Not _dsProgetto.Progetto(0).IsPercentualeCostiIndirettiNull Then
-                    txtCostiIndirettiPercentuale.Text = _dsProgetto.Progetto(0).PercentualeCostiIndiretti.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeCostiIndiretti Then
+                    txtCostiIndirettiPercentuale.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeCostiIndiretti.ToString("#,##0.00")
                 Else
                     txtCostiIndirettiPercentuale.Clear()
                 End If
@@ -259,61 +259,61 @@ Public Class OreStandardForm
                 txtUtileLordoPercentuale.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                 txtCostiIndirettiPercentuale.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                 ' Coefficente K
-                If Not SubItem1Dr.IsKCalcoloOreStandardNull Then
-                    txtK.Text = SubItem1Dr.KCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem1Dr.IsNull.KCalcoloOreStandard Then
+                    txtK.Text = SubItem1Dr.TypedItems.KCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtK.Clear()
                 End If
                 ' MOD%
-                If Not SubItem1Dr.IsModCalcoloOreStandardNull Then
-                    txtMOD.Text = SubItem1Dr.ModCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem1Dr.IsNull.ModCalcoloOreStandard Then
+                    txtMOD.Text = SubItem1Dr.TypedItems.ModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtMOD.Clear()
                 End If
                 ' Costo Unitario MOD%
-                If Not SubItem1Dr.IsCUModCalcoloOreStandardNull Then
-                    txtCUMOD.Text = SubItem1Dr.CUModCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem1Dr.IsNull.CUModCalcoloOreStandard Then
+                    txtCUMOD.Text = SubItem1Dr.TypedItems.CUModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtCUMOD.Clear()
                 End If
                 ' % utile lordo
-                If Not SubItem1Dr.IsPercentualeUtileLordoNull Then
-                    txtUtileLordoPercentuale.Text = SubItem1Dr.PercentualeUtileLordo.ToString("#,##0.00")
+                If Not SubItem1Dr.IsNull.PercentualeUtileLordo Then
+                    txtUtileLordoPercentuale.Text = SubItem1Dr.TypedItems.PercentualeUtileLordo.ToString("#,##0.00")
                 Else
                     txtUtileLordoPercentuale.Clear()
                 End If
                 ' % costi indiretti
-                If Not SubItem1Dr.IsPercentualeCostiIndirettiNull Then
-                    txtCostiIndirettiPercentuale.Text = SubItem1Dr.PercentualeCostiIndiretti.ToString("#,##0.00")
+                If Not SubItem1Dr.IsNull.PercentualeCostiIndiretti Then
+                    txtCostiIndirettiPercentuale.Text = SubItem1Dr.TypedItems.PercentualeCostiIndiretti.ToString("#,##0.00")
                 Else
                     txtCostiIndirettiPercentuale.Clear()
                 End If
             End If
         Else
             ' Caricamento di un subItm2 -> sub-attivita'
-            Dim Subitem1Dr As Data.ProgettoDataSet.Subitem1Row = CType(_dsProgetto.Subitem1.Select(_dsProgetto.Subitem1.IDSubitem1Column.ColumnName & " = " & _IDSubitem1)(0), Data.ProgettoDataSet.Subitem1Row)
+            Dim Subitem1Dr As Data.Subitem1TypedRow = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow)
             ' Descrizione attivita'
-            If Not Subitem1Dr.IsDescrizioneNull Then
-                txtAttivita.Text = Subitem1Dr.Descrizione
+            If Not Subitem1Dr.IsNull.Descrizione Then
+                txtAttivita.Text = Subitem1Dr.TypedItems.Descrizione
             Else
                 txtAttivita.Clear()
             End If
-            Dim SubItem2Dr As Data.ProgettoDataSet.Subitem2Row = CType(_dsProgetto.Subitem2.Select(_dsProgetto.Subitem2.IDSubitem2Column.ColumnName & " = " & _IDSubitem2)(0), Data.ProgettoDataSet.Subitem2Row)
+            Dim SubItem2Dr As Data.Subitem2TypedRow = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow)
             ' descrizione sub-attivita'
-            If Not SubItem2Dr.IsDescrizioneNull Then
-                txtSubAttivita.Text = SubItem2Dr.Descrizione
+            If Not SubItem2Dr.IsNull.Descrizione Then
+                txtSubAttivita.Text = SubItem2Dr.TypedItems.Descrizione
             Else
                 txtSubAttivita.Clear()
             End If
             ' Budget attivita'
-            If Not SubItem2Dr.IsCostoPrevistoNull Then
-                txtBudget.Text = SubItem2Dr.CostoPrevisto.ToString("#,##0.00")
+            If Not SubItem2Dr.IsNull.CostoPrevisto Then
+                txtBudget.Text = SubItem2Dr.TypedItems.CostoPrevisto.ToString("#,##0.00")
             Else
                 txtBudget.Clear()
             End If
             ' Same rule as for the activity row: one null among K, MOD and CUMOD means standard
             ' mode.
-            If SubItem2Dr.IsKCalcoloOreStandardNull Or SubItem2Dr.IsModCalcoloOreStandardNull Or SubItem2Dr.IsCUModCalcoloOreStandardNull Then
+            If SubItem2Dr.IsNull.KCalcoloOreStandard Or SubItem2Dr.IsNull.ModCalcoloOreStandard Or SubItem2Dr.IsNull.CUModCalcoloOreStandard Then
                 ' Abilitato uso standard progetto
                 rdoStandard.Checked = True
                 txtK.ReadOnly = True
@@ -328,32 +328,32 @@ Public Class OreStandardForm
                 txtCostiIndirettiPercentuale.BackColor = SystemColors.Control
                 ' Mostra progetto
                 ' Coefficente K
-                If Not _dsProgetto.Progetto(0).IsKCalcoloOreStandardNull Then
-                    txtK.Text = _dsProgetto.Progetto(0).KCalcoloOreStandard.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.KCalcoloOreStandard Then
+                    txtK.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtK.Clear()
                 End If
                 ' MOD%
-                If Not _dsProgetto.Progetto(0).IsModCalcoloOreStandardNull Then
-                    txtMOD.Text = _dsProgetto.Progetto(0).ModCalcoloOreStandard.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.ModCalcoloOreStandard Then
+                    txtMOD.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtMOD.Clear()
                 End If
                 ' Costo Unitario MOD%
-                If Not _dsProgetto.Progetto(0).IsCUModCalcoloOreStandardNull Then
-                    txtCUMOD.Text = _dsProgetto.Progetto(0).CUModCalcoloOreStandard.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.CUModCalcoloOreStandard Then
+                    txtCUMOD.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.CUModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtCUMOD.Clear()
                 End If
                 ' % utile lordo
-                If Not _dsProgetto.Progetto(0).IsPercentualeUtileLordoNull Then
-                    txtUtileLordoPercentuale.Text = _dsProgetto.Progetto(0).PercentualeUtileLordo.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeUtileLordo Then
+                    txtUtileLordoPercentuale.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeUtileLordo.ToString("#,##0.00")
                 Else
                     txtUtileLordoPercentuale.Clear()
                 End If
                 ' % costi indiretti
-                If Not _dsProgetto.Progetto(0).IsPercentualeCostiIndirettiNull Then
-                    txtCostiIndirettiPercentuale.Text = _dsProgetto.Progetto(0).PercentualeCostiIndiretti.ToString("#,##0.00")
+                If Not _dsProgetto.TypedTables.Progetto.TypedRows(0).IsNull.PercentualeCostiIndiretti Then
+                    txtCostiIndirettiPercentuale.Text = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.PercentualeCostiIndiretti.ToString("#,##0.00")
                 Else
                     txtCostiIndirettiPercentuale.Clear()
                 End If
@@ -370,32 +370,32 @@ Public Class OreStandardForm
                 txtUtileLordoPercentuale.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                 txtCostiIndirettiPercentuale.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                 ' Coefficente K
-                If Not SubItem2Dr.IsKCalcoloOreStandardNull Then
-                    txtK.Text = SubItem2Dr.KCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem2Dr.IsNull.KCalcoloOreStandard Then
+                    txtK.Text = SubItem2Dr.TypedItems.KCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtK.Clear()
                 End If
                 ' MOD%
-                If Not SubItem2Dr.IsModCalcoloOreStandardNull Then
-                    txtMOD.Text = SubItem2Dr.ModCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem2Dr.IsNull.ModCalcoloOreStandard Then
+                    txtMOD.Text = SubItem2Dr.TypedItems.ModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtMOD.Clear()
                 End If
                 ' Costo Unitario MOD%
-                If Not SubItem2Dr.IsCUModCalcoloOreStandardNull Then
-                    txtCUMOD.Text = SubItem2Dr.CUModCalcoloOreStandard.ToString("#,##0.00")
+                If Not SubItem2Dr.IsNull.CUModCalcoloOreStandard Then
+                    txtCUMOD.Text = SubItem2Dr.TypedItems.CUModCalcoloOreStandard.ToString("#,##0.00")
                 Else
                     txtCUMOD.Clear()
                 End If
                 ' % utile lordo
-                If Not SubItem2Dr.IsPercentualeUtileLordoNull Then
-                    txtUtileLordoPercentuale.Text = SubItem2Dr.PercentualeUtileLordo.ToString("#,##0.00")
+                If Not SubItem2Dr.IsNull.PercentualeUtileLordo Then
+                    txtUtileLordoPercentuale.Text = SubItem2Dr.TypedItems.PercentualeUtileLordo.ToString("#,##0.00")
                 Else
                     txtUtileLordoPercentuale.Clear()
                 End If
                 ' % costi indiretti
-                If Not SubItem2Dr.IsPercentualeCostiIndirettiNull Then
-                    txtCostiIndirettiPercentuale.Text = SubItem2Dr.PercentualeCostiIndiretti.ToString("#,##0.00")
+                If Not SubItem2Dr.IsNull.PercentualeCostiIndiretti Then
+                    txtCostiIndirettiPercentuale.Text = SubItem2Dr.TypedItems.PercentualeCostiIndiretti.ToString("#,##0.00")
                 Else
                     txtCostiIndirettiPercentuale.Clear()
                 End If

@@ -36,7 +36,7 @@ Public Class PrimoCodiceCPWindow
             Me.DialogResult = True
             Me.Close()
         Else
-            MessageBox.Show("Il valore specificato non è un numero valido:" & vbCrLf & "impossibile completare l'operazione.", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Warning, MessageBoxResult.OK)
+            System.Windows.MessageBox.Show("Il valore specificato non è un numero valido:" & vbCrLf & "impossibile completare l'operazione.", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning, System.Windows.MessageBoxResult.OK)
             txtCodice.Focus()
         End If
     End Sub

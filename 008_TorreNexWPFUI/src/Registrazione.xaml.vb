@@ -48,11 +48,11 @@ Partial Public Class RegistrazioneWindow
         End Set
     End Property
 
-    Private Sub btnOK_Click(sender As Object, e As Windows.RoutedEventArgs) Handles btnOK.Click
+    Private Sub btnOK_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnOK.Click
         DialogResult = True
     End Sub
 
-    Private Sub btnEsci_Click(sender As Object, e As Windows.RoutedEventArgs) Handles btnEsci.Click
+    Private Sub btnEsci_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnEsci.Click
         DialogResult = False
     End Sub
 

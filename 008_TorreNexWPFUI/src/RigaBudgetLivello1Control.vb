@@ -170,7 +170,7 @@ Public Class RigaBudgetLivello1Control
             ' copy goes only to the Changed handler, and this control keeps its own dataset until
             ' the host sets dsProgetto.
             Dim formB2 As New BudgetLivello2Form(_dsProgetto.Copy, txtDescrizione.Text, _IDSubitem1)
-            If formB2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If formB2.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 RaiseEvent Changed(Me, formB2.dsProgetto)
             End If
         End If
@@ -199,7 +199,7 @@ Public Class RigaBudgetLivello1Control
             ' three box widths and fixed margins.
             Dim oreStandardForm As New OreStandardForm(CInt(YPos), CInt(Me.FindForm.Left + Me.Left + 6 + txtOrdine.Width + txtDescrizione.Width + txtBudget.Width + 116), _dsProgetto.Copy, _IDSubitem1, 0)
             Select Case oreStandardForm.ShowDialog
-                Case Windows.Forms.DialogResult.OK
+                Case System.Windows.Forms.DialogResult.OK
                     DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.KCalcoloOreStandard = oreStandardForm.KCalcoloOreStandard
                     DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.ModCalcoloOreStandard = oreStandardForm.ModCalcoloOreStandard
                     DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.CUModCalcoloOreStandard = oreStandardForm.CUModCalcoloOreStandard
@@ -207,7 +207,7 @@ Public Class RigaBudgetLivello1Control
                     DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.PercentualeCostiIndiretti = oreStandardForm.PercentualeCostiIndiretti
 
                     RaiseEvent Changed(Me, _dsProgetto)
-                Case Windows.Forms.DialogResult.Abort
+                Case System.Windows.Forms.DialogResult.Abort
                     ' Abort clears all five coefficients on the row, so the calculation falls back
                     ' to the values on the project row.
                     DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).SetNull.KCalcoloOreStandard()

@@ -104,7 +104,7 @@ Public Class RigaBudgetLivello2Control
     Private Sub txtOreStandard_DoubleClick(sender As Object, e As System.EventArgs) Handles txtOreStandard.DoubleClick
 
         Dim TopForm As Double = Me.FindForm.Top + Me.Top + 110 + 4 + Me.Height
-        Dim ScreenDimensions As Rectangle = Windows.Forms.Screen.FromControl(Me).Bounds
+        Dim ScreenDimensions As Rectangle = System.Windows.Forms.Screen.FromControl(Me).Bounds
 
         ' When fewer than 315 pixels remain below the row, the dialog opens above it instead.
         If ScreenDimensions.Height - TopForm < 315 Then

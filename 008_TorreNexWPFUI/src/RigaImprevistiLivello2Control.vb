@@ -60,7 +60,7 @@ Public Class RigaImprevistiLivello2Control
         Dim frm As New ModificaImprevistoForm(imp, note, Me.FindForm.Top + Me.Top + 76 + 38 + Me.Height, Me.FindForm.Left + 6 + Me.Left + txtOrdine.Width + txtDescrizione.Width + txtBudget.Width + 116)
         ' Only OK writes the values back and raises Changed. txtImprevisto is not redrawn here,
         ' only when PopolaCampi runs again.
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto = frm.Valore
             CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto = frm.Note
             RaiseEvent Changed(Me, _dsProgetto)

@@ -102,7 +102,7 @@ Public Class RigaNonOrdinatoLivello1Control
             ' The dialog edits a copy, so cancelling leaves _dsProgetto untouched. Changes reach
             ' the owner only through Changed on OK.
             Dim subForm As New NonOrdinatoLivello2Form(CType(_dsProgetto.Copy, ProgettoDataSet), txtDescrizione.Text, _IDSubitem1)
-            If subForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If subForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 RaiseEvent Changed(Me, subForm.dsProgetto)
             End If
         End If

@@ -117,7 +117,7 @@ Public Class RigaNonOrdinatoMacroControl
         ' dsProgetto.
         Dim Form As New NonOrdinatoLivello1Form(_dsProgetto.Copy, txtDescrizione.Text, _IDItem)
 
-        If Form.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If Form.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             'qui rileggo l'ordinato
             RaiseEvent Changed(Me, Form.dsProgetto)
         End If

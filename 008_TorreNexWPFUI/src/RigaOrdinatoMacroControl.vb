@@ -124,7 +124,7 @@ Public Class RigaOrdinatoMacroControl
         ' dataset.
         dsProgetto = CType(_dsProgetto.Copy(), Data.ProgettoDataSet)
         f = New OrdinatoLivello1Form(dsProgetto, txtDescrizione.Text, _IDItem)
-        If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If f.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The edited dataset goes to the handler; this control keeps showing its old data
             ' until dsProgetto is assigned.
             RaiseEvent Changed(Me, f.dsProgetto)

@@ -58,7 +58,7 @@ Public Class SILOSMControl
         End Get
         Set(ByVal value As Boolean)
             txtValore.IsReadOnly = value
-            txtValore.Background = CType(IIf(value, Windows.Media.Brushes.Silver, Windows.Media.Brushes.White), Windows.Media.Brush)
+            txtValore.Background = CType(IIf(value, System.Windows.Media.Brushes.Silver, System.Windows.Media.Brushes.White), System.Windows.Media.Brush)
         End Set
     End Property
     Public ReadOnly Property IsValoreValido() As Boolean

@@ -99,28 +99,28 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
         ' The period is editable, so it is checked again before any row is touched.
         If Not IsDate(txtPeriodo.Text.Trim) Then
-            MessageBox.Show("Il 'Periodo' specificato non è valido:" & vbCrLf _
-                            & "impossibile completare l'operazione", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            System.Windows.MessageBox.Show("Il 'Periodo' specificato non è valido:" & vbCrLf _
+                            & "impossibile completare l'operazione", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
             txtPeriodo.Focus()
             Exit Sub
         End If
         If optValoreAssoluto.IsChecked AndAlso _
                 (txtValoreAssoluto.Text.Trim = "" OrElse Not IsNumeric(txtValoreAssoluto.Text.Trim)) Then
-            MessageBox.Show("Il 'Valore assoluto' specificato non è valido:" & vbCrLf _
-                            & "impossibile completare l'operazione", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            System.Windows.MessageBox.Show("Il 'Valore assoluto' specificato non è valido:" & vbCrLf _
+                            & "impossibile completare l'operazione", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
             txtValoreAssoluto.Focus()
             Exit Sub
         End If
         If optValorePercentuale.IsChecked AndAlso _
                 (txtValorePercentuale.Text.Trim = "" OrElse Not IsNumeric(txtValorePercentuale.Text.Trim)) Then
-            MessageBox.Show("Il 'Valore percentuale' specificato non è valido:" & vbCrLf _
-                            & "impossibile completare l'operazione", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            System.Windows.MessageBox.Show("Il 'Valore percentuale' specificato non è valido:" & vbCrLf _
+                            & "impossibile completare l'operazione", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
             txtValorePercentuale.Focus()
             Exit Sub
         End If
         If txtMesi.Text.Trim = "" OrElse Not IsNumeric(txtMesi.Text.Trim) Then
-            MessageBox.Show("Il numero di 'mesi' di ripetizione specificato non è valido:" & vbCrLf _
-                            & "impossibile completare l'operazione", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+            System.Windows.MessageBox.Show("Il numero di 'mesi' di ripetizione specificato non è valido:" & vbCrLf _
+                            & "impossibile completare l'operazione", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Exclamation)
             txtMesi.Focus()
             Exit Sub
         End If
@@ -186,9 +186,9 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
             DialogResult = True
             Close()
         Else
-            MessageBox.Show("Errore durante l'aggiornamento dati nel database:" & vbCr _
+            System.Windows.MessageBox.Show("Errore durante l'aggiornamento dati nel database:" & vbCr _
                             & _sysSpalmaturaNonOrdinato.DBException.Message & vbCr _
-                            & _sysSpalmaturaNonOrdinato.DBException.Source & vbCr, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
+                            & _sysSpalmaturaNonOrdinato.DBException.Source & vbCr, "Errore", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
         End If
     End Sub
 

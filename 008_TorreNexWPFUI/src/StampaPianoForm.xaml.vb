@@ -186,8 +186,8 @@ Partial Public Class StampaPianoForm
     _Piano.FullLoad = True
     AddHandler _Piano.ControlLoaded, AddressOf CaricamentoEffettuato
 
-    _Piano.HorizontalAlignment = Windows.HorizontalAlignment.Left
-    _Piano.VerticalAlignment = Windows.VerticalAlignment.Top
+    _Piano.HorizontalAlignment = System.Windows.HorizontalAlignment.Left
+    _Piano.VerticalAlignment = System.Windows.VerticalAlignment.Top
 
     _Piano.Height = Capacita.PageImageableArea.ExtentHeight
     ' Units are 1/96 inch; e.g. an imageable width of 750 gives a 700-wide control.
@@ -198,7 +198,7 @@ Partial Public Class StampaPianoForm
     PnlDati.Children.Add(_Piano)
     ' Hidden, unlike Collapsed, still takes part in layout, so ActualWidth and ActualHeight get
     ' real values for the capture.
-    PnlDati.Visibility = Windows.Visibility.Hidden
+    PnlDati.Visibility = System.Windows.Visibility.Hidden
 
     _Piano.Datasource = _Data
 

@@ -170,7 +170,7 @@ Public Class SummaryControl
             ' The logo is optional; a null Logo field leaves imgLogo unchanged.
             If Not IsDBNull(_sysSummary.Data.TypedTables.ViewSummary.Rows(0)("Logo")) Then
                 Dim frmByteArray As Byte() = CType(_sysSummary.Data.TypedTables.ViewSummary.Rows(0)("Logo"), Byte())
-                Dim bitmapImage As New BitmapImage()
+                Dim bitmapImage As New System.Windows.Media.Imaging.BitmapImage()
                 Dim msPic As New MemoryStream(frmByteArray)
 
                 bitmapImage.BeginInit()
@@ -220,7 +220,7 @@ Public Class SummaryControl
         Catch ex As Exception
             ' Message, source and a trailing line break are shown so the user sees which component
             ' failed.
-            MessageBox.Show("Errore durante il caricamento dati dal database:" & vbCr & ex.Message & vbCr & ex.Source & vbCr, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
+            System.Windows.MessageBox.Show("Errore durante il caricamento dati dal database:" & vbCr & ex.Message & vbCr & ex.Source & vbCr, "Errore", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
             ' A load failure returns before the rows are rebuilt and before CaricaTotali runs, so
             ' the row list and footer keep their previous content.
             Return
@@ -267,7 +267,7 @@ Public Class SummaryControl
 
         ' The WinForms dialog reloads the screen only when it returns OK; any other result leaves
         ' the data as it was.
-        If budget.ShowDialog = Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        If budget.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
         budget = Nothing
     End Sub
 
@@ -275,7 +275,7 @@ Public Class SummaryControl
         Dim NonOrdinato As New NonOrdinatoMacroForm(_IDProgetto)
 
         ' Reloads only on OK, like the budget dialog.
-        If NonOrdinato.ShowDialog = Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        If NonOrdinato.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
         NonOrdinato = Nothing
     End Sub
 
@@ -283,7 +283,7 @@ Public Class SummaryControl
         Dim Ordinato As New OrdinatoMacroForm(_IDProgetto)
 
         ' Reloads only on OK, like the budget dialog.
-        If Ordinato.ShowDialog = Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        If Ordinato.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
         Ordinato = Nothing
     End Sub
 
@@ -291,7 +291,7 @@ Public Class SummaryControl
         Dim Imprevisti As New ImprevistiMacroForm(_IDProgetto)
 
         ' Reloads only on OK, like the budget dialog.
-        If Imprevisti.ShowDialog = Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        If Imprevisti.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
         Imprevisti = Nothing
 
     End Sub
@@ -316,7 +316,7 @@ Public Class SummaryControl
     ''' 0.875) = 0.75.
     ''' </summary>
     Private Sub btnStampa_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        Dim PD As New PrintDialog()
+        Dim PD As New System.Windows.Controls.PrintDialog()
         ' Closing or cancelling the print dialog gives False, and nothing is printed.
         If PD.ShowDialog().GetValueOrDefault(False) Then
             ' Capabilities are read for the ticket chosen in the dialog, so the imageable area
@@ -327,21 +327,21 @@ Public Class SummaryControl
             Dim scale As Double = Math.Min(capabilities.PageImageableArea.ExtentWidth / stkpnlMain.ActualWidth, capabilities.PageImageableArea.ExtentHeight / stkpnlMain.ActualHeight)
 
             'Transform the Visual to scale
-            stkpnlMain.LayoutTransform = New ScaleTransform(scale, scale)
+            stkpnlMain.LayoutTransform = New System.Windows.Media.ScaleTransform(scale, scale)
 
             'Get the size of the printer page
-            Dim sz As New Size(capabilities.PageImageableArea.ExtentWidth, capabilities.PageImageableArea.ExtentHeight)
+            Dim sz As New System.Windows.Size(capabilities.PageImageableArea.ExtentWidth, capabilities.PageImageableArea.ExtentHeight)
 
             'Update the layout of the visual to the printer page size.
             stkpnlMain.Measure(sz)
             ' Arranging at the imageable origin keeps the content inside the printer margins.
             ' Measure and Arrange must run before PrintVisual or the scale transform is not
             ' applied.
-            stkpnlMain.Arrange(New Rect(New Point(capabilities.PageImageableArea.OriginWidth, capabilities.PageImageableArea.OriginHeight), sz))
+            stkpnlMain.Arrange(New System.Windows.Rect(New System.Windows.Point(capabilities.PageImageableArea.OriginWidth, capabilities.PageImageableArea.OriginHeight), sz))
             'Now print the visual to printer to fit on the one page.
             PD.PrintVisual(stkpnlMain, "Stampa")
 
-            Dim bmpCopy As New RenderTargetBitmap(CInt(stkpnlMain.ActualWidth), CInt(stkpnlMain.ActualHeight), 96, 96, PixelFormats.Pbgra32)
+            Dim bmpCopy As New System.Windows.Media.Imaging.RenderTargetBitmap(CInt(stkpnlMain.ActualWidth), CInt(stkpnlMain.ActualHeight), 96, 96, System.Windows.Media.PixelFormats.Pbgra32)
 
         End If
 

@@ -299,7 +299,7 @@ Partial Public Class TaskWindow
     End Sub
 
     Private Sub btnEliminaDipendenza_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
-        If Not IsNothing(lstDipendenze.SelectedItem) AndAlso MessageBox.Show("Eliminare il legame selezionato?", "Conferma", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = Windows.MessageBoxResult.Yes Then
+        If Not IsNothing(lstDipendenze.SelectedItem) AndAlso MessageBox.Show("Eliminare il legame selezionato?", "Conferma", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = System.Windows.MessageBoxResult.Yes Then
             ' A row added in this session has no library link yet, so it is simply dropped; an
             ' existing one is marked Deleted and removed from the task on OK.
             If CType(lstDipendenze.SelectedItem, ListItemPredecessore).Stato = enumStatoPredecessore.Added Then
