@@ -22,6 +22,10 @@ Partial Class OrdinatoLivello1Form
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OrdinatoLivello1Form))
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.btnOK = New System.Windows.Forms.ToolStripButton()
+        Me.btnAnnulla = New System.Windows.Forms.ToolStripButton()
         Me.pnlIntestazione = New System.Windows.Forms.Panel()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.Panel1 = New System.Windows.Forms.Panel()
@@ -89,6 +93,7 @@ Partial Class OrdinatoLivello1Form
         Me.txtTotaleVarianti = New System.Windows.Forms.TextBox()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.Label14 = New System.Windows.Forms.Label()
+        Me.ToolStrip1.SuspendLayout()
         Me.pnlIntestazione.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel1.SuspendLayout()
@@ -108,13 +113,40 @@ Partial Class OrdinatoLivello1Form
         Me.Panel6.SuspendLayout()
         Me.SuspendLayout()
         '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnOK, Me.btnAnnulla})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(869, 25)
+        Me.ToolStrip1.TabIndex = 0
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'btnOK
+        '
+        Me.btnOK.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnOK.Image = CType(resources.GetObject("btnOK.Image"), System.Drawing.Image)
+        Me.btnOK.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(23, 22)
+        Me.btnOK.Text = "Salva e chiudi"
+        '
+        'btnAnnulla
+        '
+        Me.btnAnnulla.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnAnnulla.Image = CType(resources.GetObject("btnAnnulla.Image"), System.Drawing.Image)
+        Me.btnAnnulla.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnAnnulla.Name = "btnAnnulla"
+        Me.btnAnnulla.Size = New System.Drawing.Size(23, 22)
+        Me.btnAnnulla.Text = "Chiudi senza salvare"
+        '
         'pnlIntestazione
         '
         Me.pnlIntestazione.Controls.Add(Me.TableLayoutPanel1)
         Me.pnlIntestazione.Controls.Add(Me.lblTitolo)
         Me.pnlIntestazione.Controls.Add(Me.lblMacroAttivita)
         Me.pnlIntestazione.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlIntestazione.Location = New System.Drawing.Point(0, 0)
+        Me.pnlIntestazione.Location = New System.Drawing.Point(0, 25)
         Me.pnlIntestazione.Name = "pnlIntestazione"
         Me.pnlIntestazione.Size = New System.Drawing.Size(869, 66)
         Me.pnlIntestazione.TabIndex = 1
@@ -613,9 +645,9 @@ Partial Class OrdinatoLivello1Form
         'pnlRighe
         '
         Me.pnlRighe.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlRighe.Location = New System.Drawing.Point(0, 66)
+        Me.pnlRighe.Location = New System.Drawing.Point(0, 91)
         Me.pnlRighe.Name = "pnlRighe"
-        Me.pnlRighe.Size = New System.Drawing.Size(869, 395)
+        Me.pnlRighe.Size = New System.Drawing.Size(869, 370)
         Me.pnlRighe.TabIndex = 2
         '
         'pnlTotali
@@ -845,6 +877,7 @@ Partial Class OrdinatoLivello1Form
         Me.Controls.Add(Me.pnlTotali)
         Me.Controls.Add(Me.pnlRighe)
         Me.Controls.Add(Me.pnlIntestazione)
+        Me.Controls.Add(Me.ToolStrip1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -852,6 +885,8 @@ Partial Class OrdinatoLivello1Form
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Ordinato attività"
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
         Me.pnlIntestazione.ResumeLayout(False)
         Me.pnlIntestazione.PerformLayout()
         Me.TableLayoutPanel1.ResumeLayout(False)
@@ -877,6 +912,9 @@ Partial Class OrdinatoLivello1Form
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnOK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAnnulla As System.Windows.Forms.ToolStripButton
     Friend WithEvents pnlIntestazione As System.Windows.Forms.Panel
     Friend WithEvents pnlRighe As System.Windows.Forms.Panel
     Friend WithEvents pnlTotali As System.Windows.Forms.Panel

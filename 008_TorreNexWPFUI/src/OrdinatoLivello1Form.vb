@@ -232,7 +232,7 @@ Public Class OrdinatoLivello1Form
 
     End Sub
 
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Moving focus off the row controls before closing raises their leave and validation
         ' events while the form is still open.
         txtTotaleBudget.Focus()
@@ -240,7 +240,7 @@ Public Class OrdinatoLivello1Form
         Me.Close()
     End Sub
 
-    Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

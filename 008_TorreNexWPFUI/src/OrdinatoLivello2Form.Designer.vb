@@ -22,6 +22,10 @@ Partial Class OrdinatoLivello2Form
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OrdinatoLivello2Form))
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.btnOK = New System.Windows.Forms.ToolStripButton()
+        Me.btnAnnulla = New System.Windows.Forms.ToolStripButton()
         Me.pnlIntestazione = New System.Windows.Forms.Panel()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.pnlOrdine = New System.Windows.Forms.Panel()
@@ -87,6 +91,7 @@ Partial Class OrdinatoLivello2Form
         Me.txtTotaleVarianti = New System.Windows.Forms.TextBox()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.Label14 = New System.Windows.Forms.Label()
+        Me.ToolStrip1.SuspendLayout()
         Me.pnlIntestazione.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.pnlOrdine.SuspendLayout()
@@ -105,13 +110,40 @@ Partial Class OrdinatoLivello2Form
         Me.Panel6.SuspendLayout()
         Me.SuspendLayout()
         '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnOK, Me.btnAnnulla})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(799, 25)
+        Me.ToolStrip1.TabIndex = 0
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'btnOK
+        '
+        Me.btnOK.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnOK.Image = CType(resources.GetObject("btnOK.Image"), System.Drawing.Image)
+        Me.btnOK.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(23, 22)
+        Me.btnOK.Text = "Salva e chiudi"
+        '
+        'btnAnnulla
+        '
+        Me.btnAnnulla.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnAnnulla.Image = CType(resources.GetObject("btnAnnulla.Image"), System.Drawing.Image)
+        Me.btnAnnulla.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnAnnulla.Name = "btnAnnulla"
+        Me.btnAnnulla.Size = New System.Drawing.Size(23, 22)
+        Me.btnAnnulla.Text = "Chiudi senza salvare"
+        '
         'pnlIntestazione
         '
         Me.pnlIntestazione.Controls.Add(Me.TableLayoutPanel1)
         Me.pnlIntestazione.Controls.Add(Me.lblTitolo)
         Me.pnlIntestazione.Controls.Add(Me.lblAttivita)
         Me.pnlIntestazione.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlIntestazione.Location = New System.Drawing.Point(0, 0)
+        Me.pnlIntestazione.Location = New System.Drawing.Point(0, 25)
         Me.pnlIntestazione.Name = "pnlIntestazione"
         Me.pnlIntestazione.Size = New System.Drawing.Size(799, 66)
         Me.pnlIntestazione.TabIndex = 1
@@ -589,9 +621,9 @@ Partial Class OrdinatoLivello2Form
         'pnlRighe
         '
         Me.pnlRighe.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlRighe.Location = New System.Drawing.Point(0, 66)
+        Me.pnlRighe.Location = New System.Drawing.Point(0, 91)
         Me.pnlRighe.Name = "pnlRighe"
-        Me.pnlRighe.Size = New System.Drawing.Size(799, 395)
+        Me.pnlRighe.Size = New System.Drawing.Size(799, 370)
         Me.pnlRighe.TabIndex = 2
         '
         'pnlTotali
@@ -821,6 +853,7 @@ Partial Class OrdinatoLivello2Form
         Me.Controls.Add(Me.pnlTotali)
         Me.Controls.Add(Me.pnlRighe)
         Me.Controls.Add(Me.pnlIntestazione)
+        Me.Controls.Add(Me.ToolStrip1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -828,6 +861,8 @@ Partial Class OrdinatoLivello2Form
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Ordinato sub-attività"
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
         Me.pnlIntestazione.ResumeLayout(False)
         Me.pnlIntestazione.PerformLayout()
         Me.TableLayoutPanel1.ResumeLayout(False)
@@ -852,6 +887,9 @@ Partial Class OrdinatoLivello2Form
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnOK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAnnulla As System.Windows.Forms.ToolStripButton
     Friend WithEvents pnlIntestazione As System.Windows.Forms.Panel
     Friend WithEvents pnlRighe As System.Windows.Forms.Panel
     Friend WithEvents pnlTotali As System.Windows.Forms.Panel

@@ -152,16 +152,16 @@ Public Class OrdinatoLivello2Form
         Me.txtTotaleScorpori.Text = Me.CalcolaTotaleFormScorporo().ToString("#,##0.00")
     End Sub
 
-    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         ' Moving focus away first lets the row being edited run its Leave and Validating before
         ' the dialog closes.
         Me.txtTotaleBudget.Focus()
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+    Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles btnAnnulla.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 End Class

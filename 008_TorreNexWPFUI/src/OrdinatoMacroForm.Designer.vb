@@ -24,6 +24,8 @@ Partial Class OrdinatoMacroForm
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OrdinatoMacroForm))
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.btnOK = New System.Windows.Forms.ToolStripButton()
+        Me.btnAnnulla = New System.Windows.Forms.ToolStripButton()
         Me.btnElencoOrdini = New System.Windows.Forms.ToolStripButton()
         Me.pnlIntestazione = New System.Windows.Forms.Panel()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
@@ -112,12 +114,30 @@ Partial Class OrdinatoMacroForm
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnElencoOrdini})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnOK, Me.btnAnnulla, Me.btnElencoOrdini})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(869, 25)
         Me.ToolStrip1.TabIndex = 0
         Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'btnOK
+        '
+        Me.btnOK.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnOK.Image = CType(resources.GetObject("btnOK.Image"), System.Drawing.Image)
+        Me.btnOK.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(23, 22)
+        Me.btnOK.Text = "Salva e chiudi"
+        '
+        'btnAnnulla
+        '
+        Me.btnAnnulla.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnAnnulla.Image = CType(resources.GetObject("btnAnnulla.Image"), System.Drawing.Image)
+        Me.btnAnnulla.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnAnnulla.Name = "btnAnnulla"
+        Me.btnAnnulla.Size = New System.Drawing.Size(23, 22)
+        Me.btnAnnulla.Text = "Chiudi senza salvare"
         '
         'btnElencoOrdini
         '
@@ -882,6 +902,8 @@ End Sub
     Friend WithEvents pnlIntestazione As System.Windows.Forms.Panel
     Friend WithEvents pnlRighe As System.Windows.Forms.Panel
     Friend WithEvents pnlTotali As System.Windows.Forms.Panel
+    Friend WithEvents btnOK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAnnulla As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnElencoOrdini As System.Windows.Forms.ToolStripButton
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents Panel1 As System.Windows.Forms.Panel

@@ -192,9 +192,9 @@ Public Class OrdinatoMacroForm
         txtTotaleScorpori.Text = CalcolaTotaleFormScorporo().ToString("#,##0.00")
     End Sub
 
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If _sysProgetto.Update Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Else
             MessageBox.Show("Errore durante l'aggiornamento dati nel database:" + _
@@ -204,8 +204,8 @@ Public Class OrdinatoMacroForm
         End If
     End Sub
 
-    Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+    Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
 

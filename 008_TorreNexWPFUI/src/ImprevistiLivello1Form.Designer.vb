@@ -1,0 +1,744 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ImprevistiLivello1Form
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ImprevistiLivello1Form))
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.btnOK = New System.Windows.Forms.ToolStripButton()
+        Me.btnAnnulla = New System.Windows.Forms.ToolStripButton()
+        Me.pnlIntestazione = New System.Windows.Forms.Panel()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.pnlOrdine = New System.Windows.Forms.Panel()
+        Me.Label27 = New System.Windows.Forms.Label()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.pnlDescrizione = New System.Windows.Forms.Panel()
+        Me.Label28 = New System.Windows.Forms.Label()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.pnlBudget = New System.Windows.Forms.Panel()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.Label25 = New System.Windows.Forms.Label()
+        Me.Label19 = New System.Windows.Forms.Label()
+        Me.Label20 = New System.Windows.Forms.Label()
+        Me.pnlImprevisto = New System.Windows.Forms.Panel()
+        Me.Label30 = New System.Windows.Forms.Label()
+        Me.Label26 = New System.Windows.Forms.Label()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.Label22 = New System.Windows.Forms.Label()
+        Me.pnlRighe = New System.Windows.Forms.Panel()
+        Me.lblTitolo = New System.Windows.Forms.Label()
+        Me.lblMacroAttivita = New System.Windows.Forms.Label()
+        Me.pnlTotali = New System.Windows.Forms.Panel()
+        Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
+        Me.Panel3 = New System.Windows.Forms.Panel()
+        Me.txtTotaleBudget = New System.Windows.Forms.TextBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Panel4 = New System.Windows.Forms.Panel()
+        Me.txtTotaleImprevisto = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.pnlCodice = New System.Windows.Forms.Panel()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.pnlCodiceCliente = New System.Windows.Forms.Panel()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.Label31 = New System.Windows.Forms.Label()
+        Me.ToolStrip1.SuspendLayout()
+        Me.pnlIntestazione.SuspendLayout()
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        Me.pnlOrdine.SuspendLayout()
+        Me.pnlDescrizione.SuspendLayout()
+        Me.pnlBudget.SuspendLayout()
+        Me.pnlImprevisto.SuspendLayout()
+        Me.pnlTotali.SuspendLayout()
+        Me.TableLayoutPanel2.SuspendLayout()
+        Me.Panel3.SuspendLayout()
+        Me.Panel4.SuspendLayout()
+        Me.pnlCodice.SuspendLayout()
+        Me.pnlCodiceCliente.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnOK, Me.btnAnnulla})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(655, 25)
+        Me.ToolStrip1.TabIndex = 3
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'btnOK
+        '
+        Me.btnOK.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnOK.Image = CType(resources.GetObject("btnOK.Image"), System.Drawing.Image)
+        Me.btnOK.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(23, 22)
+        Me.btnOK.Text = "Salva e chiudi"
+        '
+        'btnAnnulla
+        '
+        Me.btnAnnulla.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnAnnulla.Image = CType(resources.GetObject("btnAnnulla.Image"), System.Drawing.Image)
+        Me.btnAnnulla.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnAnnulla.Name = "btnAnnulla"
+        Me.btnAnnulla.Size = New System.Drawing.Size(23, 22)
+        Me.btnAnnulla.Text = "Chiudi senza salvare"
+        '
+        'pnlIntestazione
+        '
+        Me.pnlIntestazione.Controls.Add(Me.TableLayoutPanel1)
+        Me.pnlIntestazione.Controls.Add(Me.lblTitolo)
+        Me.pnlIntestazione.Controls.Add(Me.lblMacroAttivita)
+        Me.pnlIntestazione.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlIntestazione.Location = New System.Drawing.Point(0, 25)
+        Me.pnlIntestazione.Name = "pnlIntestazione"
+        Me.pnlIntestazione.Size = New System.Drawing.Size(655, 66)
+        Me.pnlIntestazione.TabIndex = 0
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.ColumnCount = 9
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 5.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 21.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 55.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 55.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 228.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 107.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 107.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 72.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.TableLayoutPanel1.Controls.Add(Me.Panel1, 7, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlOrdine, 1, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlDescrizione, 4, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlBudget, 5, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlImprevisto, 6, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlCodice, 2, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.pnlCodiceCliente, 3, 0)
+        Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 32)
+        Me.TableLayoutPanel1.Margin = New System.Windows.Forms.Padding(0)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(655, 34)
+        Me.TableLayoutPanel1.TabIndex = 134
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.Label10)
+        Me.Panel1.Controls.Add(Me.Label14)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel1.Location = New System.Drawing.Point(578, 0)
+        Me.Panel1.Margin = New System.Windows.Forms.Padding(0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(72, 34)
+        Me.Panel1.TabIndex = 9
+        '
+        'Label10
+        '
+        Me.Label10.BackColor = System.Drawing.Color.DimGray
+        Me.Label10.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label10.Location = New System.Drawing.Point(1, 33)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(71, 1)
+        Me.Label10.TabIndex = 128
+        '
+        'Label14
+        '
+        Me.Label14.BackColor = System.Drawing.Color.DimGray
+        Me.Label14.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label14.Location = New System.Drawing.Point(0, 0)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(1, 34)
+        Me.Label14.TabIndex = 127
+        '
+        'pnlOrdine
+        '
+        Me.pnlOrdine.BackColor = System.Drawing.SystemColors.Window
+        Me.pnlOrdine.Controls.Add(Me.Label27)
+        Me.pnlOrdine.Controls.Add(Me.Label23)
+        Me.pnlOrdine.Controls.Add(Me.Label15)
+        Me.pnlOrdine.Controls.Add(Me.Label16)
+        Me.pnlOrdine.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlOrdine.Location = New System.Drawing.Point(5, 0)
+        Me.pnlOrdine.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlOrdine.Name = "pnlOrdine"
+        Me.pnlOrdine.Size = New System.Drawing.Size(21, 34)
+        Me.pnlOrdine.TabIndex = 1
+        '
+        'Label27
+        '
+        Me.Label27.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label27.Font = New System.Drawing.Font("Tahoma", 6.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label27.Location = New System.Drawing.Point(1, 1)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(20, 32)
+        Me.Label27.TabIndex = 131
+        Me.Label27.Text = "Prog"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label23
+        '
+        Me.Label23.BackColor = System.Drawing.Color.DimGray
+        Me.Label23.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label23.Location = New System.Drawing.Point(1, 0)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(20, 1)
+        Me.Label23.TabIndex = 130
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.DimGray
+        Me.Label15.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label15.Location = New System.Drawing.Point(1, 33)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(20, 1)
+        Me.Label15.TabIndex = 128
+        '
+        'Label16
+        '
+        Me.Label16.BackColor = System.Drawing.Color.DimGray
+        Me.Label16.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label16.Location = New System.Drawing.Point(0, 0)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(1, 34)
+        Me.Label16.TabIndex = 127
+        '
+        'pnlDescrizione
+        '
+        Me.pnlDescrizione.BackColor = System.Drawing.SystemColors.Window
+        Me.pnlDescrizione.Controls.Add(Me.Label28)
+        Me.pnlDescrizione.Controls.Add(Me.Label24)
+        Me.pnlDescrizione.Controls.Add(Me.Label17)
+        Me.pnlDescrizione.Controls.Add(Me.Label18)
+        Me.pnlDescrizione.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlDescrizione.Location = New System.Drawing.Point(136, 0)
+        Me.pnlDescrizione.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlDescrizione.Name = "pnlDescrizione"
+        Me.pnlDescrizione.Size = New System.Drawing.Size(228, 34)
+        Me.pnlDescrizione.TabIndex = 0
+        '
+        'Label28
+        '
+        Me.Label28.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label28.Font = New System.Drawing.Font("Tahoma", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label28.Location = New System.Drawing.Point(1, 1)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(227, 32)
+        Me.Label28.TabIndex = 131
+        Me.Label28.Text = "ATTIVITA'"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label24
+        '
+        Me.Label24.BackColor = System.Drawing.Color.DimGray
+        Me.Label24.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label24.Location = New System.Drawing.Point(1, 0)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(227, 1)
+        Me.Label24.TabIndex = 130
+        '
+        'Label17
+        '
+        Me.Label17.BackColor = System.Drawing.Color.DimGray
+        Me.Label17.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label17.Location = New System.Drawing.Point(1, 33)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(227, 1)
+        Me.Label17.TabIndex = 128
+        '
+        'Label18
+        '
+        Me.Label18.BackColor = System.Drawing.Color.DimGray
+        Me.Label18.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label18.Location = New System.Drawing.Point(0, 0)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(1, 34)
+        Me.Label18.TabIndex = 127
+        '
+        'pnlBudget
+        '
+        Me.pnlBudget.BackColor = System.Drawing.SystemColors.Window
+        Me.pnlBudget.Controls.Add(Me.Label29)
+        Me.pnlBudget.Controls.Add(Me.Label25)
+        Me.pnlBudget.Controls.Add(Me.Label19)
+        Me.pnlBudget.Controls.Add(Me.Label20)
+        Me.pnlBudget.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlBudget.Location = New System.Drawing.Point(364, 0)
+        Me.pnlBudget.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlBudget.Name = "pnlBudget"
+        Me.pnlBudget.Size = New System.Drawing.Size(107, 34)
+        Me.pnlBudget.TabIndex = 2
+        '
+        'Label29
+        '
+        Me.Label29.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label29.Font = New System.Drawing.Font("Tahoma", 6.75!)
+        Me.Label29.Location = New System.Drawing.Point(1, 1)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(106, 32)
+        Me.Label29.TabIndex = 131
+        Me.Label29.Text = "BCWS"
+        Me.Label29.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label25
+        '
+        Me.Label25.BackColor = System.Drawing.Color.DimGray
+        Me.Label25.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label25.Location = New System.Drawing.Point(1, 0)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(106, 1)
+        Me.Label25.TabIndex = 130
+        '
+        'Label19
+        '
+        Me.Label19.BackColor = System.Drawing.Color.DimGray
+        Me.Label19.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label19.Location = New System.Drawing.Point(1, 33)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(106, 1)
+        Me.Label19.TabIndex = 128
+        '
+        'Label20
+        '
+        Me.Label20.BackColor = System.Drawing.Color.DimGray
+        Me.Label20.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label20.Location = New System.Drawing.Point(0, 0)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(1, 34)
+        Me.Label20.TabIndex = 127
+        '
+        'pnlImprevisto
+        '
+        Me.pnlImprevisto.Controls.Add(Me.Label30)
+        Me.pnlImprevisto.Controls.Add(Me.Label26)
+        Me.pnlImprevisto.Controls.Add(Me.Label21)
+        Me.pnlImprevisto.Controls.Add(Me.Label22)
+        Me.pnlImprevisto.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlImprevisto.Location = New System.Drawing.Point(471, 0)
+        Me.pnlImprevisto.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlImprevisto.Name = "pnlImprevisto"
+        Me.pnlImprevisto.Size = New System.Drawing.Size(107, 34)
+        Me.pnlImprevisto.TabIndex = 3
+        '
+        'Label30
+        '
+        Me.Label30.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label30.Font = New System.Drawing.Font("Tahoma", 6.75!)
+        Me.Label30.Location = New System.Drawing.Point(1, 1)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(106, 32)
+        Me.Label30.TabIndex = 134
+        Me.Label30.Text = "IMPREVISTO"
+        Me.Label30.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label26
+        '
+        Me.Label26.BackColor = System.Drawing.Color.DimGray
+        Me.Label26.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label26.Location = New System.Drawing.Point(1, 0)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(106, 1)
+        Me.Label26.TabIndex = 131
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.DimGray
+        Me.Label21.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label21.Location = New System.Drawing.Point(1, 33)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(106, 1)
+        Me.Label21.TabIndex = 128
+        '
+        'Label22
+        '
+        Me.Label22.BackColor = System.Drawing.Color.DimGray
+        Me.Label22.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label22.Location = New System.Drawing.Point(0, 0)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(1, 34)
+        Me.Label22.TabIndex = 127
+        '
+        'lblTitolo
+        '
+        Me.lblTitolo.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.lblTitolo.Location = New System.Drawing.Point(122, 8)
+        Me.lblTitolo.Name = "lblTitolo"
+        Me.lblTitolo.Size = New System.Drawing.Size(267, 14)
+        Me.lblTitolo.TabIndex = 144
+        Me.lblTitolo.Text = "MACRO ATTIVITA' 1"
+        '
+        'lblMacroAttivita
+        '
+        Me.lblMacroAttivita.AutoSize = True
+        Me.lblMacroAttivita.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblMacroAttivita.Location = New System.Drawing.Point(5, 9)
+        Me.lblMacroAttivita.Name = "lblMacroAttivita"
+        Me.lblMacroAttivita.Size = New System.Drawing.Size(111, 13)
+        Me.lblMacroAttivita.TabIndex = 143
+        Me.lblMacroAttivita.Text = "MACRO ATTIVITA':"
+        '
+        'pnlRighe
+        '
+        Me.pnlRighe.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlRighe.Location = New System.Drawing.Point(0, 91)
+        Me.pnlRighe.Name = "pnlRighe"
+        Me.pnlRighe.Size = New System.Drawing.Size(655, 395)
+        Me.pnlRighe.TabIndex = 1
+        '
+        'pnlTotali
+        '
+        Me.pnlTotali.Controls.Add(Me.TableLayoutPanel2)
+        Me.pnlTotali.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlTotali.Location = New System.Drawing.Point(0, 486)
+        Me.pnlTotali.Name = "pnlTotali"
+        Me.pnlTotali.Size = New System.Drawing.Size(655, 26)
+        Me.pnlTotali.TabIndex = 2
+        '
+        'TableLayoutPanel2
+        '
+        Me.TableLayoutPanel2.ColumnCount = 8
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 5.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 21.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 55.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 55.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 228.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 107.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 108.0!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.TableLayoutPanel2.Controls.Add(Me.Panel3, 5, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.Panel4, 6, 0)
+        Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.TableLayoutPanel2.Location = New System.Drawing.Point(0, 0)
+        Me.TableLayoutPanel2.Margin = New System.Windows.Forms.Padding(0)
+        Me.TableLayoutPanel2.Name = "TableLayoutPanel2"
+        Me.TableLayoutPanel2.RowCount = 1
+        Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel2.Size = New System.Drawing.Size(655, 20)
+        Me.TableLayoutPanel2.TabIndex = 13
+        '
+        'Panel3
+        '
+        Me.Panel3.BackColor = System.Drawing.Color.Silver
+        Me.Panel3.Controls.Add(Me.txtTotaleBudget)
+        Me.Panel3.Controls.Add(Me.Label6)
+        Me.Panel3.Controls.Add(Me.Label2)
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel3.Location = New System.Drawing.Point(364, 0)
+        Me.Panel3.Margin = New System.Windows.Forms.Padding(0)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(107, 20)
+        Me.Panel3.TabIndex = 2
+        '
+        'txtTotaleBudget
+        '
+        Me.txtTotaleBudget.BackColor = System.Drawing.Color.Silver
+        Me.txtTotaleBudget.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtTotaleBudget.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.txtTotaleBudget.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtTotaleBudget.Location = New System.Drawing.Point(1, 0)
+        Me.txtTotaleBudget.Name = "txtTotaleBudget"
+        Me.txtTotaleBudget.ReadOnly = True
+        Me.txtTotaleBudget.Size = New System.Drawing.Size(106, 14)
+        Me.txtTotaleBudget.TabIndex = 6
+        Me.txtTotaleBudget.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.DimGray
+        Me.Label6.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label6.Location = New System.Drawing.Point(1, 19)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(106, 1)
+        Me.Label6.TabIndex = 128
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.DimGray
+        Me.Label2.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label2.Location = New System.Drawing.Point(0, 0)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(1, 20)
+        Me.Label2.TabIndex = 127
+        '
+        'Panel4
+        '
+        Me.Panel4.Controls.Add(Me.txtTotaleImprevisto)
+        Me.Panel4.Controls.Add(Me.Label4)
+        Me.Panel4.Controls.Add(Me.Label3)
+        Me.Panel4.Controls.Add(Me.Label8)
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel4.Location = New System.Drawing.Point(471, 0)
+        Me.Panel4.Margin = New System.Windows.Forms.Padding(0)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(108, 20)
+        Me.Panel4.TabIndex = 3
+        '
+        'txtTotaleImprevisto
+        '
+        Me.txtTotaleImprevisto.BackColor = System.Drawing.SystemColors.Window
+        Me.txtTotaleImprevisto.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtTotaleImprevisto.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.txtTotaleImprevisto.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtTotaleImprevisto.Location = New System.Drawing.Point(1, 0)
+        Me.txtTotaleImprevisto.Name = "txtTotaleImprevisto"
+        Me.txtTotaleImprevisto.ReadOnly = True
+        Me.txtTotaleImprevisto.Size = New System.Drawing.Size(106, 14)
+        Me.txtTotaleImprevisto.TabIndex = 8
+        Me.txtTotaleImprevisto.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.DimGray
+        Me.Label4.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Label4.Location = New System.Drawing.Point(107, 0)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(1, 19)
+        Me.Label4.TabIndex = 129
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.DimGray
+        Me.Label3.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label3.Location = New System.Drawing.Point(1, 19)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(107, 1)
+        Me.Label3.TabIndex = 128
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.DimGray
+        Me.Label8.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label8.Location = New System.Drawing.Point(0, 0)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(1, 20)
+        Me.Label8.TabIndex = 127
+        '
+        'pnlCodice
+        '
+        Me.pnlCodice.Controls.Add(Me.Label1)
+        Me.pnlCodice.Controls.Add(Me.Label5)
+        Me.pnlCodice.Controls.Add(Me.Label7)
+        Me.pnlCodice.Controls.Add(Me.Label9)
+        Me.pnlCodice.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlCodice.Location = New System.Drawing.Point(26, 0)
+        Me.pnlCodice.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlCodice.Name = "pnlCodice"
+        Me.pnlCodice.Size = New System.Drawing.Size(55, 34)
+        Me.pnlCodice.TabIndex = 10
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.DimGray
+        Me.Label5.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label5.Location = New System.Drawing.Point(1, 0)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(54, 1)
+        Me.Label5.TabIndex = 134
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.DimGray
+        Me.Label7.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label7.Location = New System.Drawing.Point(1, 33)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(54, 1)
+        Me.Label7.TabIndex = 133
+        '
+        'Label9
+        '
+        Me.Label9.BackColor = System.Drawing.Color.DimGray
+        Me.Label9.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label9.Location = New System.Drawing.Point(0, 0)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(1, 34)
+        Me.Label9.TabIndex = 132
+        '
+        'Label1
+        '
+        Me.Label1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(1, 1)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(54, 32)
+        Me.Label1.TabIndex = 137
+        Me.Label1.Text = "CODICE"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlCodiceCliente
+        '
+        Me.pnlCodiceCliente.Controls.Add(Me.Label31)
+        Me.pnlCodiceCliente.Controls.Add(Me.Label11)
+        Me.pnlCodiceCliente.Controls.Add(Me.Label12)
+        Me.pnlCodiceCliente.Controls.Add(Me.Label13)
+        Me.pnlCodiceCliente.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlCodiceCliente.Location = New System.Drawing.Point(81, 0)
+        Me.pnlCodiceCliente.Margin = New System.Windows.Forms.Padding(0)
+        Me.pnlCodiceCliente.Name = "pnlCodiceCliente"
+        Me.pnlCodiceCliente.Size = New System.Drawing.Size(55, 34)
+        Me.pnlCodiceCliente.TabIndex = 11
+        '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.DimGray
+        Me.Label11.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label11.Location = New System.Drawing.Point(1, 0)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(54, 1)
+        Me.Label11.TabIndex = 133
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.DimGray
+        Me.Label12.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Label12.Location = New System.Drawing.Point(1, 33)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(54, 1)
+        Me.Label12.TabIndex = 132
+        '
+        'Label13
+        '
+        Me.Label13.BackColor = System.Drawing.Color.DimGray
+        Me.Label13.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Label13.Location = New System.Drawing.Point(0, 0)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(1, 34)
+        Me.Label13.TabIndex = 131
+        '
+        'Label31
+        '
+        Me.Label31.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label31.Font = New System.Drawing.Font("Tahoma", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label31.Location = New System.Drawing.Point(1, 1)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(54, 32)
+        Me.Label31.TabIndex = 137
+        Me.Label31.Text = "CODICE CLIENTE"
+        Me.Label31.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'ImprevistiLivello1Form
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.White
+        Me.ClientSize = New System.Drawing.Size(655, 512)
+        Me.Controls.Add(Me.pnlTotali)
+        Me.Controls.Add(Me.pnlRighe)
+        Me.Controls.Add(Me.pnlIntestazione)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "ImprevistiLivello1Form"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Imprevisti attività"
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.pnlIntestazione.ResumeLayout(False)
+        Me.pnlIntestazione.PerformLayout()
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        Me.pnlOrdine.ResumeLayout(False)
+        Me.pnlDescrizione.ResumeLayout(False)
+        Me.pnlBudget.ResumeLayout(False)
+        Me.pnlImprevisto.ResumeLayout(False)
+        Me.pnlTotali.ResumeLayout(False)
+        Me.TableLayoutPanel2.ResumeLayout(False)
+        Me.Panel3.ResumeLayout(False)
+        Me.Panel3.PerformLayout()
+        Me.Panel4.ResumeLayout(False)
+        Me.Panel4.PerformLayout()
+        Me.pnlCodice.ResumeLayout(False)
+        Me.pnlCodiceCliente.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnOK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnAnnulla As System.Windows.Forms.ToolStripButton
+    Friend WithEvents pnlIntestazione As System.Windows.Forms.Panel
+    Friend WithEvents lblTitolo As System.Windows.Forms.Label
+    Friend WithEvents lblMacroAttivita As System.Windows.Forms.Label
+    Friend WithEvents pnlRighe As System.Windows.Forms.Panel
+    Friend WithEvents pnlTotali As System.Windows.Forms.Panel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents pnlOrdine As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents pnlDescrizione As System.Windows.Forms.Panel
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents pnlBudget As System.Windows.Forms.Panel
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents pnlImprevisto As System.Windows.Forms.Panel
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents txtTotaleBudget As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents txtTotaleImprevisto As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents pnlCodice As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents pnlCodiceCliente As System.Windows.Forms.Panel
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+End Class
