@@ -152,7 +152,7 @@ Public Class OrdinatoLivello2Form
         Me.txtTotaleScorpori.Text = Me.CalcolaTotaleFormScorporo().ToString("#,##0.00")
     End Sub
 
-    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         ' Moving focus away first lets the row being edited run its Leave and Validating before
         ' the dialog closes.
         Me.txtTotaleBudget.Focus()
@@ -160,7 +160,11 @@ Public Class OrdinatoLivello2Form
         Me.Close()
     End Sub
 
+<<<<<<< HEAD
     Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs)
+=======
+    Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles btnAnnulla.Click
+>>>>>>> forms
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
