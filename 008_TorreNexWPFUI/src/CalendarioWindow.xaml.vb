@@ -16,6 +16,22 @@ Public Class CalendarioWindow
 
 #End Region
 
+#Region "Costruttore"
+    ''' <summary>
+    ''' Works on the caller's business object, so the holidays marked here go into its dataset; the
+    ''' copy taken now is what Annulla puts back. The project runs from InizioLavori to Consegna of
+    ''' the first Progetto row, the bounds the Gantt gives its timeline.
+    ''' </summary>
+    Public Sub New(ByVal Dati As ProgettoBusiness)
+        InitializeComponent()
+        _Dati = Dati
+        _DatasetAnnullamento = CType(_Dati.Data.Copy(), ProgettoDataSet)
+        Dim MyProgetto As ProgettoTypedRow = _Dati.Data.TypedTables.Progetto.TypedRows(0)
+        If Not MyProgetto.IsNull.InizioLavori Then _DataInizioProgetto = MyProgetto.TypedItems.InizioLavori.Date
+        If Not MyProgetto.IsNull.Consegna Then _DataFineProgetto = MyProgetto.TypedItems.Consegna.Date
+    End Sub
+#End Region
+
 #Region "Calendario"
 
     Private Sub AggiornaCalendario()
@@ -108,7 +124,7 @@ Public Class CalendarioWindow
             DialogResult = True
             Close()
         Else
-            MessageBox.Show("Errore durante l'aggiornamento dati nel database:" & ControlChars.Return & _Dati.DBException.Message & ControlChars.Return & _Dati.DBException.Source & ControlChars.Return, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
+            MessageBox.Show("Errore durante l'aggiornamento dati nel database:" & ControlChars.Cr & _Dati.DBException.Message & ControlChars.Cr & _Dati.DBException.Source & ControlChars.Cr, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
 
             End
         End If

@@ -28,6 +28,21 @@ Partial Public Class GraficoWindow
         CreaGrafico()
     End Sub
 
+    Private Sub btnEcoFin_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnEcoFin.Click
+        _TipoChart = ChartEnum.EcoFin
+        CreaGrafico()
+    End Sub
+
+    Private Sub btnCashFlowP_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnCashFlowP.Click
+        _TipoChart = ChartEnum.CashFlowP
+        CreaGrafico()
+    End Sub
+
+    Private Sub btnCashFlowE_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnCashFlowE.Click
+        _TipoChart = ChartEnum.CashFlowE
+        CreaGrafico()
+    End Sub
+
     ''' <summary>
     ''' Handles the print button of both toolbars.
     ''' </summary>

@@ -9,6 +9,20 @@ Partial Public Class ModificaFestiviWindow
     Private _DataInizioProgetto As Date
     Private _DataFineProgetto As Date
 
+    ''' <summary>
+    ''' Works on the calendar's business object, so the generated holidays go into its dataset; the
+    ''' copy taken now is what Annulla puts back. The project runs from InizioLavori to Consegna of
+    ''' the first Progetto row, as in CalendarioWindow.
+    ''' </summary>
+    Public Sub New(ByVal Dati As ProgettoBusiness)
+        InitializeComponent()
+        _Dati = Dati
+        _DatasetAnnullamento = CType(_Dati.Data.Copy(), ProgettoDataSet)
+        Dim MyProgetto As ProgettoTypedRow = _Dati.Data.TypedTables.Progetto.TypedRows(0)
+        If Not MyProgetto.IsNull.InizioLavori Then _DataInizioProgetto = MyProgetto.TypedItems.InizioLavori.Date
+        If Not MyProgetto.IsNull.Consegna Then _DataFineProgetto = MyProgetto.TypedItems.Consegna.Date
+    End Sub
+
     Private Sub AggiornaDati()
         Dim AltroListaNuoveDateFestive As New List(Of FestivoTypedRow)
         Dim NuovoFestivo As FestivoTypedRow
@@ -146,10 +160,10 @@ Partial Public Class ModificaFestiviWindow
                     Return
                 End If
             End If
-            ' Pending data is saved first. The new rows are applied to the dataset only after a
-            ' successful save.
+            ' The recurrences are applied to the dataset first, so the save below writes them
+            ' together with any pending data.
+            AggiornaDati()
             If _Dati.Update(Framework.Business.BusinessLoadEnum.None, "") Then
-                AggiornaDati()
                 Me.DialogResult = True
                 Me.Close()
             Else

@@ -179,7 +179,7 @@ Public Class PianoControl
 
     Private Function CreaRiga(ByVal RecordItem As ItemTypedRow, ByVal RecordItem1 As Subitem1TypedRow, ByVal RecordItem2 As Subitem2TypedRow)
         Dim p As New GridItemControl
-        p.Dati.Id.z = RecordItem.TypedItems.IDItem
+        p.Dati.Id.IdItem = RecordItem.TypedItems.IDItem
         p.Dati.Id.IdSubItem1 = RecordItem1.TypedItems.IDSubitem1
         p.Dati.Datasource = _Data
         ' Label format is "[Codice - CodiceCliente] Descrizione", with the customer code part

@@ -163,26 +163,27 @@ Public Class SpalmaturaBudgetWindow
                 ' separators parse.
                 Valore = CDbl(txtResto.Text.Trim) / 100.0 * CDbl(txtValorePercentuale.Text.Trim)
             ElseIf optValoreDaProgrammaLavori.IsChecked Then
-                ' DataFineIntervallo holds the start of month Mese after the period, and
-                ' DataInizioIntervallo holds one second before the same day of the following
+                ' DataInizioIntervallo holds the start of month Mese after the period, and
+                ' DataFineIntervallo holds one second before the same day of the following
                 ' month. If the period parses to the 1st, this is a calendar month, such as 1
                 ' March 00:00 to 31 March 23:59:59.
-                Dim DataFineIntervallo As Date = CDate(txtPeriodo.Text).AddMonths(Mese)
-                Dim DataInizioIntervallo As Date = CDate(txtPeriodo.Text).AddMonths(Mese + 1).AddDays(-1).AddHours(23).AddMinutes(59).AddSeconds(59)
+                Dim DataInizioIntervallo As Date = CDate(txtPeriodo.Text).AddMonths(Mese)
+                Dim DataFineIntervallo As Date = CDate(txtPeriodo.Text).AddMonths(Mese + 1).AddDays(-1).AddHours(23).AddMinutes(59).AddSeconds(59)
                 If _IDSubitem2 = 0 Then
                     ' The month counts only when it overlaps the activity's planned dates.
                     ' Otherwise Valore stays 0, and the steps below still delete any existing
                     ' entries for that month.
-                    If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio <= DataInizioIntervallo AndAlso _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine >= DataFineIntervallo Then
+                    If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio <= DataFineIntervallo AndAlso _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine >= DataInizioIntervallo Then
                         ' Clips the month to the activity's dates, so only the part that falls
                         ' inside the activity is counted.
-                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio > DataFineIntervallo Then DataFineIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio
-                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine < DataInizioIntervallo Then DataInizioIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine
+                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio > DataInizioIntervallo Then DataInizioIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio
+                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine < DataFineIntervallo Then DataFineIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine
                         ' Working days over the whole activity are calendar days, both ends
                         ' included, less holidays. For 1 March to 30 April with 3 holidays, that
-                        ' is 61 - 3 = 58.
-                        GiorniLavorativi = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine.Subtract(_sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio).TotalDays + 1 - CalcolaNonLavorativiIntervallo(_sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio, _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine)
-                        GiorniLavorativiSpalmare = DataInizioIntervallo.Subtract(DataFineIntervallo).TotalDays + 1 - CalcolaNonLavorativiIntervallo(DataFineIntervallo, DataInizioIntervallo)
+                        ' is 61 - 3 = 58. Only the date parts are counted: the Gantt stores
+                        ' DataFine at 23:59:59, and the fraction would round the count up a day.
+                        GiorniLavorativi = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine.Date.Subtract(_sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio.Date).TotalDays + 1 - CalcolaNonLavorativiIntervallo(_sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataInizio, _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.DataFine)
+                        GiorniLavorativiSpalmare = DataFineIntervallo.Date.Subtract(DataInizioIntervallo.Date).TotalDays + 1 - CalcolaNonLavorativiIntervallo(DataInizioIntervallo, DataFineIntervallo)
                         Dim CostoPrevisto As Double = 0.0
                         If Not _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).IsNull.CostoPrevisto Then CostoPrevisto = _sysSpalmaturaBudget.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.CostoPrevisto
                         ' A clipped month whose days are all holidays gets value 0, so no new
@@ -197,11 +198,11 @@ Public Class SpalmaturaBudgetWindow
                         End If
                     End If
                 Else
-                    If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio <= DataInizioIntervallo AndAlso _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine >= DataFineIntervallo Then
-                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio > DataFineIntervallo Then DataFineIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio
-                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine < DataInizioIntervallo Then DataInizioIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine
-                        GiorniLavorativi = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine.Subtract(_sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio).TotalDays - CalcolaNonLavorativiIntervallo(_sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio, _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine)
-                        GiorniLavorativiSpalmare = DataInizioIntervallo.Subtract(DataFineIntervallo).TotalDays - CalcolaNonLavorativiIntervallo(DataFineIntervallo, DataInizioIntervallo)
+                    If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio <= DataFineIntervallo AndAlso _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine >= DataInizioIntervallo Then
+                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio > DataInizioIntervallo Then DataInizioIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio
+                        If _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine < DataFineIntervallo Then DataFineIntervallo = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine
+                        GiorniLavorativi = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine.Date.Subtract(_sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio.Date).TotalDays + 1 - CalcolaNonLavorativiIntervallo(_sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataInizio, _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.DataFine)
+                        GiorniLavorativiSpalmare = DataFineIntervallo.Date.Subtract(DataInizioIntervallo.Date).TotalDays + 1 - CalcolaNonLavorativiIntervallo(DataInizioIntervallo, DataFineIntervallo)
                         Dim CostoPrevisto As Double = 0.0
                         If Not _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).IsNull.CostoPrevisto Then CostoPrevisto = _sysSpalmaturaBudget.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.CostoPrevisto
                         If GiorniLavorativiSpalmare = 0 Then

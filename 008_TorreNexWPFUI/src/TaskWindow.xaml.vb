@@ -101,18 +101,19 @@ Partial Public Class TaskWindow
         txtNotes.Text = _SelectedTask.Notes
         Dim TipoDipendenza As Integer
         ' Converts the library's dependency type into the Relazione code shown in the list: 0
-        ' FinishToFinish, 1 FinishToStart, 2 StartToFinish, 3 StartToStart. btnOK_Click maps the
+        ' FinishToStart, 1 StartToStart, 2 FinishToFinish, 3 StartToFinish, the same codes as
+        ' PredecessoreWindow, the Gantt control and RelazioneConverter. btnOK_Click maps the
         ' codes back the same way, so both tables must change together. An unknown type falls back
         ' to 0.
         For Each Predecessore As DlhSoft.Windows.Data.PredecessorItem In _SelectedTask.Predecessors
             TipoDipendenza = 0
-            If Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.FinishToFinish Then
+            If Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.FinishToStart Then
                 TipoDipendenza = 0
-            ElseIf Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.FinishToStart Then
-                TipoDipendenza = 1
-            ElseIf Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.StartToFinish Then
-                TipoDipendenza = 2
             ElseIf Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.StartToStart Then
+                TipoDipendenza = 1
+            ElseIf Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.FinishToFinish Then
+                TipoDipendenza = 2
+            ElseIf Predecessore.DependencyType = DlhSoft.Windows.Data.DependencyType.StartToFinish Then
                 TipoDipendenza = 3
             End If
             ListItemPredecessoreCollection.Add(New ListItemPredecessore() With {.IDItem = CType(Predecessore.TaskItem, CustomTaskItem).IDItem, _
@@ -157,19 +158,20 @@ Partial Public Class TaskWindow
                     Case enumStatoPredecessore.Added
                         Select Case thisPredecessore.Relazione
                             Case 0
-                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.FinishToFinish
-                                ' FinishToFinish lags get one extra second on top of the whole
-                                ' days, e.g. Ritardo 3 becomes 3.00:00:01; the load in
-                                ' TaskWindow_Loaded drops that second again through Lag.Days.
+                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.FinishToStart
+                                ' FinishToStart lags get one extra second on top of the whole
+                                ' days, as on the Gantt's load, e.g. Ritardo 3 becomes
+                                ' 3.00:00:01; the load in TaskWindow_Loaded drops that second
+                                ' again through Lag.Days.
                                 LagItem = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 1)
                             Case 1
-                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.FinishToStart
+                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.StartToStart
                                 LagItem = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                             Case 2
-                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.StartToFinish
+                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.FinishToFinish
                                 LagItem = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                             Case 3
-                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.StartToStart
+                                TipoDipendenza = DlhSoft.Windows.Data.DependencyType.StartToFinish
                                 LagItem = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                         End Select
                         ' The predecessor task is looked up by its three IDs among the tasks
@@ -178,16 +180,16 @@ Partial Public Class TaskWindow
                     Case enumStatoPredecessore.Modified
                         Select Case thisPredecessore.Relazione
                             Case 0
-                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.FinishToFinish
+                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.FinishToStart
                                 LagItemModificato = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 1)
                             Case 1
-                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.FinishToStart
+                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.StartToStart
                                 LagItemModificato = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                             Case 2
-                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.StartToFinish
+                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.FinishToFinish
                                 LagItemModificato = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                             Case 3
-                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.StartToStart
+                                TipoDipendenzaModificata = DlhSoft.Windows.Data.DependencyType.StartToFinish
                                 LagItemModificato = New System.TimeSpan(thisPredecessore.Ritardo, 0, 0, 0)
                         End Select
                         ' Edits the library's own link object in place, so it stays in
