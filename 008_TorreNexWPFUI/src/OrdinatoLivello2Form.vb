@@ -160,11 +160,7 @@ Public Class OrdinatoLivello2Form
         Me.Close()
     End Sub
 
-<<<<<<< HEAD
-    Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs)
-=======
     Private Sub btnAnnulla_Click(sender As System.Object, e As System.EventArgs) Handles btnAnnulla.Click
->>>>>>> forms
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
