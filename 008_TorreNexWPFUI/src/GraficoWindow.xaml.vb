@@ -28,6 +28,21 @@ Partial Public Class GraficoWindow
         CreaGrafico()
     End Sub
 
+    Private Sub btnEcoFin_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnEcoFin.Click
+        _TipoChart = ChartEnum.EcoFin
+        CreaGrafico()
+    End Sub
+
+    Private Sub btnCashFlowP_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnCashFlowP.Click
+        _TipoChart = ChartEnum.CashFlowP
+        CreaGrafico()
+    End Sub
+
+    Private Sub btnCashFlowE_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles btnCashFlowE.Click
+        _TipoChart = ChartEnum.CashFlowE
+        CreaGrafico()
+    End Sub
+
     ''' <summary>
     ''' Handles the print button of both toolbars.
     ''' </summary>
@@ -62,8 +77,8 @@ Partial Public Class GraficoWindow
             _IsPianoFinanziario = value
             ' Exactly one of the two toolbars is visible: the financial one for a financial
             ' plan, the works one otherwise.
-            pnlFinanziario.Visibility = CType(IIf(value, Windows.Visibility.Visible, Windows.Visibility.Collapsed), Windows.Visibility)
-            pnlLavori.Visibility = CType(IIf(Not value, Windows.Visibility.Visible, Windows.Visibility.Collapsed), Windows.Visibility)
+            pnlFinanziario.Visibility = CType(IIf(value, System.Windows.Visibility.Visible, System.Windows.Visibility.Collapsed), System.Windows.Visibility)
+            pnlLavori.Visibility = CType(IIf(Not value, System.Windows.Visibility.Visible, System.Windows.Visibility.Collapsed), System.Windows.Visibility)
         End Set
     End Property
 
