@@ -187,7 +187,7 @@ Public Class ReportForm
 
     End Sub
 
-    Private Sub vwrVisualizzatoreReport_RenderingComplete(ByVal sender As Object, ByVal e As RenderingCompleteEventArgs)
+    Private Sub vwrVisualizzatoreReport_RenderingComplete(ByVal sender As Object, ByVal e As RenderingCompleteEventArgs) Handles vwrVisualizzatoreReport.RenderingComplete
 
         vwrVisualizzatoreReport.SetDisplayMode(DisplayMode.PrintLayout)
 
