@@ -81,7 +81,7 @@ Public Class ViewSummaryTable
         dtclmnCreaColonna(FLD_SPI, Type.GetType("System.Double"), True, False, 0, 1, DBNull.Value, , True)
         dtclmnCreaColonna(FLD_ACWP, Type.GetType("System.Double"), True, False, 0, 1, DBNull.Value, , True)
         dtclmnCreaColonna(FLD_CPI, Type.GetType("System.Double"), True, False, 0, 1, DBNull.Value, , True)
-        dtclmnCreaColonna(FLD_PERCENTOE, Type.GetType("System.Int32"), True, False, 0, 1, DBNull.Value, , True)
+        dtclmnCreaColonna(FLD_PERCENTOE, Type.GetType("System.Double"), True, False, 0, 1, DBNull.Value, , True)
         dtclmnCreaColonna(FLD_PERCENTOF, Type.GetType("System.Double"), True, False, 0, 1, DBNull.Value, , True)
     End Sub
 

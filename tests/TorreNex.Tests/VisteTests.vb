@@ -155,6 +155,11 @@ Public Class VisteTests
         Assert.Equal(13000 / 3500, testa.TypedItems.SPI, 9)
         Assert.Equal(3500 / 8000, testa.TypedItems.CPI, 9)
         Assert.Equal(8000 / 16000, testa.TypedItems.PercentoF, 9)
+        ' SummaryControl.CaricaDati then writes PercentoE, BCWP over the whole budget.
+        Dim budget As Object = summary.Data.TypedTables.ViewDettaglioSummary.Compute("SUM(Budget_A)", "")
+        summary.Data.TypedTables.ViewSummary.Columns("PercentoE").ReadOnly = False
+        summary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE") = summary.Data.TypedTables.ViewSummary.Rows(0)("BCWP") / budget
+        Assert.Equal(3500 / 16000, CDbl(summary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE")), 9)
 
         Dim righe As ViewDettaglioSummaryTable = summary.Data.TypedTables.ViewDettaglioSummary
         Assert.Equal(2, righe.Rows.Count)
