@@ -25,7 +25,7 @@ Public Class ViewBudgetSubitem1TableDA
 			' its own cost and a missing Subitem2 sum as 0. Example: own cost NULL with
 			' Subitem2 costs 20 and 30 gives 0 + 50 = 50. Figli is 0 when no Subitem2 exists.
 			cmdCommand = cmdGeneraCommand("SELECT IDSubitem1, IDItem, Descrizione, Ordine, CostoPrevisto, " _
-																			+ vbCrLf + "IIF(IsNull(Table1.CostoPrevisto),0,Table1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Table1.IDSubitem1) AS Figli" _
+																			+ vbCrLf + "IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS Figli" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Subitem1.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem2.CostoPrevisto),0,Subitem2.CostoPrevisto)) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS CostoPrevistoSubitem2" _
@@ -36,7 +36,7 @@ Public Class ViewBudgetSubitem1TableDA
 		'	SqlCommand per il caricamento dei Subitem1
 		If F_Parameter.GetType Is GetType(ViewBudgetSubitem1LoadByIDItemTableParameter) Then
 			cmdCommand = cmdGeneraCommand("SELECT IDSubitem1, IDItem, Descrizione, Ordine, CostoPrevisto, " _
-																			+ vbCrLf + "IIF(IsNull(Table1.CostoPrevisto),0,Table1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Table1.IDSubitem1) AS Figli" _
+																			+ vbCrLf + "IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS Figli" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Subitem1.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem2.CostoPrevisto),0,Subitem2.CostoPrevisto)) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS CostoPrevistoSubitem2" _
@@ -50,7 +50,7 @@ Public Class ViewBudgetSubitem1TableDA
 			' The project filter goes through Item, since the selected columns carry only
 			' IDItem.
 			cmdCommand = cmdGeneraCommand("SELECT IDSubitem1, IDItem, Descrizione, Ordine, CostoPrevisto, " _
-																			+ vbCrLf + "IIF(IsNull(Table1.CostoPrevisto),0,Table1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Table1.IDSubitem1) AS Figli" _
+																			+ vbCrLf + "IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevistoTotale, (SELECT COUNT(*) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS Figli" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Subitem1.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem2.CostoPrevisto),0,Subitem2.CostoPrevisto)) FROM Subitem2 WHERE Subitem2.IDSubitem1 = Subitem1.IDSubitem1) AS CostoPrevistoSubitem2" _
