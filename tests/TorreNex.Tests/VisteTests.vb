@@ -489,6 +489,10 @@ Public Class VisteTests
                                              ByVal ParamArray misure() As (IDOrdine As Integer, Deprezzamento As Double)) As Integer
         Dim ordini As New OrdineBusiness(New OrdineLoadByFornitoreAndIDProgettoDatasetParameter(IDProgetto, fornitore))
         Assert.True(ordini.Fill())
+        ' The list's totals are computed from the lines of every macro order of the supplier.
+        For Each rigaMacro As MacroOrdineTypedRow In ordini.Data.TypedTables.MacroOrdine.Rows
+            Assert.NotEmpty(ordini.Data.TypedTables.Ordine.Select("IDMacroOrdine = " & rigaMacro.TypedItems.IDMacroOrdine))
+        Next
         Dim IDMacroOrdine As Integer = CType(ordini.Data.TypedTables.MacroOrdine.Select("NumeroOrdine = '" & numero & "'")(0), MacroOrdineTypedRow).TypedItems.IDMacroOrdine
         Dim precedenti As New CertificatoBusiness(New CertificatoLoadByIDMacroOrdineDatasetParameter(IDMacroOrdine))
         Assert.True(precedenti.Fill())
