@@ -496,7 +496,7 @@ Public MustInherit Class DataSetDataAccess
                 Dim tw As System.IO.StreamWriter = System.IO.File.AppendText(Percorso)
                 If NewFile Then tw.WriteLine("Date" & vbTab & "Message" & vbTab & "Source" & vbTab & "StackTrace")
                 ' Stack trace line breaks become spaces, so each error stays on one line.
-                tw.WriteLine(Now.ToString() & vbTab & ex.Message & vbTab & ex.Source & vbTab & ex.StackTrace.Replace(vbCrLf, " "))
+                tw.WriteLine(Now.ToString() & vbTab & ex.Message & vbTab & ex.Source & vbTab & ex.StackTrace?.Replace(vbCrLf, " "))
 
                 tw.Flush()
                 tw.Close()

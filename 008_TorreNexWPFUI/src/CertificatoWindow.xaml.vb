@@ -436,6 +436,8 @@ Partial Public Class CertificatoWindow
     Dim frmMis As New SalMisuraWindow(dsClone, -1)
     If frmMis.ShowDialog Then
       _sysCertificato.Data = frmMis.dsCertificato
+      cnvsMacroOrdine.DataContext = _sysCertificato.Data.TypedTables.MacroOrdine
+      cnvsCertificato.DataContext = _sysCertificato.Data.TypedTables.Certificato
 
       CaricaAttivitaMisurate()
 
@@ -458,6 +460,8 @@ Partial Public Class CertificatoWindow
       Dim frmMis As New SalMisuraWindow(dsClone, CInt(lstAttivitaMisurate.SelectedValue))
       If frmMis.ShowDialog Then
         _sysCertificato.Data = frmMis.dsCertificato
+        cnvsMacroOrdine.DataContext = _sysCertificato.Data.TypedTables.MacroOrdine
+        cnvsCertificato.DataContext = _sysCertificato.Data.TypedTables.Certificato
 
         CaricaAttivitaMisurate()
 

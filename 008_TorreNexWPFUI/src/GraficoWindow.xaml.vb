@@ -243,7 +243,7 @@ Partial Public Class GraficoWindow
                         If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
                         If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
                         If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
-                        filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
+                        filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     End If
                 End If
                 ' Only the first matching row of each table counts for an item and month;
@@ -308,7 +308,7 @@ Partial Public Class GraficoWindow
                         If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
                         If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
                         If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
-                        filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
+                        filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     End If
                 End If
                 If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
@@ -511,7 +511,7 @@ Partial Public Class GraficoWindow
                             If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
                             If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
                             If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
-                            filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
+                            filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
                     If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
@@ -671,7 +671,7 @@ Partial Public Class GraficoWindow
                             If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
                             If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
                             If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
-                            filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
+                            filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
                     If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then

@@ -91,17 +91,16 @@ Partial Public Class GridSubItemControl
             If Not Parent Is Nothing Then
                 Dim Padre As PianoControl = Nothing
                 If TypeOf CType(Parent, StackPanel).Parent Is StackPanel Then
-                    ' Row inside a GridItemControl. The cast chain only holds for StackPanel,
-                    ' StackPanel, GridItemControl, StackPanel, Canvas, DockPanel, PianoControl;
-                    ' any other layout makes a CType throw InvalidCastException.
-                    Padre = CType(CType(CType(CType(CType(CType(CType(Parent, StackPanel).Parent, StackPanel).Parent, GridItemControl).Parent, StackPanel).Parent, Canvas).Parent, DockPanel).Parent, PianoControl)
+                    ' Row inside a GridItemControl: StackPanel, StackPanel, GridItemControl, then
+                    ' PianoControl's StackPanel, Canvas and Grid up to the PianoControl.
+                    Padre = CType(CType(CType(CType(CType(CType(CType(Parent, StackPanel).Parent, StackPanel).Parent, GridItemControl).Parent, StackPanel).Parent, Canvas).Parent, Grid).Parent, PianoControl)
 
                 End If
 
-                ' Row inside a GridTotalControl, one Border deeper. If neither branch matches,
-                ' Padre stays Nothing, and the FullLoad branch below needs Padre to be set.
-                If TypeOf CType(Parent, StackPanel).Parent Is Border Then
-                    Padre = CType(CType(CType(CType(CType(CType(CType(CType(Parent, StackPanel).Parent, Border).Parent, StackPanel).Parent, GridTotalControl).Parent, StackPanel).Parent, Canvas).Parent, DockPanel).Parent, PianoControl)
+                ' Row inside a GridTotalControl: StackPanel, Grid, GridTotalControl, then the
+                ' same path up to the PianoControl.
+                If TypeOf CType(Parent, StackPanel).Parent Is Grid Then
+                    Padre = CType(CType(CType(CType(CType(CType(CType(Parent, StackPanel).Parent, Grid).Parent, GridTotalControl).Parent, StackPanel).Parent, Canvas).Parent, Grid).Parent, PianoControl)
                 End If
 
                 ' Nothing converts to the default Point (0,0), so this is the X of lblResto's
@@ -721,7 +720,7 @@ Partial Public Class GridSubItemControl
                                     If TotSubItemRig.IsNull.KCalcoloOreStandard = False Then TotCostoStd = TotSubItemRig.TypedItems.KCalcoloOreStandard
                                     If TotSubItemRig.IsNull.ModCalcoloOreStandard = False Then TotModPer = TotSubItemRig.TypedItems.ModCalcoloOreStandard
                                     If TotSubItemRig.IsNull.CUModCalcoloOreStandard = False Then TotCuMod = TotSubItemRig.TypedItems.CUModCalcoloOreStandard
-                                    FiltroValori = "IDSubitem1=" & RigTmp.TypedItems.IDSubitem1 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", CDate(Controllo.Tag)) & "#"
+                                    FiltroValori = "IDSubitem1=" & RigTmp.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", CDate(Controllo.Tag)) & "#"
                                 End If
                             End If
                             If _dati.Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(FiltroValori).Count > 0 Then

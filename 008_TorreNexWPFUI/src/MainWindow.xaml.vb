@@ -294,6 +294,7 @@ Partial Public Class MainWindow
                 End If
 
                 MessageBox.Show("Importazione del progetto completata dal file " & aPercorsoFileXml, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Information)
+                Me.CaricaComboProgetti()
             Catch ex As Exception
                 MessageBox.Show("Importazione del progetto non riuscita: " & vbCrLf & ex.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
             End Try
@@ -508,7 +509,7 @@ Partial Public Class MainWindow
         ' The guide is looked for next to the executable and opened through the shell's handler
         ' for PDF files.
         If File.Exists(Path.GetDirectoryName(System.Diagnostics.Process.GetCurrentProcess.MainModule.FileName) & "\Möbius.pdf") Then
-            System.Diagnostics.Process.Start(Path.GetDirectoryName(System.Diagnostics.Process.GetCurrentProcess.MainModule.FileName) & "\Möbius.pdf")
+            System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(Path.GetDirectoryName(System.Diagnostics.Process.GetCurrentProcess.MainModule.FileName) & "\Möbius.pdf") With {.UseShellExecute = True})
         Else
             MessageBox.Show("Il file per la guida non è al momento disponibile.", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
         End If

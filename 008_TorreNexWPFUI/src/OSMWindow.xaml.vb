@@ -165,6 +165,7 @@ Partial Public Class OSMWindow
                 .IsReadOnlyValore = True
                 .Etichetta = Ordine_row.TypedItems.Fornitore & " (n. " & Ordine_row.TypedItems.NumeroOrdine & " del " & Ordine_row.TypedItems.DataOrdine.ToString("dd/MM/yyyy") & ")"
                 .FormatoValore = "#,##0.##"
+                sil_valore = 0
                 ' The Select filter is built as text, such as "IDOrdine = 42". Only the first
                 ' matching SIL row is read.
                 If _sysSIL.Data.TypedTables.SIL.Select(_sysSIL.Data.TypedTables.SIL.TypedColumns.IDOrdine.ColumnName & " = " & Ordine_row.TypedItems.IDOrdine).Length > 0 Then

@@ -101,7 +101,7 @@ Partial Public Class RegistrazioneWindow
     End Sub
 
     Private Sub Button_Click(sender As System.Object, e As System.Windows.RoutedEventArgs)
-        System.Diagnostics.Process.Start("http://www.softwarehouse.example/mobius")
+        System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("http://www.softwarehouse.example/mobius") With {.UseShellExecute = True})
     End Sub
 End Class
 

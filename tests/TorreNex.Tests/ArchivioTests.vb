@@ -93,7 +93,7 @@ Public Class ArchivioTests
     End Sub
 
     <Fact>
-    Public Sub AFailedFillIsLoggedInTheTableOrElseInTheTextFile()
+    Public Sub AFailedFillOrUpdateIsLoggedInTheTableOrElseInTheTextFile()
         Archivio.Nuovo()
         Archivio.Scalare("DROP TABLE Festivo")
         BaseProjectSettings.LogEnabled = True
@@ -110,6 +110,31 @@ Public Class ArchivioTests
         BaseProjectSettings.TextLogPath = ""
         Assert.Equal("Date" & vbTab & "Message" & vbTab & "Source" & vbTab & "StackTrace", righe(0))
         Assert.Contains("Festivo", righe(1))
+        ' An Update failure is logged first as the adapter reports it, before it is thrown.
+        Archivio.Nuovo()
+        Archivio.Scalare("DROP TABLE FrameworkErrorLog")
+        Dim aFestiviBusinessSalva As New FestiviBusiness(New FestiviLoadByIDProgettoDatasetParameter(1))
+        Assert.True(aFestiviBusinessSalva.Fill())
+        Dim festivo As FestivoTypedRow = aFestiviBusinessSalva.Data.TypedTables.Festivo.NewRow()
+        festivo.TypedItems.Data = Today
+        festivo.TypedItems.IDProgetto = 1
+        aFestiviBusinessSalva.Data.TypedTables.Festivo.Rows.Add(festivo)
+        Assert.True(aFestiviBusinessSalva.Update())
+        ' Another copy of the program removes the holiday; this one then changes it.
+        Archivio.Scalare("DELETE FROM Festivo")
+        festivo.TypedItems.Data = Today.AddDays(1)
+        BaseProjectSettings.LogEnabled = True
+        BaseProjectSettings.TextLogPath = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), "log.txt")
+        Assert.False(aFestiviBusinessSalva.Update())
+        righe = IO.File.ReadAllLines(BaseProjectSettings.TextLogPath)
+        BaseProjectSettings.LogEnabled = False
+        BaseProjectSettings.TextLogPath = ""
+        Assert.Equal("Date" & vbTab & "Message" & vbTab & "Source" & vbTab & "StackTrace", righe(0))
+        ' The adapter's report has no stack trace yet; Update's own catch then logs it as thrown.
+        Assert.Equal(aFestiviBusinessSalva.DBException.Message, righe(1).Split(vbTab)(1))
+        Dim voce As String() = righe(2).Split(vbTab)
+        Assert.Equal(aFestiviBusinessSalva.DBException.Message, voce(1))
+        Assert.Equal(aFestiviBusinessSalva.DBException.Source, voce(2))
     End Sub
 
 End Class
