@@ -119,11 +119,12 @@ Public Class LavoriTests
             .TypedItems.Descrizione = "Strutture in c.a."
             .EndEdit()
         End With
-        ' btnEliminaMacroAttivita_Click on the template's one (index 0), with its activity and phase.
+        ' btnEliminaMacroAttivita_Click on the template's first (index 0), with its activity and phase.
         Elimina(t, Elenco(t.Item, ""), 0)
-        ' btnNuovaMacroAttivita_Click, then btnSuMacroAttivita_Click on it (index 1).
+        ' btnNuovaMacroAttivita_Click, then btnSuMacroAttivita_Click on it (the last).
         Dim finiture As DataRow = NuovaRiga(t.Item, "IDProgetto", id, "Finiture")
-        Dim primaMacro As DataRow = Elenco(t.Item, "")(0).Row
+        Dim macroLista As DataView = Elenco(t.Item, "")
+        Dim primaMacro As DataRow = macroLista(macroLista.Count - 2).Row
         primaMacro("Ordine") = CInt(primaMacro("Ordine")) + 1
         finiture("Ordine") = CInt(finiture("Ordine")) - 1
         ' btnEliminaAttivita_Click on Scavi (index 0), btnSuAttivita_Click on Elevazioni (index 1).
@@ -142,9 +143,10 @@ Public Class LavoriTests
 
         Dim r As ProgettoDataSet.ProgettoTypedTables = Archivio.CaricaProgetto(id).Data.TypedTables
         Dim macro As DataView = Elenco(r.Item, "")
-        Assert.Equal({"Finiture", "Strutture in c.a."}, (From v As DataRowView In macro Select CStr(v("Descrizione"))).ToArray())
-        Assert.Equal({1, 2}, (From v As DataRowView In macro Select CInt(v("Ordine"))).ToArray())
-        Assert.Equal("C-02", DirectCast(macro(1).Row, ItemTypedRow).TypedItems.CodiceCliente)
+        ' The template's 19 less its first, then Strutture and Finiture.
+        Assert.Equal({"Macroattività B", "Finiture", "Strutture in c.a."}, {CStr(macro(0)("Descrizione")), CStr(macro(18)("Descrizione")), CStr(macro(19)("Descrizione"))})
+        Assert.Equal(Enumerable.Range(1, 20).ToArray(), (From v As DataRowView In macro Select CInt(v("Ordine"))).ToArray())
+        Assert.Equal("C-02", DirectCast(macro(19).Row, ItemTypedRow).TypedItems.CodiceCliente)
         Dim attivita As DataView = Elenco(r.Subitem1, "IDItem = " & IDStrutture)
         Assert.Equal({"Elevazioni", "Fondazioni"}, (From v As DataRowView In attivita Select CStr(v("Descrizione"))).ToArray())
         Assert.Equal({1, 2}, (From v As DataRowView In attivita Select CInt(v("Ordine"))).ToArray())

@@ -42,18 +42,10 @@ Public Class VisteTests
         Dim c As New Cantiere
         c.IDProgetto = Archivio.NuovoProgetto("Torre")
 
-        ' StrutturaWindow: a second macro-activity with one activity.
+        ' StrutturaWindow: an activity under the template's second macro-activity.
         Dim struttura As New ProgettoBusiness(New ProgettoLoadByIDProgettoDatasetParameter(c.IDProgetto))
         Assert.True(struttura.Fill(, , True))
-        Dim itemB As ItemTypedRow = struttura.Data.TypedTables.Item.NewRow
-        itemB.BeginEdit()
-        itemB.TypedItems.IDProgetto = c.IDProgetto
-        itemB.TypedItems.Codice = "02"
-        itemB.TypedItems.CodiceCliente = ""
-        itemB.TypedItems.Descrizione = "Strutture"
-        itemB.TypedItems.Ordine = 2
-        itemB.EndEdit()
-        struttura.Data.TypedTables.Item.Rows.Add(itemB)
+        Dim itemB As ItemTypedRow = struttura.Data.TypedTables.Item.Select("Ordine = 2")(0)
         Dim b1 As Subitem1TypedRow = struttura.Data.TypedTables.Subitem1.NewRow
         b1.BeginEdit()
         b1.TypedItems.IDItem = itemB.TypedItems.IDItem
@@ -135,6 +127,20 @@ Public Class VisteTests
 
     <Fact>
     Public Sub SummaryGivesTheHeaderFiguresAndEachItemsLetters()
+        ' A brand-new project: the template's fixed macro-activities fill the ranges that
+        ' SummaryControl.CaricaTotali sums and formats, and each sum is a number.
+        Archivio.Nuovo()
+        Dim nuovo As New SummaryBusiness(New SummaryLoadByIDProgettoDatasetParameter(Archivio.NuovoProgetto("Nuovo")))
+        Riuscito(nuovo, nuovo.Fill())
+        Dim dettaglio As ViewDettaglioSummaryTable = nuovo.Data.TypedTables.ViewDettaglioSummary
+        Assert.NotEmpty(dettaglio.Select("Ordine >= 2 AND Ordine <= 17"))
+        Assert.NotEmpty(dettaglio.Select("Ordine >= 18 AND Ordine <= 19"))
+        For Each colonna As String In {"Budget_A", "Ordini_B", "Varianti_C", "Scorpori_D", "CostiInterni_D1", "DaOrdinare_E", "Imprevisti_F", "SALAttuale_I", "BCWPPR_I"}
+            For Each fine As Integer In {17, 19}
+                Assert.IsType(Of Double)(dettaglio.Compute("SUM(" & colonna & ")", "(Ordine >= 2) AND (Ordine<= " & fine & ")"))
+            Next
+        Next
+
         Dim c As Cantiere = Costruisci()
         ' SummaryControl_Loaded
         Dim summary As New SummaryBusiness(New SummaryLoadByIDProgettoDatasetParameter(c.IDProgetto))
@@ -162,7 +168,7 @@ Public Class VisteTests
         Assert.Equal(3500 / 16000, CDbl(summary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE")), 9)
 
         Dim righe As ViewDettaglioSummaryTable = summary.Data.TypedTables.ViewDettaglioSummary
-        Assert.Equal(2, righe.Rows.Count)
+        Assert.Equal(19, righe.Rows.Count)
         ' Budget, budget indexed (no index set), orders, variants, deductions, internal costs,
         ' still to order (budget / K), contingencies, production to date, internal SIL, and L.
         Lettere(righe, c.IDItemA, 10000, 10000, 8000, 1200, 200, 800, 8000, 500, 800 + 5500, 2000, 12000)
@@ -189,7 +195,7 @@ Public Class VisteTests
         Dim t As LavoriFinanziarioDataSet.LavoriFinanziarioTypedTables = piano.Data.TypedTables
         Assert.Equal(14, piano.Data.Tables.Count)
         Assert.Equal(1, t.Progetto.Rows.Count)
-        Assert.Equal(2, t.Item.Rows.Count)
+        Assert.Equal(19, t.Item.Rows.Count)
         Assert.Equal(2, t.Subitem1.Rows.Count)
         Assert.Equal(1, t.Subitem2.Rows.Count)
         Assert.Equal(4, t.Ordine.Rows.Count)

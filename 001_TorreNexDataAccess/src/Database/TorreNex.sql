@@ -337,8 +337,28 @@ INSERT INTO Versione (NumeroVersione) VALUES (1);
 
 -- The template project: ItemTableDA and Subitem2TableDA find it with ModelloBase = True
 -- (exactly one must exist), and a new project copies its items and subitems.
+-- Its macro-activities are fixed (ModificaMacroAttivita False) and fill the ranges SummaryControl
+-- sums: Ordine 2 to 17 (construction costs) and 2 to 19 (costs); codes as StrutturaWindow renumbers.
 INSERT INTO Progetto (IDProgetto, ModelloBase, Progetto, ModificaMacroAttivita, KCalcoloOreStandard, ModCalcoloOreStandard, CUModCalcoloOreStandard) VALUES (1, True, 'Modello base', False, 0, 0, 0);
-INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (1, 1, '01', 'Macroattività', 1);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (1, 1, 'A', 'Macroattività A', 1);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (2, 1, 'B', 'Macroattività B', 2);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (3, 1, 'C', 'Macroattività C', 3);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (4, 1, 'D', 'Macroattività D', 4);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (5, 1, 'E', 'Macroattività E', 5);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (6, 1, 'F', 'Macroattività F', 6);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (7, 1, 'G', 'Macroattività G', 7);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (8, 1, 'H', 'Macroattività H', 8);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (9, 1, 'I', 'Macroattività I', 9);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (10, 1, 'J', 'Macroattività J', 10);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (11, 1, 'K', 'Macroattività K', 11);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (12, 1, 'L', 'Macroattività L', 12);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (13, 1, 'M', 'Macroattività M', 13);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (14, 1, 'N', 'Macroattività N', 14);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (15, 1, 'O', 'Macroattività O', 15);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (16, 1, 'P', 'Macroattività P', 16);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (17, 1, 'Q', 'Macroattività Q', 17);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (18, 1, 'R', 'Macroattività R', 18);
+INSERT INTO Item (IDItem, IDProgetto, Codice, Descrizione, Ordine) VALUES (19, 1, 'S', 'Macroattività S', 19);
 INSERT INTO Subitem1 (IDSubitem1, IDItem, Codice, Descrizione, Ordine, CostoPrevisto, CostoImprevisto, NoteImprevisto, OrdiniEsauriti, NonOrdinato) VALUES (1, 1, '01', 'Attività', 1, 0, 0, '', False, 0);
 INSERT INTO Subitem2 (IDSubitem2, IDSubitem1, Codice, Descrizione, Ordine, CostoPrevisto, CostoImprevisto, NoteImprevisto, OrdiniEsauriti, NonOrdinato) VALUES (1, 1, '01', 'Fase', 1, 0, 0, '', False, 0);
 
@@ -527,7 +547,7 @@ LEFT JOIN ViewSILProgetto ON Progetto.IDProgetto = ViewSILProgetto.IDProgetto)
 LEFT JOIN ViewACWPProgetto ON Progetto.IDProgetto = ViewACWPProgetto.IDProgetto) AS R) AS T;
 
 -- Summary rows (SummaryControl.CaricaTotali, RigaSummaryControl): one row per item, its
--- subitems of both levels summed; the amounts A to F never NULL.
+-- subitems of both levels summed; the amounts never NULL (SummaryControl sums them unguarded).
 --  Budget_A  planned cost (CostoPrevisto)
 --  BudgetIndicizzato_A1  Budget_A raised by the project's IndicizzazioneBudget per cent
 --  Ordini_B, Varianti_C, Scorpori_D  order lines' ValoreOrdine, ValoreVariante, ValoreScorporo
@@ -536,8 +556,8 @@ LEFT JOIN ViewACWPProgetto ON Progetto.IDProgetto = ViewACWPProgetto.IDProgetto)
 --  the same with NULL read as 0
 --  DaOrdinare_E  not yet ordered (NonOrdinato); Imprevisti_F  contingencies (CostoImprevisto)
 --  SALAttuale_I  cumulative production at the control date (ViewItemSILCumulato as step 12
---  makes it: internal costs plus the orders' SIL), may be NULL
---  BCWPPR_I  internal SIL up to DataControllo (ViewSpalmaturaSILInterno), may be NULL
+--  makes it: internal costs plus the orders' SIL)
+--  BCWPPR_I  internal SIL up to DataControllo (ViewSpalmaturaSILInterno)
 --  ProduzioneAFinire_L  B + C - D + D1 + E + F - I
 CREATE VIEW ViewDettaglioSummary AS
 SELECT T.IDItem, T.IDProgetto, T.Ordine, T.Codice, T.CodiceCliente, T.Descrizione,
@@ -554,8 +574,8 @@ R.CostiInterni AS app_CostiInterni_D1,
 IIf(R.CostiInterni IS NULL, 0, R.CostiInterni) AS CostiInterni_D1,
 IIf(R.NonOrdinato1 IS NULL, 0, R.NonOrdinato1) + IIf(R.NonOrdinato2 IS NULL, 0, R.NonOrdinato2) AS DaOrdinare_E,
 IIf(R.Imprevisto1 IS NULL, 0, R.Imprevisto1) + IIf(R.Imprevisto2 IS NULL, 0, R.Imprevisto2) AS Imprevisti_F,
-R.SILCumulato AS SALAttuale_I,
-R.SILInterno AS BCWPPR_I
+IIf(R.SILCumulato IS NULL, 0, R.SILCumulato) AS SALAttuale_I,
+IIf(R.SILInterno IS NULL, 0, R.SILInterno) AS BCWPPR_I
 FROM (SELECT Item.IDItem, Item.IDProgetto, Item.Ordine, Item.Codice, Item.CodiceCliente, Item.Descrizione, Progetto.IndicizzazioneBudget,
 (SELECT SUM(Subitem1.CostoPrevisto) FROM Subitem1 WHERE Subitem1.IDItem = Item.IDItem) AS Costo1,
 (SELECT SUM(Subitem2.CostoPrevisto) FROM Subitem2 INNER JOIN Subitem1 ON Subitem2.IDSubitem1 = Subitem1.IDSubitem1 WHERE Subitem1.IDItem = Item.IDItem) AS Costo2,
