@@ -41,10 +41,10 @@ Public Class PredecessoreTableDA
             oleCmd.Parameters.AddWithValue("@IDItemPredecessore", CType(F_Parameter, PredecessoreLoadByIDItemPredecessoreTableParameter).intIDItemPredecessore)
         End If
         If (F_Parameter.GetType Is GetType(PredecessoreLoadByIDItemTableParameter)) Then
-            ' This filters on IDItemPredecessore, so it returns the links in which the given
-            ' item is the predecessor. The descriptive columns come from the item in
-            ' Predecessore.IDItem, the one that depends on it.
-            oleCmd = cmdGeneraCommand("SELECT Predecessore.*, Item.Codice, Item.CodiceCliente, Item.Descrizione FROM Predecessore INNER JOIN Item ON Predecessore.IDItem = Item.IDItem WHERE Predecessore.IDItemPredecessore = @IDItem", CommandType.Text)
+            ' This filters on IDItem, so it returns the predecessors of the given item. The
+            ' descriptive columns come from the item in Predecessore.IDItemPredecessore, the
+            ' one it depends on.
+            oleCmd = cmdGeneraCommand("SELECT Predecessore.*, Item.Codice, Item.CodiceCliente, Item.Descrizione FROM Predecessore INNER JOIN Item ON Predecessore.IDItemPredecessore = Item.IDItem WHERE Predecessore.IDItem = @IDItem", CommandType.Text)
             oleCmd.Parameters.AddWithValue("@IDItem", CType(F_Parameter, PredecessoreLoadByIDItemTableParameter).intIDItem)
         End If
         If (F_Parameter.GetType Is GetType(PredecessoreLoadByIDSubitem1TableParameter)) Then
