@@ -303,7 +303,7 @@ Public Class VersioneDataSetDA
                 ' 0 makes the division fail for that row.
                 cmd.CommandText = "CREATE VIEW ViewOSMProgetto " +
                                   "AS " +
-                                  "SELECT IDProgetto, (SUM(ValoreOSMInterno) + SUM(ValoreOSMEsterno)) AS TotaleOSM " +
+                                  "SELECT IDProgetto, (IIF(SUM(ValoreOSMInterno) IS NULL, 0, SUM(ValoreOSMInterno)) + IIF(SUM(ValoreOSMEsterno) IS NULL, 0, SUM(ValoreOSMEsterno))) AS TotaleOSM " +
                                   "FROM (SELECT Progetto.IDProgetto, " +
                                   "Subitem1.IDSubitem1, " +
                                   "NULL AS IDSubitem2, " +
@@ -467,8 +467,8 @@ Public Class VersioneDataSetDA
                 ' The four branches are OSM on Subitem2, OSM on Subitem1 only, SIL on Subitem2,
                 ' and SIL on Subitem1 only. The OSM.IDSubitem2 IS NULL filter keeps an OSM row
                 ' tied to a Subitem2 from also counting under its Subitem1. Tipo, the subitem IDs
-                ' and Data make rows from different branches, subitems or dates distinct, so
-                ' UNION's removal of duplicates does not merge them. For example, with OSM 40 + 60
+                ' and Data make rows from different branches, subitems or dates distinct, and
+                ' UNION ALL keeps identical rows as well. For example, with OSM 40 + 60
                 ' and SIL 100 for one item, SILCumulato is 200.
                 cmd.CommandText = "CREATE VIEW ViewItemSILCumulato " +
                     "AS " +
@@ -483,7 +483,7 @@ Public Class VersioneDataSetDA
                     "		INNER JOIN Subitem1 ON Item.IDItem = Subitem1.IDItem) " +
                     "		INNER JOIN Subitem2 ON Subitem1.IDSubitem1 = Subitem2.IDSubitem1) " +
                     "		INNER JOIN OSM ON Subitem2.IDSubitem2 = OSM.IDSubitem2 " +
-                    "	WHERE (OSM.Data <= Progetto.DataControllo) UNION " +
+                    "	WHERE (OSM.Data <= Progetto.DataControllo) UNION ALL " +
                     "	SELECT " +
                     "		2 as Tipo, Item.IDItem, Subitem1.IDSubitem1, NULL AS IDSubitem2, OSM.Data, " +
                     "		IIf(IsNull(OSM.ACWPPersonale + OSM.ACWPMateriali + OSM.ACWPMacchine),0,OSM.ACWPPersonale + OSM.ACWPMateriali + OSM.ACWPMacchine) AS ValoreACWPOSM, " +
@@ -493,7 +493,7 @@ Public Class VersioneDataSetDA
                     "		INNER JOIN Subitem1 ON Item.IDItem = Subitem1.IDItem) " +
                     "		INNER JOIN OSM ON Subitem1.IDSubitem1 = OSM.IDSubitem1 " +
                     "	WHERE " +
-                    "		(OSM.Data <= Progetto.DataControllo) AND (OSM.IDSubitem2 IS NULL) UNION " +
+                    "		(OSM.Data <= Progetto.DataControllo) AND (OSM.IDSubitem2 IS NULL) UNION ALL " +
                     "	SELECT " +
                     "		3 as Tipo, Item.IDItem, Subitem1.IDSubitem1, Subitem2.IDSubitem2, NULL AS Data, " +
                     "		0 AS ValoreACWPOSM, " +
@@ -501,7 +501,7 @@ Public Class VersioneDataSetDA
                     "	FROM " +
                     "		((Subitem2 INNER JOIN Subitem1 ON Subitem2.IDSubitem1 = Subitem1.IDSubitem1) " +
                     "		INNER JOIN Item ON Item.IDItem = Subitem1.IDItem) " +
-                    "		INNER JOIN Progetto ON Item.IDProgetto = Progetto.IDProgetto UNION " +
+                    "		INNER JOIN Progetto ON Item.IDProgetto = Progetto.IDProgetto UNION ALL " +
                     "	SELECT " +
                     "		4 as Tipo, Item.IDItem, Subitem1.IDSubitem1, NULL AS IDSubitem2, NULL AS Data, " +
                     "		0 AS ValoreACWPOSM, " +
@@ -530,7 +530,7 @@ Public Class VersioneDataSetDA
                     "		INNER JOIN Subitem1 ON Item.IDItem = Subitem1.IDItem) " +
                     "		INNER JOIN Subitem2 ON Subitem1.IDSubitem1 = Subitem2.IDSubitem1) " +
                     "		INNER JOIN OSM ON Subitem2.IDSubitem2 = OSM.IDSubitem2 " +
-                    "	WHERE (OSM.Data <= Progetto.DataControllo) UNION " +
+                    "	WHERE (OSM.Data <= Progetto.DataControllo) UNION ALL " +
                     "	SELECT " +
                     "		2 as Tipo, Progetto.IDProgetto, Subitem1.IDSubitem1, NULL AS IDSubitem2, OSM.Data, " +
                     "		IIf(IsNull(OSM.ACWPPersonale + OSM.ACWPMateriali + OSM.ACWPMacchine),0,OSM.ACWPPersonale + OSM.ACWPMateriali + OSM.ACWPMacchine) AS ValoreACWPOSM, " +

@@ -173,6 +173,12 @@ Public Class VisteTests
         ' still to order (budget / K), contingencies, production to date, internal SIL, and L.
         Lettere(righe, c.IDItemA, 10000, 10000, 8000, 1200, 200, 800, 8000, 500, 800 + 5500, 2000, 12000)
         Lettere(righe, c.IDItemB, 6000, 6000, 5000, 0, 0, 400, 4800, 300, 300 + 1400, 1500, 8800)
+
+        ' With no OSM row at all, the hours worked are the orders' SIL alone.
+        Archivio.Scalare("DELETE FROM OSM")
+        Dim soloSIL As New SummaryBusiness(New SummaryLoadByIDProgettoDatasetParameter(c.IDProgetto))
+        Riuscito(soloSIL, soloSIL.Fill())
+        Assert.Equal(70.4 + 17.92, soloSIL.Data.TypedTables.ViewSummary.TypedRows(0).TypedItems.OSM, 6)
     End Sub
 
     Private Shared Sub Lettere(ByVal righe As ViewDettaglioSummaryTable, ByVal IDItem As Integer, ByVal A As Double, ByVal A1 As Double,
