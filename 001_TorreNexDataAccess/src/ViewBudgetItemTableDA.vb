@@ -22,11 +22,11 @@ Public Class ViewBudgetItemTableDA
 		'	SqlCommand per elenco di ViewBudgetItem
 		If F_Parameter.GetType Is GetType(ViewBudgetItemLoadTableParameter) Then
 			' CostoPrevisto adds the item's Subitem1 costs to the costs of every Subitem2
-			' under those Subitem1. Null costs count as 0 inside each SUM. The Subitem2 total
-			' is guarded again because SUM returns NULL for an item without Subitem2 rows.
+			' under those Subitem1. Null costs count as 0 inside each SUM. Both totals are
+			' guarded again because SUM returns NULL for an item without such rows.
 			' Example: Subitem1 costs 100 and 50, with Subitem2 costs 30 and NULL, give 150 +
 			' 30 = 180.
-			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, CostoPrevistoSubitem1 + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
+			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, IIf(IsNull(CostoPrevistoSubitem1),0,CostoPrevistoSubitem1) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Item.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto)) FROM Subitem1 WHERE Subitem1.IDItem = Item.IDItem) AS CostoPrevistoSubitem1, " _
@@ -39,7 +39,7 @@ Public Class ViewBudgetItemTableDA
 		If F_Parameter.GetType Is GetType(ViewBudgetItemLoadByIDItemTableParameter) Then
 			' The filter sits outside the derived table, on its IDItem column, so the rollup
 			' is computed exactly as in the full list.
-			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, CostoPrevistoSubitem1 + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
+			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, IIf(IsNull(CostoPrevistoSubitem1),0,CostoPrevistoSubitem1) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Item.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto)) FROM Subitem1 WHERE Subitem1.IDItem = Item.IDItem) AS CostoPrevistoSubitem1, " _
@@ -53,7 +53,7 @@ Public Class ViewBudgetItemTableDA
 		If F_Parameter.GetType Is GetType(ViewBudgetItemLoadByIDProgettoTableParameter) Then
 			' Same rollup, filtered on the IDProgetto column that the derived table takes from
 			' Item.
-			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, CostoPrevistoSubitem1 + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
+			cmdCommand = cmdGeneraCommand("SELECT IDItem, IDProgetto, Descrizione, Ordine, IIf(IsNull(CostoPrevistoSubitem1),0,CostoPrevistoSubitem1) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Item.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto)) FROM Subitem1 WHERE Subitem1.IDItem = Item.IDItem) AS CostoPrevistoSubitem1, " _
@@ -86,7 +86,7 @@ Public Class ViewBudgetItemTableDA
 
 	Protected Overrides Sub Init()
 		' Same query as the full list, without any filter.
-		F_SqlGeneratingUpdateCommand = "SELECT IDItem, IDProgetto, Descrizione, Ordine, CostoPrevistoSubitem1 + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
+		F_SqlGeneratingUpdateCommand = "SELECT IDItem, IDProgetto, Descrizione, Ordine, IIf(IsNull(CostoPrevistoSubitem1),0,CostoPrevistoSubitem1) + IIf(IsNull(CostoPrevistoSubitem2),0,CostoPrevistoSubitem2) AS CostoPrevisto" _
 																			+ vbCrLf + "FROM (SELECT " _
 																			+ vbCrLf + "Item.*, " _
 																			+ vbCrLf + "(SELECT SUM(IIF(IsNull(Subitem1.CostoPrevisto),0,Subitem1.CostoPrevisto)) FROM Subitem1 WHERE Subitem1.IDItem = Item.IDItem) AS CostoPrevistoSubitem1, " _
