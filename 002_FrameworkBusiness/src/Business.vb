@@ -225,6 +225,7 @@ Public MustInherit Class BusinessCommand
         Dim esito As Boolean = False
 
         F_DA = GetCommandDA()
+        F_DA.CommandTimeout = commandTimeoutValue
         esito = F_DA.ExecuteNoQuery(Nothing)
         F_DBException = F_DA.DBException
         F_DA = Nothing
@@ -243,6 +244,7 @@ Public MustInherit Class BusinessCommand
         Dim esito As Boolean = False
 
         F_DA = GetCommandDA()
+        F_DA.CommandTimeout = commandTimeoutValue
         esito = F_DA.ExecuteNoQuery(SharedConnection.ConnectionDA)
         F_DBException = F_DA.DBException
         F_DA = Nothing
@@ -346,6 +348,7 @@ Public Class BusinessConnection
         F_DBException = Nothing
         esito = False
         esito = _Connection.Rollback()
+        _BusinessObjects.Clear()
         If F_DBException Is Nothing Then
             F_DBException = _Connection.DBException
         End If

@@ -58,6 +58,7 @@ Public MustInherit Class CommandDataAccess
             ' transaction, because OleDb rejects a command whose Transaction does not match the
             ' connection's pending one.
             F_Command = GetCommand()
+            If F_CommandTimeout <> 0 Then F_Command.CommandTimeout = F_CommandTimeout
             F_Command.Connection = CurrentConnection
             F_Command.Transaction = Transaction
             F_Command.ExecuteNonQuery()
@@ -93,6 +94,15 @@ Public MustInherit Class CommandDataAccess
         End Try
         Return RetVal
     End Function
+
+    Public Property CommandTimeout() As Integer
+        Get
+            Return F_CommandTimeout
+        End Get
+        Set(ByVal value As Integer)
+            F_CommandTimeout = value
+        End Set
+    End Property
 
 #Region "Error Handling"
     ReadOnly Property DBException() As Exception
