@@ -174,8 +174,8 @@ Public Class FrameworkErrorLogTypedRow
     End Class
 
     ''' <summary>
-    ''' Helper bound to the same row as the other helpers. Each property reads the column object of
-    ''' the matching field from FrameworkErrorLogTable.TypedColumns.
+    ''' Helper bound to the same row as the other helpers. Each property writes DBNull.Value to the
+    ''' matching field, found through FrameworkErrorLogTable.TypedColumns, and returns True once it is empty.
     ''' </summary>
     Public Class FrameworkErrorLogSetNull
         Inherits Framework.Data.DataRowSetNullItem
@@ -194,119 +194,136 @@ Public Class FrameworkErrorLogTypedRow
         'UserName
         Public Overridable ReadOnly Property UserName() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserName)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserName) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserName))
             End Get
         End Property
 
         'IP
         Public Overridable ReadOnly Property IP() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.IP)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.IP) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.IP))
             End Get
         End Property
 
         'RequestForm
         Public Overridable ReadOnly Property RequestForm() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.RequestForm)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.RequestForm) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.RequestForm))
             End Get
         End Property
 
         'QueryString
         Public Overridable ReadOnly Property QueryString() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.QueryString)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.QueryString) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.QueryString))
             End Get
         End Property
 
         'Message
         Public Overridable ReadOnly Property Message() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Message)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Message) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Message))
             End Get
         End Property
 
         'Source
         Public Overridable ReadOnly Property Source() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Source)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Source) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Source))
             End Get
         End Property
 
         'StackTrace
         Public Overridable ReadOnly Property StackTrace() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.StackTrace)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.StackTrace) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.StackTrace))
             End Get
         End Property
 
         'DataSetXML
         Public Overridable ReadOnly Property DataSetXML() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.DataSetXML)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.DataSetXML) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.DataSetXML))
             End Get
         End Property
 
         'SQLLineNumber
         Public Overridable ReadOnly Property SQLLineNumber() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLLineNumber)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLLineNumber) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLLineNumber))
             End Get
         End Property
 
         'SQLErrorNumber
         Public Overridable ReadOnly Property SQLErrorNumber() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrorNumber)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrorNumber) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrorNumber))
             End Get
         End Property
 
         'SQLProcedure
         Public Overridable ReadOnly Property SQLProcedure() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLProcedure)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLProcedure) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLProcedure))
             End Get
         End Property
 
         'SQLState
         Public Overridable ReadOnly Property SQLState() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLState)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLState) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLState))
             End Get
         End Property
 
         'SQLServer
         Public Overridable ReadOnly Property SQLServer() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLServer)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLServer) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLServer))
             End Get
         End Property
 
         'SQLErrors
         Public Overridable ReadOnly Property SQLErrors() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrors)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrors) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLErrors))
             End Get
         End Property
 
         'SQLParameters
         Public Overridable ReadOnly Property SQLParameters() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLParameters)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLParameters) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.SQLParameters))
             End Get
         End Property
 
         'UserAgent
         Public Overridable ReadOnly Property UserAgent() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserAgent)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserAgent) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.UserAgent))
             End Get
         End Property
 
         'Referrer
         Public Overridable ReadOnly Property Referrer() As Boolean
             Get
-                Return IsDBNull(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Referrer)
+                F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Referrer) = DBNull.Value
+                Return IsDBNull(F_Record(CType(F_Record.Table, FrameworkErrorLogTable).TypedColumns.Referrer))
             End Get
         End Property
 
