@@ -88,7 +88,7 @@ Public MustInherit Class CommandDataAccess
             RaiseEvent [Error](Me)
             RetVal = False
         Finally
-            If CurrentConnection.State = ConnectionState.Open Then
+            If Not InternalTransaction AndAlso CurrentConnection.State = ConnectionState.Open Then
                 CurrentConnection.Close()
             End If
         End Try
@@ -153,7 +153,7 @@ Public MustInherit Class CommandDataAccess
                 ' OleDb binds parameters by position, so the Add order below must follow this
                 ' VALUES list.
                 .CommandText = "INSERT INTO FrameworkErrorLog([DateTime], UserName, IP, RequestForm, QueryString, Message, Source, StackTrace, DataSetXML, SQLLineNumber, SQLErrorNumber, SQLProcedure, SQLState, SQLServer, SQLErrors, SQLParameters, UserAgent, Referrer) VALUES (@DateTime, @UserName, @IP, @RequestForm, @QueryString, @Message, @Source, @StackTrace, @DataSetXML, @SQLLineNumber, @SQLErrorNumber, @SQLProcedure, @SQLState, @SQLServer, @SQLErrors, @SQLParameters, @UserAgent, @Referrer)"
-                .Parameters.Add(New OleDbParameter("@DateTime", OleDbType.Single, 8, "DateTime"))
+                .Parameters.Add(New OleDbParameter("@DateTime", OleDbType.Date, 8, "DateTime"))
                 .Parameters.Add(New OleDbParameter("@UserName", OleDbType.Variant, 255, "UserName"))
                 .Parameters.Add(New OleDbParameter("@IP", CType(22, OleDbType), 15, "IP"))
                 .Parameters.Add(New OleDbParameter("@RequestForm", OleDbType.Variant, 1073741823, "RequestForm"))
@@ -163,7 +163,7 @@ Public MustInherit Class CommandDataAccess
                 .Parameters.Add(New OleDbParameter("@StackTrace", OleDbType.Variant, 1073741823, "StackTrace"))
                 .Parameters.Add(New OleDbParameter("@DataSetXML", OleDbType.Variant, 1073741823, "DataSetXML"))
                 .Parameters.Add(New OleDbParameter("@SQLLineNumber", OleDbType.BSTR, 4, "SQLLineNumber"))
-                .Parameters.Add(New OleDbParameter("@SQLErrorNumber", OleDbType.BSTR, 4, "SQLErrorNumber"))
+                .Parameters.Add(New OleDbParameter("@SQLErrorNumber", OleDbType.Integer, 4, "SQLErrorNumber"))
                 .Parameters.Add(New OleDbParameter("@SQLProcedure", OleDbType.Variant, 1073741823, "SQLProcedure"))
                 .Parameters.Add(New OleDbParameter("@SQLState", OleDbType.BigInt, 1, "SQLState"))
                 .Parameters.Add(New OleDbParameter("@SQLServer", OleDbType.Variant, 1073741823, "SQLServer"))
