@@ -136,11 +136,6 @@ Public Class ConnectionDataAccess
 
     Public Sub Close()
 
-        Dim cmd As OleDbCommand
-
-        cmd = New OleDbCommand("Insert test2 (testo) values ('chiusura')", Me.F_DatabaseConnection)
-        cmd.ExecuteNonQuery()
-
         Me.F_DatabaseConnection.Close()
 
     End Sub
@@ -203,7 +198,7 @@ Public Class ConnectionDataAccess
                 .Connection = New OleDbConnection(BaseProjectSettings.ConnectionString)
                 .CommandText = "INSERT INTO FrameworkErrorLog([DateTime], UserName, IP, RequestForm, QueryString, Message, Source, StackTrace, DataSetXML, SQLLineNumber, SQLErrorNumber, SQLProcedure, SQLState, SQLServer, SQLErrors, UserAgent, Referrer) VALUES (@DateTime, @UserName, @IP, @RequestForm, @QueryString, @Message, @Source, @StackTrace, @DataSetXML, @SQLLineNumber, @SQLErrorNumber, @SQLProcedure, @SQLState, @SQLServer, @SQLErrors, @UserAgent, @Referrer)"
 
-                .Parameters.Add(New OleDbParameter("@DateTime", System.Data.OleDb.OleDbType.Single, 8, "DateTime"))
+                .Parameters.Add(New OleDbParameter("@DateTime", System.Data.OleDb.OleDbType.Date, 8, "DateTime"))
                 .Parameters.Add(New OleDbParameter("@UserName", System.Data.OleDb.OleDbType.Variant, 255, "UserName"))
                 .Parameters.Add(New OleDbParameter("@IP", System.Data.OleDb.OleDbType.VarChar, 15, "IP"))
                 .Parameters.Add(New OleDbParameter("@RequestForm", System.Data.OleDb.OleDbType.Variant, 1073741823, "RequestForm"))
@@ -213,12 +208,11 @@ Public Class ConnectionDataAccess
                 .Parameters.Add(New OleDbParameter("@StackTrace", System.Data.OleDb.OleDbType.Variant, 1073741823, "StackTrace"))
                 .Parameters.Add(New OleDbParameter("@DataSetXML", System.Data.OleDb.OleDbType.Variant, 1073741823, "DataSetXML"))
                 .Parameters.Add(New OleDbParameter("@SQLLineNumber", System.Data.OleDb.OleDbType.BSTR, 4, "SQLLineNumber"))
-                .Parameters.Add(New OleDbParameter("@SQLErrorNumber", System.Data.OleDb.OleDbType.BSTR, 4, "SQLErrorNumber"))
+                .Parameters.Add(New OleDbParameter("@SQLErrorNumber", System.Data.OleDb.OleDbType.Integer, 4, "SQLErrorNumber"))
                 .Parameters.Add(New OleDbParameter("@SQLProcedure", System.Data.OleDb.OleDbType.Variant, 1073741823, "SQLProcedure"))
                 .Parameters.Add(New OleDbParameter("@SQLState", System.Data.OleDb.OleDbType.BigInt, 1, "SQLState"))
                 .Parameters.Add(New OleDbParameter("@SQLServer", System.Data.OleDb.OleDbType.Variant, 1073741823, "SQLServer"))
                 .Parameters.Add(New OleDbParameter("@SQLErrors", System.Data.OleDb.OleDbType.Variant, 1073741823, "SQLErrors"))
-                .Parameters.Add(New OleDbParameter("@OleDbParameters", System.Data.OleDb.OleDbType.Variant, 1073741823, "OleDbParameters"))
                 .Parameters.Add(New OleDbParameter("@UserAgent", System.Data.OleDb.OleDbType.Variant, 1073741823, "UserAgent"))
                 .Parameters.Add(New OleDbParameter("@Referrer", System.Data.OleDb.OleDbType.Variant, 1073741823, "Referrer"))
 
