@@ -380,14 +380,10 @@ Public Class ViewDettaglioSummaryTypedRow
                 Return dblReturn
             End Get
         End Property
-        ''' <summary>
-        ''' Unlike the other amount fields this one reads as Integer, not Double. Changing its
-        ''' type changes the signature seen by every caller.
-        ''' </summary>
-        Public Overridable ReadOnly Property ProduzioneAFinire_L() As Integer
+        Public Overridable ReadOnly Property ProduzioneAFinire_L() As Double
             Get
-                Dim intrnReturn As Integer = CType(RestituisciValoreCampo(CType(F_Record.Table, ViewDettaglioSummaryTable).TypedColumns.ProduzioneAFinire_L, Nothing), Integer)
-                Return intrnReturn
+                Dim dblReturn As Double = CType(RestituisciValoreCampo(CType(F_Record.Table, ViewDettaglioSummaryTable).TypedColumns.ProduzioneAFinire_L, Nothing), Double)
+                Return dblReturn
             End Get
         End Property
     End Class

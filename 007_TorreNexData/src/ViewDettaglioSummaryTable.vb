@@ -73,7 +73,7 @@ Public Class ViewDettaglioSummaryTable
     dtclmnCreaColonna(FLD_IMPREVISTI_F, GetType(Double), True, False, 0L, 1L, DBNull.Value, -1, True, False)
     dtclmnCreaColonna(FLD_SALATTUALE_I, GetType(Double), True, False, 0L, 1L, DBNull.Value, -1, True, False)
     dtclmnCreaColonna(FLD_BCWPPR_I, GetType(Double), True, False, 0L, 1L, DBNull.Value, -1, True, False)
-    dtclmnCreaColonna(FLD_PRODUZIONEAFINIRE_L, GetType(Integer), True, False, 0L, 1L, DBNull.Value, -1, True, False)
+    dtclmnCreaColonna(FLD_PRODUZIONEAFINIRE_L, GetType(Double), True, False, 0L, 1L, DBNull.Value, -1, True, False)
   End Sub
 
 
