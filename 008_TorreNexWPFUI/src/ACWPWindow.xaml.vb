@@ -185,7 +185,8 @@ Partial Public Class ACWPWindow
         _sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.ACWPMateriali = txtACWPMateriali.Text
         If _sysOSM.Update() Then
             ' OSM and the total are taken from the computed text boxes as shown, not recalculated.
-            _OSM = txtOSMInterno.Text
+            ' OSM is 0 when it could not be computed.
+            _OSM = If(IsNumeric(txtOSMInterno.Text), CDbl(txtOSMInterno.Text), 0)
             _CUMODInterno = _sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.CUMODCalcoloOreStandard
             _ACWPPersonale = _sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.ACWPPersonale
             _ACWPMacchine = _sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.ACWPMacchine
@@ -262,7 +263,11 @@ Partial Public Class ACWPWindow
     ''' not numeric.
     ''' </summary>
     Private Sub PopolaCampiCalcolati()
-        txtOSMInterno.Text = (CDbl(txtACWPPersonale.Text) / CDbl(txtCUMOD.Text)).ToString("#,##0.00")
+        If CDbl(txtCUMOD.Text) = 0 Then
+            txtOSMInterno.Text = "Non calcolabile"
+        Else
+            txtOSMInterno.Text = (CDbl(txtACWPPersonale.Text) / CDbl(txtCUMOD.Text)).ToString("#,##0.00")
+        End If
         Dim totale As Double = 0
         If IsNumeric(txtACWPPersonale.Text) Then totale += CDbl(txtACWPPersonale.Text)
         If IsNumeric(txtACWPMacchine.Text) Then totale += CDbl(txtACWPMacchine.Text)
