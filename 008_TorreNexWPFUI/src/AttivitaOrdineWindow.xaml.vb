@@ -122,9 +122,12 @@ Public Class AttivitaOrdineWindow
             .IDSubitem1 = CInt(cmbAttivita.SelectedValue)
             .DescrizioneSubitem1 = cmbAttivita.Text
 
-            If cmbSubAttivita.Items.Count > 1 Then
+            If cmbSubAttivita.SelectedIndex > -1 Then
                 .IDSubitem2 = CInt(cmbSubAttivita.SelectedValue)
                 .DescrizioneSubitem2 = cmbSubAttivita.Text
+            Else
+                CType(dvOrdine(0).Row, OrdineTypedRow).SetNull.IDSubitem2()
+                .DescrizioneSubitem2 = ""
             End If
 
         End With
