@@ -2,6 +2,7 @@ Imports DlhSoft.Windows.Data
 Imports System.ComponentModel
 Imports System.Collections.ObjectModel
 Imports System.Windows
+Imports System.Globalization
 
 ''' <summary>
 ''' Task item whose predecessor lags are stored in hours but edited in days through
@@ -80,9 +81,9 @@ Public Class CustomTaskItem
         If PlusIndex < 0 Then Return PredecessorString
         Dim DaysText = PredecessorString.Substring(PlusIndex + 1)
         Dim DaysToAdd As Double
-        If Not Double.TryParse(DaysText, DaysToAdd) Then Return PredecessorString
+        If Not Double.TryParse(DaysText, NumberStyles.Float, CultureInfo.InvariantCulture, DaysToAdd) Then Return PredecessorString
         Dim DaysToExtrude As Double = DaysToAdd / 24
-        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##")
+        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##", CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
@@ -95,10 +96,10 @@ Public Class CustomTaskItem
         If PlusIndex < 0 Then Return PredecessorString
         Dim DaysText = PredecessorString.Substring(PlusIndex + 1)
         Dim DaysToAdd As Double
-        If Not Double.TryParse(DaysText, DaysToAdd) Then Return PredecessorString
+        If Not Double.TryParse(DaysText, NumberStyles.Float, CultureInfo.InvariantCulture, DaysToAdd) Then Return PredecessorString
         Dim DaysToExtrude As Double = DaysToAdd
         DaysToExtrude *= 24
-        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##")
+        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##", CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
