@@ -49,6 +49,7 @@ Public Class ElencoCertificatiWindow
     Private Sub GridViewColumnHeader_Click(sender As Object, e As RoutedEventArgs)
 
         ' Ottengo la colonna sulla quale è stato fatto click.
+        If CType(e.Source, GridViewColumnHeader).Column Is Nothing Then Exit Sub
         Dim _sortBy = CType(CType(e.Source, GridViewColumnHeader).Column.DisplayMemberBinding, Binding).Path.Path
         Dim _st As System.ComponentModel.ListSortDirection
         Dim _sortb As ComponentModel.SortDescription
