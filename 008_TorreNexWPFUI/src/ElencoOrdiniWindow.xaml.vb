@@ -99,6 +99,7 @@ Public Class ElencoOrdiniWindow
   ByVal sender As Object, _
   ByVal e As RoutedEventArgs)
     ' Get the binding currently used by the particular column being sorted
+    If CType(e.Source, GridViewColumnHeader).Column Is Nothing Then Exit Sub
     Dim b As System.Windows.Data.Binding = CType((CType(e.Source, GridViewColumnHeader)).Column.DisplayMemberBinding, System.Windows.Data.Binding)
     Dim sd As System.ComponentModel.ListSortDirection
 
