@@ -564,16 +564,21 @@ Public Class GanttLavoriControl
                     sWhere = "(IDSubitem2 = " & MyTaskCustom.IDSubitem2 & ")"
                 End If
                 ' The predecessor side instead ANDs every non-zero ID of the predecessor task. A
-                ' row matches only if each of those Predecessore columns agrees.
+                ' row matches only if each of those Predecessore columns agrees and the deeper
+                ' sub-level columns are null.
                 With CType(MyPredecessore.TaskItem, CustomTaskItem)
                     If .IDItem <> Nothing Then
                         sWhere &= " AND (IDItemPredecessore = " & .IDItem & ")"
                     End If
                     If .IDSubitem1 <> Nothing Then
                         sWhere &= " AND (IDSubitem1Predecessore = " & .IDSubitem1 & ")"
+                    Else
+                        sWhere &= " AND (IDSubitem1Predecessore IS NULL)"
                     End If
                     If .IDSubitem2 <> Nothing Then
                         sWhere &= " AND (IDSubitem2Predecessore = " & .IDSubitem2 & ")"
+                    Else
+                        sWhere &= " AND (IDSubitem2Predecessore IS NULL)"
                     End If
                 End With
 
