@@ -248,10 +248,10 @@ Partial Public Class GraficoWindow
                 End If
                 ' Only the first matching row of each table counts for an item and month;
                 ' further rows with the same ID and date are not added.
-                If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
+                If filtro2 <> "" AndAlso Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
                     x2 += CType(Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2)(0), ViewSpalmaturaSILSoloEsternoTypedRow).TypedItems.ValoreSIL
                 End If
-                If Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
+                If filtro2 <> "" AndAlso Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
                     ' Personnel, machine and material costs of the OSM row all add to the
                     ' actual cost.
                     x2 += CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPPersonale
@@ -311,10 +311,10 @@ Partial Public Class GraficoWindow
                         filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     End If
                 End If
-                If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
+                If filtro2 <> "" AndAlso Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
                     ACWPH = ACWPH + CType(Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2)(0), ViewSpalmaturaSILSoloEsternoTypedRow).TypedItems.ValoreSIL
                 End If
-                If Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
+                If filtro2 <> "" AndAlso Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
                     ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPPersonale
                     ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMacchine
                     ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMateriali()
@@ -514,10 +514,10 @@ Partial Public Class GraficoWindow
                             filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
-                    If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
+                    If filtro2 <> "" AndAlso Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
                         ACWPB = ACWPB + CType(Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2)(0), ViewSpalmaturaSILSoloEsternoTypedRow).TypedItems.ValoreSIL
                     End If
-                    If Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
+                    If filtro2 <> "" AndAlso Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
                         ACWPB = ACWPB + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPPersonale
                         ACWPB = ACWPB + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMacchine()
                         ACWPB = ACWPB + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMateriali()
@@ -674,10 +674,10 @@ Partial Public Class GraficoWindow
                             filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
-                    If Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
+                    If filtro2 <> "" AndAlso Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2).Count > 0 Then
                         ACWPH = ACWPH + CType(Datasource.TypedTables.ViewSpalmaturaSILSoloEsterno.Select(filtro2)(0), ViewSpalmaturaSILSoloEsternoTypedRow).TypedItems.ValoreSIL
                     End If
-                    If Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
+                    If filtro2 <> "" AndAlso Datasource.TypedTables.OSM.Select(filtro2).Count > 0 Then
                         ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPPersonale
                         ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMacchine
                         ACWPH = ACWPH + CType(Datasource.TypedTables.OSM.Select(filtro2)(0), OSMTypedRow).TypedItems.ACWPMateriali
