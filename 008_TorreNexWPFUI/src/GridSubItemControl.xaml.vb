@@ -127,7 +127,7 @@ Partial Public Class GridSubItemControl
                         ' add the hidden values up. Example with three hidden months: running
                         ' values 100, 150, 150 give 150, and monthly values 100, 50, 0 also give
                         ' 150, by summing.
-                        If SubItemType = SubitemEnum.CASHFLOWEPR Or SubItemType = SubitemEnum.CASHFLOWPPR Or SubItemType = SubitemEnum.ECOPR Or SubItemType = SubitemEnum.FINPR Or SubItemType = SubitemEnum.RICEPR Or SubItemType = SubitemEnum.RICPPR Or SubItemType = SubitemEnum.STDPERPR Or SubItemType = SubitemEnum.BCWSPR Or SubItemType = SubitemEnum.ACWPPR Or SubItemType = SubitemEnum.BCWP Or SubItemType = SubitemEnum.OSMPR Or SubItemType = SubitemEnum.OSBPR Or SubItemType = SubitemEnum.TOTBCWP Or SubItemType = SubitemEnum.TOTCPI Or SubItemType = SubitemEnum.TOTSPI Or SubItemType = SubitemEnum.TOTBCWS Or SubItemType = SubitemEnum.TOTACWP Then
+                        If SubItemType = SubitemEnum.CASHFLOWEPR Or SubItemType = SubitemEnum.CASHFLOWPPR Or SubItemType = SubitemEnum.ECOPR Or SubItemType = SubitemEnum.FINPR Or SubItemType = SubitemEnum.RICEPR Or SubItemType = SubitemEnum.RICPPR Or SubItemType = SubitemEnum.STDPERPR Or SubItemType = SubitemEnum.BCWSPR Or SubItemType = SubitemEnum.ACWPPR Or SubItemType = SubitemEnum.BCWP Or SubItemType = SubitemEnum.OSMPR Or SubItemType = SubitemEnum.OSBPR Or SubItemType = SubitemEnum.TOTBCWP Or SubItemType = SubitemEnum.TOTCPI Or SubItemType = SubitemEnum.TOTSPI Or SubItemType = SubitemEnum.TOTBCWS Or SubItemType = SubitemEnum.TOTACWP Or SubItemType = SubitemEnum.CPI Or SubItemType = SubitemEnum.SPI Then
                             If CType(pnlDati.Children(i), GridCellControl).ValoreNumerico > 0 Then
                                 Contatore = CType(pnlDati.Children(i), GridCellControl).ValoreNumerico
                             End If
@@ -160,7 +160,7 @@ Partial Public Class GridSubItemControl
                         ' shown.
                         If i = pnlDati.Children.Count - 1 AndAlso Not CompletatoCaricamentoVisibile Then
                             CompletatoCaricamentoVisibile = True
-                            Padre.LarghezzaVisualizzabile = BaseLarghezza + CType(pnlDati.Children(i), GridCellControl).ActualWidth
+                            Padre.LarghezzaVisualizzabile = BaseLarghezza
                             Padre.UltimaPosizioneOrizzontaleVisualizzata = i - 4
                         End If
                     End If
@@ -168,7 +168,7 @@ Partial Public Class GridSubItemControl
             End If
             ' Runs even without a Parent; Contatore is then still 0 and the "<<" cell shows 0.
             If pnlDati.Children.Count > 3 And value > 0 Then
-                If SubItemType = SubitemEnum.TOTCPI Or SubItemType = SubitemEnum.TOTSPI Then             'Qua setto la cella SPI
+                If SubItemType = SubitemEnum.TOTCPI Or SubItemType = SubitemEnum.TOTSPI Or SubItemType = SubitemEnum.CPI Or SubItemType = SubitemEnum.SPI Then             'Qua setto la cella SPI
                     ' Ratios keep up to two decimals; amounts and hours are shown as whole
                     ' numbers.
                     CType(pnlDati.Children(3), GridCellControl).Valore = Contatore.ToString("#,##0.##")
@@ -701,8 +701,9 @@ Partial Public Class GridSubItemControl
                         Next
                         TotaleSIL += Controllo.ValoreNumerico
                         Dim ACWPTot As Double = 0
-                        ' ACWP of the month is summed over every row of ViewListTotali.
-                        For Each RowTmp As DataRow In _dati.Datasource.TypedTables.ViewListTotali.Rows
+                        ' ACWP of the month is summed over the rows of ViewListTotali, narrowed to
+                        ' one item when FiltroItem is set.
+                        For Each RowTmp As DataRow In _dati.Datasource.TypedTables.ViewListTotali.Select(If(FiltroItem = "", "", FiltroItem.Substring(4, FiltroItem.Length - 4)))
                             Dim TotCostoStd As Double = K
                             Dim TotModPer As Double = ModPer
                             Dim TotCuMod As Double = CuMod
@@ -1087,7 +1088,7 @@ Partial Public Class GridSubItemControl
             ' Every child of the parent StackPanel is cast to GridSubItemControl, so that panel
             ' must hold nothing else.
             For Each Tmp As GridSubItemControl In CType(CType(CType(Controllo.Parent, StackPanel).Parent, GridSubItemControl).Parent, StackPanel).Children
-                If Tmp.SubItemType = SubitemEnum.BCWSPR Or Tmp.SubItemType = SubitemEnum.OSBPR Or Tmp.SubItemType = SubitemEnum.OSB Or Tmp.SubItemType = SubitemEnum.NOR Then
+                If Tmp.SubItemType = SubitemEnum.BCWSPR Or Tmp.SubItemType = SubitemEnum.OSBPR Or Tmp.SubItemType = SubitemEnum.OSB Or Tmp.SubItemType = SubitemEnum.NOR Or Tmp.SubItemType = SubitemEnum.STDPER Or Tmp.SubItemType = SubitemEnum.STDPERPR Or Tmp.SubItemType = SubitemEnum.SPI Then
                     Tmp.Databind()
                 End If
             Next
@@ -1160,9 +1161,9 @@ Partial Public Class GridSubItemControl
             RigTemp.TypedItems.ACWPMacchine = F.ACWPMacchine
             RigTemp.TypedItems.ACWPMateriali = F.ACWPMateriali
             For Each Tmp As GridSubItemControl In CType(CType(CType(Controllo.Parent, StackPanel).Parent, GridSubItemControl).Parent, StackPanel).Children
-                ' These are the rows that read OSM: ACWPPR for the costs, OSM and OSMPR for the
-                ' hours.
-                If Tmp.SubItemType = SubitemEnum.ACWPPR Or Tmp.SubItemType = SubitemEnum.OSM Or Tmp.SubItemType = SubitemEnum.OSMPR Then
+                ' These are the rows that read OSM: ACWPPR and CPI for the costs, OSM and OSMPR
+                ' for the hours.
+                If Tmp.SubItemType = SubitemEnum.ACWPPR Or Tmp.SubItemType = SubitemEnum.OSM Or Tmp.SubItemType = SubitemEnum.OSMPR Or Tmp.SubItemType = SubitemEnum.CPI Then
                     Tmp.Databind()
                 End If
             Next
