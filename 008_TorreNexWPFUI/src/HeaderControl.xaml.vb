@@ -38,6 +38,7 @@ Partial Public Class HeaderControl
                 myBitmapImage.StreamSource = ms
                 myBitmapImage.EndInit()
                 imgLogo.Source = myBitmapImage
+                imgLogo.Visibility = System.Windows.Visibility.Visible
             Else
                 imgLogo.Visibility = System.Windows.Visibility.Collapsed
             End If
