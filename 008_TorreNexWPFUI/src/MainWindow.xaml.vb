@@ -43,7 +43,9 @@ Partial Public Class MainWindow
     Private Sub CaricaComboProgetti(Optional ByVal IDProgetto As Integer = 0)
         Dim aProgettoBusiness As New ProgettoBusiness(New ProgettoLoadDatasetParameter())
 
-        aProgettoBusiness.Fill()
+        If Not aProgettoBusiness.Fill() Then
+            MessageBox.Show("Errore durante il caricamento dati dal database:" & vbCr & aProgettoBusiness.DBException.Message, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
+        End If
 
         cmbProgetto.ItemsSource = aProgettoBusiness.Data.TypedTables.Progetto.DefaultView
         cmbProgetto.DisplayMemberPath = aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName
@@ -230,7 +232,10 @@ Partial Public Class MainWindow
                 'per fare ciò carico tutti i dati del progetto e cancello con l'AutoDelete
                 Dim aIDProgettoEsistente As Integer = 0
                 Dim aProgettoBusiness As New ProgettoBusiness(New ProgettoLoadDatasetParameter())
-                aProgettoBusiness.Fill()
+                If Not aProgettoBusiness.Fill() Then
+                    MessageBox.Show("Importazione del progetto non riuscita:" & vbCr & aProgettoBusiness.DBException.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
+                    Exit Sub
+                End If
 
                 'se esiste cerco l'IDProgetto con cui è presente nella tabella progetto
                 If aProgettoBusiness.Data.TypedTables.Progetto.Select(aProgettoBusiness.Data.TypedTables.Progetto.TypedColumns.Progetto.ColumnName & " = '" & aProgettoImportExportBusiness.Data.TypedTables.Progetto.TypedRows(0).TypedItems.Progetto.Replace("'", "''") & "'").Length > 0 Then
@@ -294,6 +299,9 @@ Partial Public Class MainWindow
                 End If
 
                 MessageBox.Show("Importazione del progetto completata dal file " & aPercorsoFileXml, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Information)
+
+                'chiudere eventuali form aperti e ricaricare i progetti
+                Me.ChiudiControlliAttivi()
                 Me.CaricaComboProgetti()
             Catch ex As Exception
                 MessageBox.Show("Importazione del progetto non riuscita: " & vbCrLf & ex.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -348,7 +356,10 @@ Partial Public Class MainWindow
             Try
                 Dim aProgettoImportExportBusiness As New ProgettoImportExportBusiness(New ProgettoImportExportLoadByIDProgettoDatasetParameter(cmbProgetto.SelectedValue))
 
-                aProgettoImportExportBusiness.Fill()
+                If Not aProgettoImportExportBusiness.Fill() Then
+                    MessageBox.Show("Esportazione del progetto non riuscita: " & vbCrLf & aProgettoImportExportBusiness.DBException.Message, "Esportazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
+                    Exit Sub
+                End If
                 ' A DiffGram keeps the row states and original values, and the import reads it
                 ' back into the same dataset shape.
                 aProgettoImportExportBusiness.Data.WriteXml(aPercorsoFileXml, XmlWriteMode.DiffGram)
@@ -373,7 +384,10 @@ Partial Public Class MainWindow
             ' selected.
             aProgettoBusiness = New ProgettoBusiness(New ProgettoLoadByIDProgettoDatasetParameter(cmbProgetto.SelectedValue))
 
-            aProgettoBusiness.Fill()
+            If Not aProgettoBusiness.Fill() Then
+                MessageBox.Show("Errore durante il caricamento dati dal database:" & vbCr & aProgettoBusiness.DBException.Message, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
+                Exit Sub
+            End If
         Catch ex As Exception
             MessageBox.Show("Errore durante il caricamento dati dal database:" & vbCr & ex.Message & vbCr & ex.Source & vbCr, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
 
