@@ -155,7 +155,7 @@ Partial Public Class OSMWindow
         End If
 
         ' Personnel cost divided by the unit cost gives hours. For example, 1500 / 30 = 50.00.
-        txtValore.Text = (_sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.ACWPPersonale / cu_modoresuactual).ToString("#,##0.00")
+        txtValore.Text = If(cu_modoresuactual = 0, "Non calcolabile", (_sysOSM.Data.TypedTables.OSM.TypedRows(0).TypedItems.ACWPPersonale / cu_modoresuactual).ToString("#,##0.00"))
 
         'Prepara controlli SIL
         For Each Ordine_row In _sysSIL.Data.TypedTables.Ordine.Rows
