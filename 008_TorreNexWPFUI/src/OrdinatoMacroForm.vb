@@ -219,7 +219,14 @@ Public Class OrdinatoMacroForm
 
             ' The tables are emptied first so that Fill starts from a blank dataset.
             _sysProgetto.Data.Clear()
-            _sysProgetto.Fill()
+            If Not _sysProgetto.Fill Then
+                MessageBox.Show("Errore durante il caricamento dati dal database:" + _
+                  Chr(13) + _sysProgetto.DBException.Message + Chr(13) + _
+                  _sysProgetto.DBException.Source + Chr(13), "Errore", _
+                  MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Close()
+                Exit Sub
+            End If
 
             ' The row controls are kept; each one only receives the reloaded dataset.
             For i = 0 To pnlRighe.Controls.Count - 1
