@@ -238,6 +238,7 @@ Partial Public Class OrdineWindow
 
   Private Sub GridViewColumnHeader_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
     Dim column As GridViewColumnHeader = TryCast(e.Source, GridViewColumnHeader)
+    If column Is Nothing OrElse column.Column Is Nothing OrElse TryCast(column.Column.DisplayMemberBinding, Binding) Is Nothing Then Exit Sub
     ' The sort key is the column's binding path, so a header only sorts if its column uses a
     ' Binding in DisplayMemberBinding.
     Dim field As String = CType(column.Column.DisplayMemberBinding, Binding).Path.Path
