@@ -80,14 +80,14 @@ Public Class OreStandardForm
             ' Cancel.
             Me.DialogResult = System.Windows.Forms.DialogResult.Abort
             Me.Close()
-        ElseIf IsNumeric(txtK.Text) AndAlso IsNumeric(txtMOD.Text) AndAlso (CDbl(txtMOD.Text) <= 100 And CDbl(txtMOD.Text) >= 0) AndAlso IsNumeric(txtCUMOD.Text) Then
+        ElseIf IsNumeric(txtK.Text) AndAlso IsNumeric(txtMOD.Text) AndAlso (CDbl(txtMOD.Text) <= 100 And CDbl(txtMOD.Text) >= 0) AndAlso IsNumeric(txtCUMOD.Text) AndAlso IsNumeric(txtUtileLordoPercentuale.Text) AndAlso IsNumeric(txtCostiIndirettiPercentuale.Text) Then
 
             ' Ok
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Else
-            ' Custom values that fail the check keep the dialog open. K and CUMOD must be numeric
-            ' and MOD within 0 to 100.
+            ' Custom values that fail the check keep the dialog open. K, CUMOD and both percentages
+            ' must be numeric and MOD within 0 to 100.
             Beep()
         End If
 
