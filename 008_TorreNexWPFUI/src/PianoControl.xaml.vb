@@ -392,7 +392,12 @@ Public Class PianoControl
 
         Me.Cursor = Cursors.Wait
 
-        DirectCast(sender, System.Windows.Forms.Timer).Stop()
+        Dim TimerChiamante As System.Windows.Forms.Timer = DirectCast(sender, System.Windows.Forms.Timer)
+        TimerChiamante.Stop()
+        If TimerChiamante IsNot _Timer Then
+            RemoveHandler TimerChiamante.Tick, AddressOf GenerazioneRiga
+            TimerChiamante.Dispose()
+        End If
 
         SyncLock _LockObject
 
@@ -496,6 +501,8 @@ Public Class PianoControl
 
                     Catch ex As Exception
                         'Lo becco per pulizia
+                        Debug.WriteLine(ex.ToString())
+                        RaiseEvent ControlLoaded(Me, New EventArgs)
                     End Try
 
                 Else
