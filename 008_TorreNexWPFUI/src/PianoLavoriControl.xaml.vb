@@ -100,6 +100,7 @@ Public Partial Class PianoLavoriControl
         ' These are Windows Forms dialogs, so the outcome is read from DialogResult rather than
         ' from a Boolean.
         If frm.DialogResult = Forms.DialogResult.OK Then Me.Refresh()
+        frm.Dispose()
     End Sub
 
     Private Sub btnNonOrdinato_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
@@ -107,6 +108,7 @@ Public Partial Class PianoLavoriControl
         frm.ShowDialog()
 
         If frm.DialogResult = Forms.DialogResult.OK Then Me.Refresh()
+        frm.Dispose()
     End Sub
 
     Private Sub btnOrdinato_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
@@ -114,6 +116,7 @@ Public Partial Class PianoLavoriControl
         frm.ShowDialog()
 
         If frm.DialogResult = Forms.DialogResult.OK Then Me.Refresh()
+        frm.Dispose()
     End Sub
 
     Private Sub btnImprevisti_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
@@ -121,6 +124,7 @@ Public Partial Class PianoLavoriControl
         frm.ShowDialog()
 
         If frm.DialogResult = Forms.DialogResult.OK Then Me.Refresh()
+        frm.Dispose()
     End Sub
 
     Private Sub btnGrafico_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
@@ -151,6 +155,7 @@ Public Partial Class PianoLavoriControl
                 frm.IsPianoFinanziario = Me.PianoControl1.IsPianoFinanziario
                 frm.Datasource = Me.PianoControl1.Datasource
                 dt = frm.CreaDataTableExcel
+                frm.Close()
 
                 Html = RestituisciHTMLTabella(dt)
                 ' The file holds an HTML table under an .xls name, which Excel can open. False
@@ -173,7 +178,7 @@ Public Partial Class PianoLavoriControl
         sb.AppendLine("<tr>")
         For c As Integer = 0 To numcol - 1
             sb.AppendLine("<td>")
-            sb.AppendLine("<b>" & Dati.Columns(c).ColumnName & "</b>")
+            sb.AppendLine("<b>" & System.Net.WebUtility.HtmlEncode(Dati.Columns(c).ColumnName) & "</b>")
             sb.AppendLine("</td>")
         Next
         sb.AppendLine("</tr>")
@@ -186,7 +191,7 @@ Public Partial Class PianoLavoriControl
                 If IsDBNull(r(c)) Then
                     sb.AppendLine("&nbsp;")
                 Else
-                    sb.AppendLine(CStr(r(c)))
+                    sb.AppendLine(System.Net.WebUtility.HtmlEncode(CStr(r(c))))
                 End If
                 sb.AppendLine("</td>")
             Next
