@@ -32,7 +32,13 @@ Public Class PrimoCodiceCPWindow
         ' IsNumeric also accepts decimals, and CInt rounds them to the nearest even number: "2.5"
         ' gives 2 and "3.5" gives 4.
         If IsNumeric(txtCodice.Text.Trim()) Then
-            _Codice = CInt(txtCodice.Text.Trim())
+            Try
+                _Codice = CInt(txtCodice.Text.Trim())
+            Catch ex As OverflowException
+                System.Windows.MessageBox.Show("Il valore specificato non è un numero valido:" & vbCrLf & "impossibile completare l'operazione.", "Attenzione", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Warning, System.Windows.MessageBoxResult.OK)
+                txtCodice.Focus()
+                Return
+            End Try
             Me.DialogResult = True
             Me.Close()
         Else
