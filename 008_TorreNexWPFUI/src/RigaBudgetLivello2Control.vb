@@ -23,6 +23,7 @@ Public Class RigaBudgetLivello2Control
         ' throws.
         Me.txtOrdine.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).TypedItems.Ordine
         Me.txtCodice.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).TypedItems.Codice
+        Me.txtCodiceCliente.Text = String.Empty
         If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).IsNull.CodiceCliente Then Me.txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).TypedItems.CodiceCliente
         Me.txtDescrizione.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Data.Subitem2TypedRow).TypedItems.Descrizione
         ' PopolaCampi runs again whenever dsProgetto is reassigned. A second Text binding on the
@@ -144,6 +145,8 @@ Public Class RigaBudgetLivello2Control
                 RaiseEvent Changed(Me, _dsProgetto)
 
         End Select
+
+        frm.Dispose()
 
     End Sub
 
