@@ -107,6 +107,8 @@ Public Class RigaBudgetMacroControl
         txtCodice.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), ItemTypedRow).TypedItems.Codice
         If Not CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), ItemTypedRow).IsNull.CodiceCliente Then
             txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), ItemTypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
         txtDescrizione.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), ItemTypedRow).TypedItems.Descrizione
         ' The budget is shown with two decimals, e.g. 1234.5 becomes "1,234.50" under a
@@ -132,6 +134,7 @@ Public Class RigaBudgetMacroControl
         If BudgetLivello1Form.ShowDialog = DialogResult.OK Then
             RaiseEvent Changed(Me, BudgetLivello1Form.dsProgetto)
         End If
+        BudgetLivello1Form.Dispose()
     End Sub
 
     Public Property dsProgetto As ProgettoDataSet
