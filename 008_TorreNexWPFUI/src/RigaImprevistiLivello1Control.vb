@@ -47,7 +47,7 @@ Public Class RigaImprevistiLivello1Control
     Private Sub PopolaCampi()
         txtOrdine.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Ordine
         txtCodice.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Codice
-        If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CodiceCliente
+        If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CodiceCliente Else txtCodiceCliente.Text = ""
         txtDescrizione.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Descrizione
 
         ' The unforeseen cost is never typed in directly; it changes only through the dialogs.
@@ -62,8 +62,8 @@ Public Class RigaImprevistiLivello1Control
             lblDettaglio.Text = "Dettagli"
             ToolTip1.SetToolTip(txtImprevisto, "")
         Else
-            txtBudget.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
-            txtImprevisto.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoImprevisto.ToString("#,##0.00")
+            txtBudget.Text = CalcolaTotaleBudget.ToString("#,##0.00")
+            txtImprevisto.Text = CalcolaTotaleImprevisti.ToString("#,##0.00")
             lblDettaglio.Text = ""
             ToolTip1.SetToolTip(txtImprevisto, "Doppio click per visualizzare le informazioni sull'imprevisto")
         End If
@@ -88,10 +88,11 @@ Public Class RigaImprevistiLivello1Control
             ' The dialog gets a copy, so its edits reach this row's dataset only if the owner
             ' applies the dataset passed with Changed after OK. Cancel leaves everything
             ' untouched.
-            Dim objForm As New ImprevistiLivello2Form(CType(_dsProgetto.Copy, ProgettoDataSet), txtDescrizione.Text, _IDSubitem1)
-            If objForm.ShowDialog() = DialogResult.OK Then
-                RaiseEvent Changed(Me, objForm.dsProgetto)
-            End If
+            Using objForm As New ImprevistiLivello2Form(CType(_dsProgetto.Copy, ProgettoDataSet), txtDescrizione.Text, _IDSubitem1)
+                If objForm.ShowDialog() = DialogResult.OK Then
+                    RaiseEvent Changed(Me, objForm.dsProgetto)
+                End If
+            End Using
         End If
     End Sub
     Private Sub txtImprevisto_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtImprevisto.DoubleClick
@@ -102,14 +103,15 @@ Public Class RigaImprevistiLivello1Control
             If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).IsNull.CostoImprevisto Then Valore = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoImprevisto
             If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).IsNull.NoteImprevisto Then Note = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.NoteImprevisto
 
-            Dim objForm As New ModificaImprevistoForm(Valore, Note, Me.FindForm.Top + Me.Top + 114 + Me.Height, Me.FindForm.Left + Me.Left + 6 + txtOrdine.Width + txtDescrizione.Width + txtBudget.Width + 116)
-            If objForm.ShowDialog = DialogResult.OK Then
-                ' Unlike the breakdown dialog, this writes straight into the shared dataset. The
-                ' row's fields are not redrawn here; setting dsProgetto repopulates them.
-                CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoImprevisto = objForm.Valore
-                CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.NoteImprevisto = objForm.Note
-                RaiseEvent Changed(Me, _dsProgetto)
-            End If
+            Using objForm As New ModificaImprevistoForm(Valore, Note, Me.FindForm.Top + Me.Top + 114 + Me.Height, Me.FindForm.Left + Me.Left + 6 + txtOrdine.Width + txtDescrizione.Width + txtBudget.Width + 116)
+                If objForm.ShowDialog = DialogResult.OK Then
+                    ' Unlike the breakdown dialog, this writes straight into the shared dataset. The
+                    ' row's fields are not redrawn here; setting dsProgetto repopulates them.
+                    CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoImprevisto = objForm.Valore
+                    CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.NoteImprevisto = objForm.Note
+                    RaiseEvent Changed(Me, _dsProgetto)
+                End If
+            End Using
         End If
     End Sub
 #End Region
