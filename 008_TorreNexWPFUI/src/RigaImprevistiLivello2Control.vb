@@ -33,7 +33,7 @@ Public Class RigaImprevistiLivello2Control
         txtDescrizione.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Descrizione
         ' "#,##0.00" follows the current culture, e.g. 1234.5 shows as "1,234.50" under en-US.
         txtBudget.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
-        txtImprevisto.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto.ToString("#,##0.00")
+        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CostoImprevisto Then txtImprevisto.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto.ToString("#,##0.00") Else txtImprevisto.Text = ""
 
         ToolTip1.SetToolTip(txtImprevisto, "Doppio click per visualizzare le informazioni sull'imprevisto")
 
@@ -65,6 +65,7 @@ Public Class RigaImprevistiLivello2Control
             CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto = frm.Note
             RaiseEvent Changed(Me, _dsProgetto)
         End If
+        frm.Dispose()
 
     End Sub
 
