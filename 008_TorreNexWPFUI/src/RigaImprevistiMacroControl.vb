@@ -47,8 +47,8 @@ Public Class RigaImprevistiMacroControl
         Dim ItemRow As ItemTypedRow = _dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0)
         txtOrdine.Text = ItemRow.TypedItems.Ordine
         txtCodice.Text = ItemRow.TypedItems.Codice
-        ' When CodiceCliente is null, the box keeps its current text.
-        If Not ItemRow.IsNull.CodiceCliente() Then txtCodiceCliente.Text = ItemRow.TypedItems.CodiceCliente
+        ' When CodiceCliente is null, the box is cleared.
+        If Not ItemRow.IsNull.CodiceCliente() Then txtCodiceCliente.Text = ItemRow.TypedItems.CodiceCliente Else txtCodiceCliente.Text = ""
         txtDescrizione.Text = ItemRow.TypedItems.Descrizione
 
         ' For example, 1234.5 shows as "1,234.50", with separators taken from the current culture.
@@ -66,10 +66,11 @@ Public Class RigaImprevistiMacroControl
         ' The dialog edits a copy, so a cancelled dialog leaves this row's data set unchanged. On
         ' OK the edited copy is only raised through Changed; the row shows it once it is assigned
         ' back through dsProgetto.
-        Dim frm As New ImprevistiLivello1Form(_dsProgetto.Copy, txtDescrizione.Text, _IDItem)
-        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            RaiseEvent Changed(Me, frm.dsProgetto)
-        End If
+        Using frm As New ImprevistiLivello1Form(_dsProgetto.Copy, txtDescrizione.Text, _IDItem)
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                RaiseEvent Changed(Me, frm.dsProgetto)
+            End If
+        End Using
 
     End Sub
 
