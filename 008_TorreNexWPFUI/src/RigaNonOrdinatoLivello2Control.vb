@@ -22,9 +22,11 @@ Public Class RigaNonOrdinatoLivello2Control
         ' A row with this IDSubitem2 must exist, or indexing (0) throws.
         txtOrdine.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).TypedItems.Ordine
         txtCodice.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).TypedItems.Codice
-        ' A null CodiceCliente leaves the box unchanged.
+        ' A null CodiceCliente clears the box.
         If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).IsNull.CodiceCliente() Then
             txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
         txtDescrizione.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).TypedItems.Descrizione
         txtBudget.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & Me._IDSubitem2)(0), TorreNex.Data.Subitem2TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
