@@ -121,6 +121,7 @@ Public Class RigaNonOrdinatoMacroControl
             'qui rileggo l'ordinato
             RaiseEvent Changed(Me, Form.dsProgetto)
         End If
+        Form.Dispose()
 
     End Sub
 
