@@ -84,6 +84,7 @@ Public Class RigaOrdinatoLivello1Control
         Me.txtOrdine.Text = DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Ordine
         Me.txtCodice.Text = DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Codice
         ' A null customer code leaves the field blank.
+        Me.txtCodiceCliente.Text = ""
         If Not DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).IsNull.CodiceCliente _
         Then Me.txtCodiceCliente.Text = DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CodiceCliente
         Me.txtDescrizione.Text = DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.Descrizione
@@ -96,7 +97,7 @@ Public Class RigaOrdinatoLivello1Control
             ' This text doubles as the flag that lets lblDettaglio_Click open the details dialog.
             Me.lblDettaglio.Text = "Dettagli"
         Else
-            Me.txtBudget.Text = DirectCast(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
+            Me.txtBudget.Text = Me.CalcolaTotaleBudget.ToString("#,##0.00")
             ' An empty label means there are no sub-items, so clicks do nothing.
             Me.lblDettaglio.Text = ""
         End If
@@ -120,6 +121,7 @@ Public Class RigaOrdinatoLivello1Control
                 ' only when the dsProgetto property is set.
                 RaiseEvent Changed(Me, f1.dsProgetto)
             End If
+            f1.Dispose()
         End If
 
     End Sub
