@@ -85,7 +85,7 @@ Public Class SILOSMControl
     End Property
     Public Property ValoreTesto() As String
         Get
-            Valore = CDbl(txtValore.Text)
+            Return txtValore.Text
         End Get
         Set(ByVal value As String)
             txtValore.Text = value
