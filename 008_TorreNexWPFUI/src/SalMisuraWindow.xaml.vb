@@ -37,9 +37,11 @@ Partial Public Class SalMisuraWindow
         Dim ValoreVariazione As Double
         Dim dtrwSIL As SILTypedRow
         With CType(_dsCertificato.TypedTables.Ordine.Select _
-                       (_dsCertificato.TypedTables.Ordine.TypedColumns.IDOrdine.ColumnName & " = " & IDOrdine)(0), OrdineTypedRow).TypedItems
+                       (_dsCertificato.TypedTables.Ordine.TypedColumns.IDOrdine.ColumnName & " = " & IDOrdine)(0), OrdineTypedRow)
             'valore ordine:
-            SAL = .ValoreOrdine + .ValoreVariante - .ValoreScorporo
+            SAL = .TypedItems.ValoreOrdine
+            If Not .IsNull.ValoreVariante() Then SAL = SAL + .TypedItems.ValoreVariante
+            If Not .IsNull.ValoreScorporo() Then SAL = SAL - .TypedItems.ValoreScorporo
         End With
         'valore produzione a SIL:
         ValoreVariazione = 0
