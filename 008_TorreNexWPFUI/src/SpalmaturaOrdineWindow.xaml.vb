@@ -117,6 +117,8 @@ Partial Public Class SpalmaturaOrdineWindow
     ' Procede all'aggiunta delle fasi della spalmatura richiesta
     Try
 
+      Dim mesi As Integer = CType(txtMesi.Text.Trim, Integer)
+
       ' Elimina tutte le righe di avanzamento dell'ordine
       destRows = _dsOrdine.TypedTables.AvanzamentoOrdine.Select( _
                        _dsOrdine.TypedTables.AvanzamentoOrdine.TypedColumns.IDOrdine.ColumnName & " = " & _IDOrdine)
@@ -130,7 +132,7 @@ Partial Public Class SpalmaturaOrdineWindow
 
       ' Procede ad aggiungere tutti gli stati di avanzamento relativi
       ' a questa spalmatura
-      For iRiga = 0 To CType(txtMesi.Text.Trim, Integer) - 1
+      For iRiga = 0 To mesi - 1
 
         AvanzamentoOrdineR = CType(_dsOrdine.TypedTables.AvanzamentoOrdine.NewRow, AvanzamentoOrdineTypedRow)
         AvanzamentoOrdineR.BeginEdit()
