@@ -38,11 +38,6 @@ Public Class StrutturaWindow
                                                        _sysProgetto.Data.TypedTables.Item.TypedColumns.Ordine.ColumnName, _
                                                        DataViewRowState.CurrentRows)
 
-        If IDItem <> -1 Then
-            Me.lstMacroAttivita.SelectedValue = IDItem
-            Me.lstMacroAttivita.ScrollIntoView(Me.lstMacroAttivita.SelectedItem)
-        End If
-
         ' ItemsSource is released before Items.Clear, since WPF refuses changes to Items while
         ' ItemsSource is set.
         Me.lstAttivita.ItemsSource = Nothing
@@ -50,6 +45,11 @@ Public Class StrutturaWindow
 
         Me.lstSubAttivita.ItemsSource = Nothing
         Me.lstSubAttivita.Items.Clear()
+
+        If IDItem <> -1 Then
+            Me.lstMacroAttivita.SelectedValue = IDItem
+            Me.lstMacroAttivita.ScrollIntoView(Me.lstMacroAttivita.SelectedItem)
+        End If
     End Sub
 
     ''' <summary>
@@ -63,13 +63,13 @@ Public Class StrutturaWindow
                                                   _sysProgetto.Data.TypedTables.Subitem1.TypedColumns.Ordine.ColumnName, _
                                                   DataViewRowState.CurrentRows)
 
+        Me.lstSubAttivita.ItemsSource = Nothing
+        Me.lstSubAttivita.Items.Clear()
+
         If IDSubitem1 <> -1 Then
             Me.lstAttivita.SelectedValue = IDSubitem1
             Me.lstAttivita.ScrollIntoView(Me.lstAttivita.SelectedItem)
         End If
-
-        Me.lstSubAttivita.ItemsSource = Nothing
-        Me.lstSubAttivita.Items.Clear()
     End Sub
 
     ''' <summary>
