@@ -317,7 +317,12 @@ Partial Public Class TaskWindow
     End Sub
 
     Private Sub btnCalcolaDurata_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
-        ' Needs a start date in the picker, since SelectedDate.Value is read without a check.
+        ' Needs a start date in the picker; without one the user is warned and nothing is computed.
+        If Not Me.txtDataInizio.SelectedDate.HasValue Then
+            MessageBox.Show("Il valore del campo 'DATA INIZIO' non è una data valida.", "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation, MessageBoxResult.OK)
+            Me.txtDataInizio.Focus()
+            Return
+        End If
         Dim CalcoloDurataWindow As New CalcoloDurataAttivitaWindow(txtDataInizio.SelectedDate.Value, _sysProgetto, _SelectedTask)
         Dim showDialogRetVal As Boolean? = CalcoloDurataWindow.ShowDialog()
         ' A dialog closed without a result (Nothing) counts as cancelled and the dates stay as
