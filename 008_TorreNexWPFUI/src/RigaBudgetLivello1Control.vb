@@ -103,6 +103,8 @@ Public Class RigaBudgetLivello1Control
         txtCodice.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.Codice
         If Not CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).IsNull.CodiceCliente Then
             txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
         txtDescrizione.Text = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow).TypedItems.Descrizione
         ' PopolaCampi runs again from the dsProgetto setter, and adding a second binding on "Text"

@@ -28,8 +28,8 @@ Public Class RigaImprevistiLivello2Control
         ' runs or dsProgetto is set.
         txtOrdine.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Ordine
         txtCodice.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Codice
-        ' A null CodiceCliente leaves the textbox as it was rather than clearing it.
-        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CodiceCliente
+        ' A null CodiceCliente clears the textbox.
+        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CodiceCliente Else txtCodiceCliente.Text = ""
         txtDescrizione.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Descrizione
         ' "#,##0.00" follows the current culture, e.g. 1234.5 shows as "1,234.50" under en-US.
         txtBudget.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")

@@ -65,6 +65,8 @@ Public Class RigaNonOrdinatoLivello1Control
         With CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Subitem1TypedRow)
             If Not .IsNull.CodiceCliente Then
                 txtCodiceCliente.Text = .TypedItems.CodiceCliente
+            Else
+                txtCodiceCliente.Text = String.Empty
             End If
         End With
 

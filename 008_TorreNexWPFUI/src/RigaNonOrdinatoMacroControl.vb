@@ -88,9 +88,11 @@ Public Class RigaNonOrdinatoMacroControl
 
         'Qui metto i dati di identificazione del macro
         txtCodice.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.Codice
-        ' A null CodiceCliente leaves the box holding whatever text it already had.
+        ' A null CodiceCliente clears the box.
         If Not CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).IsNull.CodiceCliente Then
             txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
 
         ' Formatting uses the current culture, so 1234.5 shows as "1,234.50" under en-US.

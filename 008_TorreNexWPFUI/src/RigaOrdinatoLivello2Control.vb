@@ -33,6 +33,8 @@ Public Class RigaOrdinatoLivello2Control
         txtCodice.Text = CType(dsProgetto.TypedTables.Subitem2.Select(dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Codice
         If Not CType(dsProgetto.TypedTables.Subitem2.Select(dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CodiceCliente() Then
             txtCodiceCliente.Text = CType(dsProgetto.TypedTables.Subitem2.Select(dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
 
         txtDescrizione.Text = CType(dsProgetto.TypedTables.Subitem2.Select(dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Descrizione

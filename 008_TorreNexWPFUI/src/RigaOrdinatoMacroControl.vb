@@ -94,9 +94,11 @@ Public Class RigaOrdinatoMacroControl
         ' indexing throws.
         txtOrdine.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.Ordine
         txtCodice.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.Codice
-        ' A null CodiceCliente leaves the box with whatever text it already had.
+        ' A null CodiceCliente clears the box.
         If Not CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).IsNull.CodiceCliente Then
             txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.CodiceCliente
+        Else
+            txtCodiceCliente.Text = String.Empty
         End If
         txtDescrizione.Text = CType(_dsProgetto.TypedTables.Item.Select(_dsProgetto.TypedTables.Item.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(0), Data.ItemTypedRow).TypedItems.Descrizione
         ' Uses the current culture's separators; 1234.5 shows as "1,234.50" with English settings.
