@@ -374,6 +374,7 @@ Partial Public Class CertificatoWindow
   Private Sub btnStampa_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
     Dim frmRep As New ReportForm(ReportForm.enumReports.Certificato, _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.IDMacroOrdine, _sysCertificato.Data.TypedTables.Certificato.TypedRows(0).TypedItems.IDCertificato)
     frmRep.ShowDialog()
+    frmRep.Dispose()
     frmRep = Nothing
   End Sub
 

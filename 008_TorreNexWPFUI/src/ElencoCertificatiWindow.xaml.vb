@@ -174,6 +174,7 @@ Public Class ElencoCertificatiWindow
 
         Dim _RF As New ReportForm(ReportForm.enumReports.ElencoCertificati, _IDProgetto, Nothing)
         _RF.ShowDialog()
+        _RF.Dispose()
         _RF = Nothing
 
     End Sub

@@ -191,6 +191,7 @@ Public Class ElencoOrdiniWindow
   Private Sub btnStampaOrdini_Click(sender As System.Object, e As System.Windows.RoutedEventArgs)
     Dim winReport As ReportForm = New ReportForm(ReportForm.enumReports.ElencoOrdini, _IDProgetto, Nothing)
     winReport.ShowDialog()
+    winReport.Dispose()
     winReport = Nothing
   End Sub
 

@@ -232,6 +232,7 @@ Partial Public Class OrdineWindow
     Dim pF As New ReportForm(ReportForm.enumReports.Ordine, _IDProgetto, CInt(_IDMacroOrdine))
 
     pF.ShowDialog()
+    pF.Dispose()
     pF = Nothing
 
   End Sub

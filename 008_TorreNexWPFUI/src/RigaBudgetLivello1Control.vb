@@ -175,6 +175,7 @@ Public Class RigaBudgetLivello1Control
             If formB2.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 RaiseEvent Changed(Me, formB2.dsProgetto)
             End If
+            formB2.Dispose()
         End If
     End Sub
 
@@ -220,6 +221,7 @@ Public Class RigaBudgetLivello1Control
 
                     RaiseEvent Changed(Me, _dsProgetto)
             End Select
+            oreStandardForm.Dispose()
         End If
     End Sub
 

@@ -107,6 +107,7 @@ Public Class RigaNonOrdinatoLivello1Control
             If subForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 RaiseEvent Changed(Me, subForm.dsProgetto)
             End If
+            subForm.Dispose()
         End If
 
     End Sub

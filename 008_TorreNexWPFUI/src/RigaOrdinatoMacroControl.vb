@@ -131,6 +131,7 @@ Public Class RigaOrdinatoMacroControl
             ' until dsProgetto is assigned.
             RaiseEvent Changed(Me, f.dsProgetto)
         End If
+        f.Dispose()
     End Sub
 
 #End Region

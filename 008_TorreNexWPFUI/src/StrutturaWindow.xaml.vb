@@ -349,6 +349,7 @@ Public Class StrutturaWindow
         ' to it.
         Dim Rep As New ReportForm(ReportForm.enumReports.Struttura, _sysProgetto.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto, Nothing)
         Rep.ShowDialog()
+        Rep.Dispose()
         Rep = Nothing
     End Sub
 

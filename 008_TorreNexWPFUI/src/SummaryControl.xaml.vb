@@ -268,6 +268,7 @@ Public Class SummaryControl
         ' The WinForms dialog reloads the screen only when it returns OK; any other result leaves
         ' the data as it was.
         If budget.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        budget.Dispose()
         budget = Nothing
     End Sub
 
@@ -276,6 +277,7 @@ Public Class SummaryControl
 
         ' Reloads only on OK, like the budget dialog.
         If NonOrdinato.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        NonOrdinato.Dispose()
         NonOrdinato = Nothing
     End Sub
 
@@ -284,6 +286,7 @@ Public Class SummaryControl
 
         ' Reloads only on OK, like the budget dialog.
         If Ordinato.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        Ordinato.Dispose()
         Ordinato = Nothing
     End Sub
 
@@ -292,6 +295,7 @@ Public Class SummaryControl
 
         ' Reloads only on OK, like the budget dialog.
         If Imprevisti.ShowDialog = System.Windows.Forms.DialogResult.OK Then SummaryControl_Loaded(Nothing, Nothing)
+        Imprevisti.Dispose()
         Imprevisti = Nothing
 
     End Sub
