@@ -233,16 +233,16 @@ Partial Public Class GraficoWindow
                 ' override does not carry over to the next.
                 If r.TypedItems.IDSubitem1 > 0 Then
                     If r.TypedItems.IdSubItem2 > 0 Then
-                        Dim myItaliano As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
-                        If Not myItaliano.IsNull.KCalcoloOreStandard Then KoreStandard = myItaliano.TypedItems.KCalcoloOreStandard
-                        If Not myItaliano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myItaliano.TypedItems.ModCalcoloOreStandard
-                        If Not myItaliano.IsNull.CUModCalcoloOreStandard Then CUMOD = myItaliano.TypedItems.CUModCalcoloOreStandard
+                        Dim mySubitem2 As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
+                        If Not mySubitem2.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem2.TypedItems.KCalcoloOreStandard
+                        If Not mySubitem2.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem2.TypedItems.ModCalcoloOreStandard
+                        If Not mySubitem2.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem2.TypedItems.CUModCalcoloOreStandard
                         filtro2 = "IDSubitem2=" & r.TypedItems.IdSubItem2 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     Else
-                        Dim myAmericano As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
-                        If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
-                        If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
-                        If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
+                        Dim mySubitem1 As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
+                        If Not mySubitem1.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem1.TypedItems.KCalcoloOreStandard
+                        If Not mySubitem1.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem1.TypedItems.ModCalcoloOreStandard
+                        If Not mySubitem1.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem1.TypedItems.CUModCalcoloOreStandard
                         filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     End If
                 End If
@@ -298,16 +298,16 @@ Partial Public Class GraficoWindow
                 Dim filtro2 As String = ""
                 If r.TypedItems.IDSubitem1 > 0 Then
                     If r.TypedItems.IdSubItem2 > 0 Then
-                        Dim myItaliano As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
-                        If Not myItaliano.IsNull.KCalcoloOreStandard Then KoreStandard = myItaliano.TypedItems.KCalcoloOreStandard
-                        If Not myItaliano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myItaliano.TypedItems.ModCalcoloOreStandard
-                        If Not myItaliano.IsNull.CUModCalcoloOreStandard Then CUMOD = myItaliano.TypedItems.CUModCalcoloOreStandard
+                        Dim mySubitem2 As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
+                        If Not mySubitem2.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem2.TypedItems.KCalcoloOreStandard
+                        If Not mySubitem2.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem2.TypedItems.ModCalcoloOreStandard
+                        If Not mySubitem2.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem2.TypedItems.CUModCalcoloOreStandard
                         filtro2 = "IDSubitem2=" & r.TypedItems.IdSubItem2 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     Else
-                        Dim myAmericano As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
-                        If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
-                        If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
-                        If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
+                        Dim mySubitem1 As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
+                        If Not mySubitem1.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem1.TypedItems.KCalcoloOreStandard
+                        If Not mySubitem1.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem1.TypedItems.ModCalcoloOreStandard
+                        If Not mySubitem1.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem1.TypedItems.CUModCalcoloOreStandard
                         filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                     End If
                 End If
@@ -501,16 +501,16 @@ Partial Public Class GraficoWindow
                     Dim filtro2 As String = ""
                     If r.TypedItems.IDSubitem1 > 0 Then
                         If r.TypedItems.IdSubItem2 > 0 Then
-                            Dim myItaliano As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
-                            If Not myItaliano.IsNull.KCalcoloOreStandard Then KoreStandard = myItaliano.TypedItems.KCalcoloOreStandard
-                            If Not myItaliano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myItaliano.TypedItems.ModCalcoloOreStandard
-                            If Not myItaliano.IsNull.CUModCalcoloOreStandard Then CUMOD = myItaliano.TypedItems.CUModCalcoloOreStandard
+                            Dim mySubitem2 As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
+                            If Not mySubitem2.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem2.TypedItems.KCalcoloOreStandard
+                            If Not mySubitem2.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem2.TypedItems.ModCalcoloOreStandard
+                            If Not mySubitem2.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem2.TypedItems.CUModCalcoloOreStandard
                             filtro2 = "IDSubitem2=" & r.TypedItems.IdSubItem2 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         Else
-                            Dim myAmericano As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
-                            If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
-                            If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
-                            If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
+                            Dim mySubitem1 As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
+                            If Not mySubitem1.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem1.TypedItems.KCalcoloOreStandard
+                            If Not mySubitem1.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem1.TypedItems.ModCalcoloOreStandard
+                            If Not mySubitem1.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem1.TypedItems.CUModCalcoloOreStandard
                             filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
@@ -661,16 +661,16 @@ Partial Public Class GraficoWindow
                     Dim filtro2 As String = ""
                     If r.TypedItems.IDSubitem1 > 0 Then
                         If r.TypedItems.IdSubItem2 > 0 Then
-                            Dim myItaliano As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
-                            If Not myItaliano.IsNull.KCalcoloOreStandard Then KoreStandard = myItaliano.TypedItems.KCalcoloOreStandard
-                            If Not myItaliano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myItaliano.TypedItems.ModCalcoloOreStandard
-                            If Not myItaliano.IsNull.CUModCalcoloOreStandard Then CUMOD = myItaliano.TypedItems.CUModCalcoloOreStandard
+                            Dim mySubitem2 As Subitem2TypedRow = Datasource.TypedTables.Subitem2.Select("IDSubitem2=" & r.TypedItems.IdSubItem2)(0)
+                            If Not mySubitem2.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem2.TypedItems.KCalcoloOreStandard
+                            If Not mySubitem2.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem2.TypedItems.ModCalcoloOreStandard
+                            If Not mySubitem2.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem2.TypedItems.CUModCalcoloOreStandard
                             filtro2 = "IDSubitem2=" & r.TypedItems.IdSubItem2 & " AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         Else
-                            Dim myAmericano As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
-                            If Not myAmericano.IsNull.KCalcoloOreStandard Then KoreStandard = myAmericano.TypedItems.KCalcoloOreStandard
-                            If Not myAmericano.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = myAmericano.TypedItems.ModCalcoloOreStandard
-                            If Not myAmericano.IsNull.CUModCalcoloOreStandard Then CUMOD = myAmericano.TypedItems.CUModCalcoloOreStandard
+                            Dim mySubitem1 As Subitem1TypedRow = Datasource.TypedTables.Subitem1.Select("IDSubitem1=" & r.TypedItems.IDSubitem1)(0)
+                            If Not mySubitem1.IsNull.KCalcoloOreStandard Then KoreStandard = mySubitem1.TypedItems.KCalcoloOreStandard
+                            If Not mySubitem1.IsNull.ModCalcoloOreStandard Then ModPercentualeConsiderata = mySubitem1.TypedItems.ModCalcoloOreStandard
+                            If Not mySubitem1.IsNull.CUModCalcoloOreStandard Then CUMOD = mySubitem1.TypedItems.CUModCalcoloOreStandard
                             filtro2 = "IDSubitem1=" & r.TypedItems.IDSubitem1 & " AND IDSubitem2 IS NULL AND Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                         End If
                     End If
