@@ -33,24 +33,24 @@ Public MustInherit Class CommandDataAccess
         Dim CurrentConnection As OleDbConnection
         Dim RetVal As Boolean
         Dim Transaction As OleDbTransaction = Nothing
-        Dim InternalTransaction As Boolean = False
+        Dim SharedTransaction As Boolean = False
         ' A shared connection is used only when it carries a transaction; otherwise this object
         ' opens its own connection and transaction.
         If SharedConnection Is Nothing OrElse SharedConnection.Transaction Is Nothing Then
             'apre una connection locale
             CurrentConnection = F_DatabaseConnection
-            InternalTransaction = False
+            SharedTransaction = False
         Else
             'usa la shared connection
             Transaction = SharedConnection.Transaction
             CurrentConnection = SharedConnection.Transaction.Connection
             ' True here means the caller owns the transaction, so commit and rollback are left to
             ' the caller.
-            InternalTransaction = True
+            SharedTransaction = True
         End If
 
         Try
-            If Not InternalTransaction Then
+            If Not SharedTransaction Then
                 CurrentConnection.Open()
                 Transaction = CurrentConnection.BeginTransaction
             End If
@@ -65,7 +65,7 @@ Public MustInherit Class CommandDataAccess
             ' Output parameters are copied before commit, so a failure while copying also rolls
             ' back the local transaction.
             CopyOutputParameters()
-            If Not InternalTransaction Then
+            If Not SharedTransaction Then
                 Transaction.Commit()
             End If
             ' Cleared on success so DBException always reflects the last call only.
@@ -76,7 +76,7 @@ Public MustInherit Class CommandDataAccess
             ' survives the rollback that follows.
             LogErrori(ex)
             F_DBException = ex
-            If Not InternalTransaction Then
+            If Not SharedTransaction Then
                 ' Transaction is still Nothing when Open or BeginTransaction failed.
                 If Not Transaction Is Nothing Then Transaction.Rollback()
             Else
@@ -88,7 +88,7 @@ Public MustInherit Class CommandDataAccess
             RaiseEvent [Error](Me)
             RetVal = False
         Finally
-            If Not InternalTransaction AndAlso CurrentConnection.State = ConnectionState.Open Then
+            If Not SharedTransaction AndAlso CurrentConnection.State = ConnectionState.Open Then
                 CurrentConnection.Close()
             End If
         End Try

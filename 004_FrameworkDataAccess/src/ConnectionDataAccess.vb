@@ -239,7 +239,7 @@ Public Class ConnectionDataAccess
             If Not BaseProjectSettings.TextLogPath = "" Then
 
 
-                Dim ApplicationPath As String
+                Dim fullpath As String
                 Dim FirstTime As Boolean
                 Dim sw As IO.StreamWriter
 
@@ -247,23 +247,23 @@ Public Class ConnectionDataAccess
                     ' In a web request the path is appended to the application root, so "/app"
                     ' plus "/logs/err.txt" maps "/app/logs/err.txt" to disk. Elsewhere it is used
                     ' as given.
-                    ApplicationPath = System.Web.HttpContext.Current.Server.MapPath(System.Web.HttpContext.Current.Request.ApplicationPath & BaseProjectSettings.TextLogPath)
+                    fullpath = System.Web.HttpContext.Current.Server.MapPath(System.Web.HttpContext.Current.Request.ApplicationPath & BaseProjectSettings.TextLogPath)
                 Else
-                    ApplicationPath = BaseProjectSettings.TextLogPath
+                    fullpath = BaseProjectSettings.TextLogPath
                 End If
-                If Not (IO.Directory.Exists(IO.Path.GetDirectoryName(ApplicationPath))) Then
-                    IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(ApplicationPath))
+                If Not (IO.Directory.Exists(IO.Path.GetDirectoryName(fullpath))) Then
+                    IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(fullpath))
                 End If
                 FirstTime = False
 
 
                 ' This is checked before AppendText creates the file, so the header is written
                 ' only once.
-                If Not (IO.File.Exists(ApplicationPath)) Then
+                If Not (IO.File.Exists(fullpath)) Then
                     FirstTime = True
                 End If
 
-                sw = IO.File.AppendText(ApplicationPath)
+                sw = IO.File.AppendText(fullpath)
                 If FirstTime Then
                     sw.WriteLine("Date" & vbTab & "Message" & vbTab & "Source" & vbTab & "StackTrace")
                 End If

@@ -138,22 +138,22 @@ Public MustInherit Class DataSetDataAccess
         Dim NomeParametro As String = ""
         Dim SQL As String = ""
         Dim objTransaction As OleDb.OleDbTransaction = Nothing
-        Dim boolTransactionOwner As Boolean = False
+        Dim boolSharedTransaction As Boolean = False
 
-        ' With a shared transaction, boolTransactionOwner is True. Then this method does not
+        ' With a shared transaction, boolSharedTransaction is True. Then this method does not
         ' open, commit, roll back or close the connection, and does not call AcceptChanges.
         ' All of that is left to the caller.
         If SharedConnection Is Nothing OrElse SharedConnection.Transaction Is Nothing Then
             con = F_DatabaseConnection
-            boolTransactionOwner = False
+            boolSharedTransaction = False
         Else
             objTransaction = SharedConnection.Transaction
             con = SharedConnection.Transaction.Connection
-            boolTransactionOwner = True
+            boolSharedTransaction = True
         End If
 
         Try
-            If Not boolTransactionOwner Then
+            If Not boolSharedTransaction Then
                 con.Open()
                 objTransaction = con.BeginTransaction()
             End If
@@ -264,7 +264,7 @@ Public MustInherit Class DataSetDataAccess
 
             ' AcceptChanges only after our own commit. Under a shared transaction the rows
             ' keep their state, so the caller can still see what was written.
-            If Not boolTransactionOwner Then
+            If Not boolSharedTransaction Then
                 objTransaction.Commit()
                 F_Data.AcceptChanges()
             End If
@@ -283,7 +283,7 @@ Public MustInherit Class DataSetDataAccess
             LogErrori(ex, MessaggioAggiuntivo, SQL)
             ' Our own transaction is rolled back. A shared one is only flagged through
             ' SetDBException, and the caller decides.
-            If Not boolTransactionOwner Then
+            If Not boolSharedTransaction Then
                 If Not objTransaction Is Nothing Then objTransaction.Rollback()
             Else
                 SharedConnection.SetDBException(ex)
@@ -294,7 +294,7 @@ Public MustInherit Class DataSetDataAccess
         Finally
             ' Only a connection this method opened is closed. A shared connection stays open
             ' for the caller.
-            If Not boolTransactionOwner Then
+            If Not boolSharedTransaction Then
                 If F_DatabaseConnection.State = ConnectionState.Open Then
                     F_DatabaseConnection.Close()
                 End If
