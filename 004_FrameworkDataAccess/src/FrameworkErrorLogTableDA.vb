@@ -9,7 +9,7 @@ Public Class FrameworkErrorLogTableDA
     End Sub
 
     Protected Overrides Function GetSelectCommand() As OleDb.OleDbCommand
-        Dim odbcComando As OleDb.OleDbCommand = Nothing
+        Dim cmdSelect As OleDb.OleDbCommand = Nothing
 
         ' Without a parameter no query is chosen and SelectCommand stays Nothing.
         If F_Parameter Is Nothing Then
@@ -18,18 +18,18 @@ Public Class FrameworkErrorLogTableDA
         ' Exact type comparison: a subclass of either parameter type matches neither branch,
         ' so Nothing is returned.
         If F_Parameter.GetType() Is GetType(FrameworkErrorLogLoadTableParameter) Then
-            odbcComando = cmdGeneraCommand("SELECT * FROM FrameworkErrorLog", CommandType.Text)
+            cmdSelect = cmdGeneraCommand("SELECT * FROM FrameworkErrorLog", CommandType.Text)
         End If
         If F_Parameter.GetType Is GetType(FrameworkErrorLogLoadByIdFrameworkErrorLogTableParameter) Then
-            odbcComando = cmdGeneraCommand("SELECT * FROM FrameworkErrorLog WHERE IDFrameworkErrorLog = @IDFrameworkErrorLog", CommandType.Text)
+            cmdSelect = cmdGeneraCommand("SELECT * FROM FrameworkErrorLog WHERE IDFrameworkErrorLog = @IDFrameworkErrorLog", CommandType.Text)
             ' OLE DB binds parameters by position, so values must be added in placeholder
             ' order.
-            odbcComando.Parameters.AddWithValue("@IDFrameworkErrorLog", DirectCast(F_Parameter, FrameworkErrorLogLoadByIdFrameworkErrorLogTableParameter).intIDFrameworkErrorLog)
+            cmdSelect.Parameters.AddWithValue("@IDFrameworkErrorLog", DirectCast(F_Parameter, FrameworkErrorLogLoadByIdFrameworkErrorLogTableParameter).intIDFrameworkErrorLog)
         End If
 
 
 
-        Return odbcComando
+        Return cmdSelect
 
     End Function
 

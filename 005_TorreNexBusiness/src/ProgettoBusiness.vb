@@ -18,19 +18,19 @@ Public Class ProgettoBusiness
 	''' </summary>
 	Public Sub RicalcolaNonOrdinato()
 		' Assumes at least one Progetto row. The first row supplies the fallback key.
-		Dim keyOreStandrad As Double = Data.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
+		Dim kOreStandard As Double = Data.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
 		For Each r As Data.Subitem1TypedRow In CType(Data.TypedTables.Subitem1, DataTable).Rows
 			If (r.IsNull.KCalcoloOreStandard) Then
 				' A zero key yields 0 instead of dividing by zero.
-				If keyOreStandrad = 0 Then
+				If kOreStandard = 0 Then
 					If r.TypedItems.NonOrdinato <> 0 Then
 						r.TypedItems.NonOrdinato = 0
 					End If
 				Else
 					' Writes only when the value differs, so rows that already match are left
 					' untouched.
-					If r.TypedItems.NonOrdinato <> r.TypedItems.CostoPrevisto / keyOreStandrad Then
-						r.TypedItems.NonOrdinato = r.TypedItems.CostoPrevisto / keyOreStandrad
+					If r.TypedItems.NonOrdinato <> r.TypedItems.CostoPrevisto / kOreStandard Then
+						r.TypedItems.NonOrdinato = r.TypedItems.CostoPrevisto / kOreStandard
 					End If
 				End If
 			Else
@@ -47,13 +47,13 @@ Public Class ProgettoBusiness
 		Next
 		For Each r As Data.Subitem2TypedRow In CType(Data.TypedTables.Subitem2, DataTable).Rows
 			If (r.IsNull.KCalcoloOreStandard) Then
-				If keyOreStandrad = 0 Then
+				If kOreStandard = 0 Then
 					If r.TypedItems.NonOrdinato <> 0 Then
 						r.TypedItems.NonOrdinato = 0
 					End If
 				Else
-					If r.TypedItems.NonOrdinato <> r.TypedItems.CostoPrevisto / keyOreStandrad Then
-						r.TypedItems.NonOrdinato = r.TypedItems.CostoPrevisto / keyOreStandrad
+					If r.TypedItems.NonOrdinato <> r.TypedItems.CostoPrevisto / kOreStandard Then
+						r.TypedItems.NonOrdinato = r.TypedItems.CostoPrevisto / kOreStandard
 					End If
 				End If
 			Else
