@@ -45,7 +45,7 @@ Public Class VersioneDataSetDA
 	''' <remarks></remarks>
 	Protected Overrides Function TableDA(ByVal Table As BaseDataTable) As TableDataAccess
 		' Matched by exact table name. Any other table gets Nothing.
-		If (CType(Table, DataTable).TableName = "Versione") Then
+		If (Table.TableName = "Versione") Then
 			If F_Parameter Is Nothing Then
 				Return New VersioneTableDA(Nothing)
 			Else

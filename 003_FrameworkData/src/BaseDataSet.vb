@@ -41,7 +41,7 @@ Public MustInherit Class BaseDataSet
         Dim dtrlRelazione As New DataRelation(strNomeRelazione, dtclmnPadre, dtclmnFiglio, True)
         Relations.Add(dtrlRelazione)
         With dtrlRelazione.ChildKeyConstraint
-            .AcceptRejectRule = CType(CInt(rlAcceptReject), AcceptRejectRule)
+            .AcceptRejectRule = CType(rlAcceptReject, AcceptRejectRule)
             .DeleteRule = rlDeleteUpdate
             .UpdateRule = rlDeleteUpdate
         End With

@@ -17,7 +17,7 @@ Public Class FrameworkErrorLogDataSetDA
     ''' Nothing. Without a parameter, the accessor is built with Nothing.
     ''' </summary>
     Protected Overrides Function TableDA(ByVal Table As BaseDataTable) As TableDataAccess
-        If DirectCast(Table, Object).GetType Is GetType(Data.FrameworkErrorLogTable) Then
+        If Table.GetType Is GetType(Data.FrameworkErrorLogTable) Then
             If Me.F_Parameter Is Nothing Then
                 Return New FrameworkErrorLogTableDA(Nothing)
             Else

@@ -19,7 +19,7 @@ Public Class ProgettoBusiness
 	Public Sub RicalcolaNonOrdinato()
 		' Assumes at least one Progetto row. The first row supplies the fallback key.
 		Dim kOreStandard As Double = Data.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
-		For Each r As Data.Subitem1TypedRow In CType(Data.TypedTables.Subitem1, DataTable).Rows
+		For Each r As Data.Subitem1TypedRow In Data.TypedTables.Subitem1.Rows
 			If (r.IsNull.KCalcoloOreStandard) Then
 				' A zero key yields 0 instead of dividing by zero.
 				If kOreStandard = 0 Then
@@ -45,7 +45,7 @@ Public Class ProgettoBusiness
 				End If
 			End If
 		Next
-		For Each r As Data.Subitem2TypedRow In CType(Data.TypedTables.Subitem2, DataTable).Rows
+		For Each r As Data.Subitem2TypedRow In Data.TypedTables.Subitem2.Rows
 			If (r.IsNull.KCalcoloOreStandard) Then
 				If kOreStandard = 0 Then
 					If r.TypedItems.NonOrdinato <> 0 Then

@@ -14,7 +14,7 @@ Public MustInherit Class ReportCertificatoBaseBusiness
 
   Friend Sub New(ByVal Parameter As ReportCertificatoDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   ''' <summary>

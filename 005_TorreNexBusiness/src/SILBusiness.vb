@@ -10,7 +10,7 @@ Public MustInherit Class SILBaseBusiness
 
   Friend Sub New(ByVal Parameter As SILDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   ''' <summary>

@@ -13,7 +13,7 @@ Public MustInherit Class SILCreditoBaseBusiness
   ''' </summary>
   Friend Sub New(ByVal Parameter As SILCreditoDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As SILCreditoDataSet

@@ -14,7 +14,7 @@ Public MustInherit Class SpalmaturaBudgetBaseBusiness
 
   Friend Sub New(ByVal Parameter As SpalmaturaBudgetDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As SpalmaturaBudgetDataSet

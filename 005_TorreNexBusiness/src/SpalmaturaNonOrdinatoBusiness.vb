@@ -9,12 +9,11 @@ Public MustInherit Class SpalmaturaNonOrdinatoBaseBusiness
   Inherits Framework.Business.Business
 
   ''' <summary>
-  ''' Friend limits derivation to this assembly. The parameter is widened to DataSetParameter for
-  ''' the framework constructor.
+  ''' Friend limits derivation to this assembly.
   ''' </summary>
   Friend Sub New(ByVal Parameter As SpalmaturaNonOrdinatoDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As SpalmaturaNonOrdinatoDataSet

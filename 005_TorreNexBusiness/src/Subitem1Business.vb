@@ -14,7 +14,7 @@ Public MustInherit Class Subitem1BaseBusiness
 
   Friend Sub New(ByVal Parameter As Subitem1DataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As Subitem1DataSet

@@ -14,7 +14,7 @@ Public MustInherit Class Subitem2BaseBusiness
 
   Friend Sub New(ByVal Parameter As Subitem2DataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As Subitem2DataSet

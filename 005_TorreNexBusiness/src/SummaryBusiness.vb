@@ -14,7 +14,7 @@ Public MustInherit Class SummaryBaseBusiness
 
   Friend Sub New(ByVal Parameter As SummaryDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As SummaryDataSet

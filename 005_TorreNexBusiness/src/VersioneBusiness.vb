@@ -10,7 +10,7 @@ Public MustInherit Class VersioneBaseBusiness
 
   Friend Sub New(ByVal Parameter As VersioneDataSetBaseParameter)
 
-    MyBase.New(CType(Parameter, DataSetParameter))
+    MyBase.New(Parameter)
 
   End Sub
   Public Overridable Shadows Property Data() As VersioneDataSet
