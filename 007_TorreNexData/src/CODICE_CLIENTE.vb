@@ -214,10 +214,7 @@ Public Class Codice_ClienteTypedRow
          MyBase.New
       End Sub
 
-      ''' <summary>
-      ''' Despite its name, this checks the IDCodice_Cliente column.
-      ''' </summary>
-      Public Overridable Function isCodice_Cliente_Cliente() As Boolean
+      Public Overridable Function isIDCodice_Cliente() As Boolean
             Return System.Convert.IsDBNull(CType(Me.F_Record, System.Data.DataRow)(Codice_ClienteTable.FLD_IDCODICE_CLIENTE))
          End Function
 
@@ -252,10 +249,7 @@ Public Class Codice_ClienteTypedRow
          MyBase.New
       End Sub
 
-        ''' <summary>
-        ''' Despite its name, this clears the IDCodice_Cliente column, which is the primary key.
-        ''' </summary>
-        Public Overridable Sub IDCodice_Cliente_Cliente()
+        Public Overridable Sub IDCodice_Cliente()
             CType(Me.F_Record, System.Data.DataRow)(Codice_ClienteTable.FLD_IDCODICE_CLIENTE) = System.DBNull.Value
         End Sub
 
@@ -296,10 +290,7 @@ Public Class Codice_ClienteTypedRow
          MyBase.New
       End Sub
 
-        ''' <summary>
-        ''' Despite its name, this reads and writes the IDCodice_Cliente column.
-        ''' </summary>
-        Public Overridable Property IDCodice_Cliente_Cliente() As Object
+        Public Overridable Property IDCodice_Cliente() As Object
             Get
                 Return Me.F_Record(DirectCast(Me.F_Record.Table, Codice_ClienteTable).TypedColumns.IDCodice_Cliente)
             End Get
@@ -368,7 +359,7 @@ Public Class Codice_ClienteTypedRow
          MyBase.New
       End Sub
 
-        Public Overridable Property IDCodice_Cliente_Cliente() As Int32
+        Public Overridable Property IDCodice_Cliente() As Int32
             Get
                 ' Call the matching IsNull method first when the field may be empty: the result
                 ' then depends on what RestituisciValoreCampo returns, and CType to Int32 turns
