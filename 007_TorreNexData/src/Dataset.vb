@@ -642,16 +642,14 @@ Public Class ViewFornitoriTable
     ''' GetRowType, or rows from NewRow will not match the declared row type.
     ''' </summary>
     Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
-        Dim dtrwReturn As DataRow = New ViewFornitoriTypedRow(builder)
-        Return dtrwReturn
+        Return New ViewFornitoriTypedRow(builder)
     End Function
 
     Protected Overrides Function GetRowType() As Type
         ' Resolved from a string at run time. Type.GetType returns Nothing when the name
         ' matches no type in the calling assembly or the core library. Renaming the class or
         ' the namespace fails without a compile error, so update this string with the rename.
-        Dim tpReturn As Type = System.Type.GetType("TorreNex.Data.ViewFornitoriTypedRow")
-        Return tpReturn
+        Return System.Type.GetType("TorreNex.Data.ViewFornitoriTypedRow")
     End Function
 
 #End Region

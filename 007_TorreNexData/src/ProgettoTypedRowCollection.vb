@@ -14,8 +14,7 @@ Public Class ProgettoTypedRowCollection
 
     Default Public Overridable ReadOnly Property Item(ByVal intIndex As Integer) As ProgettoTypedRow
         Get
-            Dim tprwRecord As TorreNex.Data.ProgettoTypedRow = CType(F_Records.Item(intIndex), ProgettoTypedRow)
-            Return tprwRecord
+            Return CType(F_Records.Item(intIndex), ProgettoTypedRow)
         End Get
     End Property
 #End Region
