@@ -719,9 +719,9 @@ Public Class GanttLavoriControl
 
                                                         ' Single throws unless exactly one managed task
                                                         ' wraps the predecessor's TaskItem.
-                                                        Dim dependentTaskItem As TaskItem = TryCast(Localizza.Single(Function(t) t.Item Is AddedPredecessor.TaskItem).Item, TaskItem)
-                                                        Dim predecessorTaskItem As TaskItem = MyPredecessorCollection.ParentTaskItem
-                                                        MessageBox.Show(String.Format("La dipendenza da '{0}' verso '{1}' non è valida ed è stata eliminata.", dependentTaskItem, predecessorTaskItem), "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
+                                                        Dim predecessorTaskItem As TaskItem = TryCast(Localizza.Single(Function(t) t.Item Is AddedPredecessor.TaskItem).Item, TaskItem)
+                                                        Dim dependentTaskItem As TaskItem = MyPredecessorCollection.ParentTaskItem
+                                                        MessageBox.Show(String.Format("La dipendenza da '{0}' verso '{1}' non è valida ed è stata eliminata.", predecessorTaskItem, dependentTaskItem), "Attenzione", MessageBoxButton.OK, MessageBoxImage.Exclamation)
                                                     End If
                                                 Next
                                             End Sub, Action))
