@@ -278,7 +278,7 @@ Partial Public Class GraficoWindow
 
         DataCorrente = DataInizioMese
         maxCorr = 0
-        Dim ACWPB As Decimal = 0
+        Dim CPIB As Decimal = 0
         Dim CPI As Decimal = 0
         Dim cpid As Decimal = 0
         While DataCorrente < DataFine
@@ -289,7 +289,7 @@ Partial Public Class GraficoWindow
             Dim filtro As String = ""
             filtro = "Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
             For Each r As ViewSpalmaturaSILInternoTypedRow In Datasource.TypedTables.ViewSpalmaturaSILInterno.Select(filtro)
-                ACWPB = ACWPB + r.TypedItems.ValoreSIL
+                CPIB = CPIB + r.TypedItems.ValoreSIL
             Next
             For Each r As ViewListTotaliTypedRow In Datasource.TypedTables.ViewListTotali.Rows
                 KoreStandard = KOreStandardLavoro2
@@ -321,7 +321,7 @@ Partial Public Class GraficoWindow
                 End If
 
             Next
-            ' cpid accumulates actual cost and ACWPB the internal SIL value, and neither is
+            ' cpid accumulates actual cost and CPIB the internal SIL value, and neither is
             ' reset between months, so the index is cumulative: 120 of SIL against 100 of
             ' actual cost gives 1.2.
             cpid = cpid + ACWPH
@@ -329,7 +329,7 @@ Partial Public Class GraficoWindow
             If cpid = 0 Then
                 varCPI = 0
             Else
-                varCPI = ACWPB / cpid
+                varCPI = CPIB / cpid
             End If
 
             CPI = IIf(IsDBNull(varCPI), 0, varCPI)
@@ -348,35 +348,35 @@ Partial Public Class GraficoWindow
 
         DataCorrente = DataInizioMese
         maxCorr = 0
-        Dim SpialtroD As Decimal = 0
-        Dim spialtron As Decimal = 0
-        Dim SpialtroB As Decimal = 0
+        Dim BCWPCumulato As Decimal = 0
+        Dim BCWSCumulato As Decimal = 0
+        Dim SPI As Decimal = 0
 
 
         While DataCorrente < DataFine
             Dim filtro As String = ""
             filtro = "Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
             For Each r As ViewSpalmaturaSILInternoTypedRow In Datasource.TypedTables.ViewSpalmaturaSILInterno.Select(filtro)
-                SpialtroD = SpialtroD + r.TypedItems.ValoreSIL
+                BCWPCumulato = BCWPCumulato + r.TypedItems.ValoreSIL
             Next
             filtro = "Giorno=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
             For Each r As BudgetTypedRow In Datasource.TypedTables.Budget.Select(filtro)
-                spialtron = spialtron + r.TypedItems.Valore
+                BCWSCumulato = BCWSCumulato + r.TypedItems.Valore
             Next
-            Dim Variabile As Object
-            ' SpialtroD is the cumulative internal SIL and spialtron the cumulative Budget;
-            ' the cell shows spialtron divided by SpialtroD, for example 150 over 120 gives
+            Dim varSPI As Object
+            ' BCWPCumulato is the cumulative internal SIL and BCWSCumulato the cumulative Budget;
+            ' the cell shows BCWSCumulato divided by BCWPCumulato, for example 150 over 120 gives
             ' 1.25. While no SIL has been recorded the cell is 0 rather than a division by
             ' zero.
-            If SpialtroD = 0 Then
-                Variabile = 0
+            If BCWPCumulato = 0 Then
+                varSPI = 0
             Else
-                Variabile = spialtron / SpialtroD
+                varSPI = BCWSCumulato / BCWPCumulato
             End If
 
-            SpialtroB = IIf(IsDBNull(Variabile), 0, Variabile)
+            SPI = IIf(IsDBNull(varSPI), 0, varSPI)
 
-            r5(String.Format("{0:dd/MM/yyyy}", DataCorrente)) = SpialtroB.ToString("#,##0.##")
+            r5(String.Format("{0:dd/MM/yyyy}", DataCorrente)) = SPI.ToString("#,##0.##")
 
             maxCorr = maxCorr + 1
             DataCorrente = DataInizioMese.AddMonths(maxCorr)
@@ -423,7 +423,7 @@ Partial Public Class GraficoWindow
     ''' date.
     ''' </summary>
     Public Sub CreaAnalisiCosti()
-        Dim xmax As Double = 0
+        Dim ymax As Double = 0
         Dim DataInizioTmp As Date = DataInizio.AddDays(0 - DataInizio.Day + 1)
 
         'Preparo la serie BCWS
@@ -439,9 +439,9 @@ Partial Public Class GraficoWindow
                 Dim filtro As String = "Giorno=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                 Dim x As Object = Datasource.TypedTables.Budget.Compute("sum(Valore)", filtro)
                 BCWS = BCWS + IIf(IsDBNull(x), 0, x)
-                ' xmax follows the running totals so the control line later reaches the top of
+                ' ymax follows the running totals so the control line later reaches the top of
                 ' the tallest series.
-                If BCWS > xmax Then xmax = BCWS
+                If BCWS > ymax Then ymax = BCWS
                 ' x is the month index counted from the first of the start month, y the
                 ' running total.
                 .AddPoint(maxCorr, BCWS)
@@ -466,7 +466,7 @@ Partial Public Class GraficoWindow
                 Dim filtro As String = "Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                 Dim x As Object = Datasource.TypedTables.ViewSpalmaturaSILInterno.Compute("sum(ValoreSil)", filtro)
                 BCWP = BCWP + IIf(IsDBNull(x), 0, x)
-                If BCWP > xmax Then xmax = BCWP
+                If BCWP > ymax Then ymax = BCWP
                 .AddPoint(maxCorr, BCWP)
 
                 maxCorr = maxCorr + 1
@@ -528,7 +528,7 @@ Partial Public Class GraficoWindow
                 ' ACWPB is not reset per month, so each point is the running total of actual
                 ' cost and the curve never falls while costs are positive.
                 .AddPoint(maxCorr, ACWPB)
-                If ACWPB > xmax Then xmax = ACWPB
+                If ACWPB > ymax Then ymax = ACWPB
 
                 maxCorr = maxCorr + 1
                 DataCorrente = DataInizioTmp.AddMonths(maxCorr)
@@ -538,7 +538,7 @@ Partial Public Class GraficoWindow
         Me.Grafico.Primitives.Add(ACWPSerie)
         Me.Grafico.RedrawPlotLines()
 
-        ' Built after the three series because xmax, the height of this line, is the largest
+        ' Built after the three series because ymax, the height of this line, is the largest
         ' cumulative value among them; the line runs from 0 up to that height.
         Dim DataControllLine As New Swordfish.WPF.Charts.ChartPrimitive()
         With DataControllLine
@@ -550,7 +550,7 @@ Partial Public Class GraficoWindow
             ' month of 01/03 and a control date of 15/05 there are 75 days, giving x 2.5,
             ' halfway past the May point at 2.
             .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, 0)
-            .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, xmax)
+            .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, ymax)
         End With
         Me.Grafico.Primitives.Add(DataControllLine)
         Me.Grafico.RedrawPlotLines()
@@ -625,7 +625,7 @@ Partial Public Class GraficoWindow
     ''' Draws cumulative CPI and SPI per month, then a vertical line at the control date.
     ''' </summary>
     Public Sub CreaPerformanceIndex()
-        Dim xmax As Double = 0
+        Dim ymax As Double = 0
         Dim DataInizioTmp As Date = DataInizio.AddDays(0 - DataInizio.Day + 1)
 
         Dim MyProgetto As ProgettoTypedRow = Datasource.TypedTables.Progetto.Rows(0)
@@ -698,7 +698,7 @@ Partial Public Class GraficoWindow
 
                 CPI2 = IIf(IsDBNull(CPI), 0, CPI)
                 .AddPoint(maxCorr, CPI2)
-                If CPI2 > xmax Then xmax = CPI2
+                If CPI2 > ymax Then ymax = CPI2
 
                 maxCorr = maxCorr + 1
                 DataCorrente = DataInizioTmp.AddMonths(maxCorr)
@@ -713,34 +713,34 @@ Partial Public Class GraficoWindow
             .ShowInLegend = True
             .Label = "SPI"
             Dim DataCorrente As Date = DataInizioTmp
-            Dim SpialtroB As Decimal = 0
+            Dim SPI2 As Decimal = 0
             Dim maxCorr As Integer = 0
-            Dim SpialtroD As Decimal = 0
-            Dim spialtron As Decimal = 0
+            Dim BCWPCumulato As Decimal = 0
+            Dim BCWSCumulato As Decimal = 0
             While DataCorrente < DataFine
 
                 Dim filtro As String = ""
                 filtro = "Data=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                 For Each r As ViewSpalmaturaSILInternoTypedRow In Datasource.TypedTables.ViewSpalmaturaSILInterno.Select(filtro)
-                    SpialtroD = SpialtroD + r.TypedItems.ValoreSIL
+                    BCWPCumulato = BCWPCumulato + r.TypedItems.ValoreSIL
                 Next
                 filtro = "Giorno=#" & String.Format("{0:MM/dd/yyyy}", DataCorrente) & "#"
                 For Each r As BudgetTypedRow In Datasource.TypedTables.Budget.Select(filtro)
-                    spialtron = spialtron + r.TypedItems.Valore
+                    BCWSCumulato = BCWSCumulato + r.TypedItems.Valore
                 Next
-                Dim Varie As Object
+                Dim SPI As Object
                 ' Plots the cumulative Budget over the cumulative internal SIL, 0 until some
                 ' SIL has been recorded, as in the SPI export row.
-                If SpialtroD = 0 Then
-                    Varie = 0
+                If BCWPCumulato = 0 Then
+                    SPI = 0
                 Else
-                    Varie = spialtron / SpialtroD
+                    SPI = BCWSCumulato / BCWPCumulato
                 End If
 
-                SpialtroB = IIf(IsDBNull(Varie), 0, Varie)
-                .AddPoint(maxCorr, SpialtroB)
+                SPI2 = IIf(IsDBNull(SPI), 0, SPI)
+                .AddPoint(maxCorr, SPI2)
 
-                If SpialtroB > xmax Then xmax = SpialtroB
+                If SPI2 > ymax Then ymax = SPI2
 
                 maxCorr = maxCorr + 1
                 DataCorrente = DataInizioTmp.AddMonths(maxCorr)
@@ -754,9 +754,9 @@ Partial Public Class GraficoWindow
             .ShowInLegend = True
             .Label = "DataControllo"
             .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, 0)
-            ' Here xmax is the largest CPI or SPI value, so the line is scaled to the indices
+            ' Here ymax is the largest CPI or SPI value, so the line is scaled to the indices
             ' rather than to money.
-            .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, xmax)
+            .AddPoint(DataControllo.Subtract(DataInizioTmp).TotalDays / 30, ymax)
         End With
         Me.Grafico.Primitives.Add(DataControllLine)
         Me.Grafico.RedrawPlotLines()
