@@ -77,13 +77,13 @@ Public Class CustomTaskItem
     ''' </summary>
     Private Function GetPredecessorStringWithLagInDays(ByVal PredecessorString As String) As String
         If String.IsNullOrEmpty(PredecessorString) Then Return String.Empty
-        Dim PlusIndex As Integer = PredecessorString.IndexOfAny("+-")
-        If PlusIndex < 0 Then Return PredecessorString
-        Dim DaysText = PredecessorString.Substring(PlusIndex + 1)
-        Dim DaysToAdd As Double
-        If Not Double.TryParse(DaysText, NumberStyles.Float, CultureInfo.InvariantCulture, DaysToAdd) Then Return PredecessorString
-        Dim DaysToExtrude As Double = DaysToAdd / 24
-        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##", CultureInfo.InvariantCulture)
+        Dim SignIndex As Integer = PredecessorString.IndexOfAny("+-")
+        If SignIndex < 0 Then Return PredecessorString
+        Dim LagText = PredecessorString.Substring(SignIndex + 1)
+        Dim LagValue As Double
+        If Not Double.TryParse(LagText, NumberStyles.Float, CultureInfo.InvariantCulture, LagValue) Then Return PredecessorString
+        Dim LagInDays As Double = LagValue / 24
+        Return PredecessorString.Substring(0, SignIndex + 1) & LagInDays.ToString("0.##", CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
@@ -92,14 +92,14 @@ Public Class CustomTaskItem
     ''' </summary>
     Private Function GetPredecessorStringWithLagInHours(ByVal PredecessorString As String) As String
         If String.IsNullOrEmpty(PredecessorString) Then Return String.Empty
-        Dim PlusIndex As Integer = PredecessorString.IndexOfAny("+-")
-        If PlusIndex < 0 Then Return PredecessorString
-        Dim DaysText = PredecessorString.Substring(PlusIndex + 1)
-        Dim DaysToAdd As Double
-        If Not Double.TryParse(DaysText, NumberStyles.Float, CultureInfo.InvariantCulture, DaysToAdd) Then Return PredecessorString
-        Dim DaysToExtrude As Double = DaysToAdd
-        DaysToExtrude *= 24
-        Return PredecessorString.Substring(0, PlusIndex + 1) & DaysToExtrude.ToString("0.##", CultureInfo.InvariantCulture)
+        Dim SignIndex As Integer = PredecessorString.IndexOfAny("+-")
+        If SignIndex < 0 Then Return PredecessorString
+        Dim LagText = PredecessorString.Substring(SignIndex + 1)
+        Dim LagValue As Double
+        If Not Double.TryParse(LagText, NumberStyles.Float, CultureInfo.InvariantCulture, LagValue) Then Return PredecessorString
+        Dim LagInHours As Double = LagValue
+        LagInHours *= 24
+        Return PredecessorString.Substring(0, SignIndex + 1) & LagInHours.ToString("0.##", CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
