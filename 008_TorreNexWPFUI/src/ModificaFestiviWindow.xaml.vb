@@ -24,31 +24,31 @@ Partial Public Class ModificaFestiviWindow
     End Sub
 
     Private Sub AggiornaDati()
-        Dim AltroListaNuoveDateFestive As New List(Of FestivoTypedRow)
+        Dim ListaNuoveDateFestive As New List(Of FestivoTypedRow)
         Dim NuovoFestivo As FestivoTypedRow
         Dim IDProgetto As Integer
-        Dim DurataProgetto As Integer = 0
+        Dim GiorniRicorrenza As Integer = 0
 
         ' This requires at least one Progetto row.
         IDProgetto = _Dati.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto
 
         If rdFineData.IsChecked = True Then
             ' If the end date is before the start date, this is negative and no date is generated.
-            DurataProgetto = CInt(dtDataFine.SelectedDate.Value.Date.Subtract(dtDataInizio.SelectedDate.Value.Date).Days)
+            GiorniRicorrenza = dtDataFine.SelectedDate.Value.Date.Subtract(dtDataInizio.SelectedDate.Value.Date).Days
         End If
         If rdFineOccorrenze.IsChecked = True Then
             If rdoGiorno.IsChecked = True Then
                 ' This is an upper bound; the loop exits once the count is reached. For example, 5
                 ' occurrences every 2 days gives 10, so i runs 0..10 and stops after the fifth
                 ' date.
-                DurataProgetto = txtNumeroOccorrenze.Value.Value * txtRipetizioneGiorni.Value.Value
+                GiorniRicorrenza = txtNumeroOccorrenze.Value.Value * txtRipetizioneGiorni.Value.Value
             End If
 
             If rdoSettimana.IsChecked = True Then
                 ' Each 7-day block holds every weekday once, so N*7 days always reaches N
                 ' occurrences when at least one day is ticked. With no day ticked, nothing is
                 ' generated.
-                DurataProgetto = txtNumeroOccorrenze.Value.Value * 7
+                GiorniRicorrenza = txtNumeroOccorrenze.Value.Value * 7
             End If
         End If
 
@@ -56,14 +56,14 @@ Partial Public Class ModificaFestiviWindow
             Dim i As Integer
             ' The bound is inclusive, so the end date itself can be hit. For example, with a span
             ' of 9 days every 3 days, i is 0, 3, 6 and 9, giving 4 dates.
-            For i = 0 To DurataProgetto Step txtRipetizioneGiorni.Value.Value
+            For i = 0 To GiorniRicorrenza Step txtRipetizioneGiorni.Value.Value
                 NuovoFestivo = CType(_Dati.Data.TypedTables.Festivo.NewRow, FestivoTypedRow)
                 NuovoFestivo.TypedItems.IDProgetto = IDProgetto
                 NuovoFestivo.TypedItems.Data = dtDataInizio.SelectedDate.Value.Date.AddDays(i)
 
-                AltroListaNuoveDateFestive.Add(NuovoFestivo)
+                ListaNuoveDateFestive.Add(NuovoFestivo)
 
-                If rdFineOccorrenze.IsChecked AndAlso AltroListaNuoveDateFestive.Count >= txtNumeroOccorrenze.Value.Value Then
+                If rdFineOccorrenze.IsChecked AndAlso ListaNuoveDateFestive.Count >= txtNumeroOccorrenze.Value.Value Then
                     Exit For
                 End If
 
@@ -95,22 +95,22 @@ Partial Public Class ModificaFestiviWindow
                 ListaGiorniSelezionati.Add(DayOfWeek.Sunday)
             End If
             Dim i As Integer
-            For i = 0 To DurataProgetto
+            For i = 0 To GiorniRicorrenza
                 If ListaGiorniSelezionati.IndexOf(dtDataInizio.SelectedDate.Value.AddDays(i).DayOfWeek) >= 0 Then
                     NuovoFestivo = CType(_Dati.Data.TypedTables.Festivo.NewRow, FestivoTypedRow)
                     NuovoFestivo.TypedItems.IDProgetto = IDProgetto
                     NuovoFestivo.TypedItems.Data = dtDataInizio.SelectedDate.Value.Date.AddDays(i)
 
-                    AltroListaNuoveDateFestive.Add(NuovoFestivo)
+                    ListaNuoveDateFestive.Add(NuovoFestivo)
 
-                    If rdFineOccorrenze.IsChecked AndAlso AltroListaNuoveDateFestive.Count >= txtNumeroOccorrenze.Value.Value Then
+                    If rdFineOccorrenze.IsChecked AndAlso ListaNuoveDateFestive.Count >= txtNumeroOccorrenze.Value.Value Then
                         Exit For
                     End If
                 End If
             Next
         End If
 
-        For Each FestivoCorrente As FestivoTypedRow In AltroListaNuoveDateFestive
+        For Each FestivoCorrente As FestivoTypedRow In ListaNuoveDateFestive
             Dim DataCorrente As Date
             DataCorrente = FestivoCorrente.TypedItems.Data
             ' Only dates inside the project span are applied. In occurrence mode the generated
