@@ -72,14 +72,14 @@ Public Class RigaBudgetLivello1Control
         Dim rigaS1 As Data.Subitem1TypedRow = CType(_dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1)(0), Data.Subitem1TypedRow)
         If Not rigaS1.IsNull.CostoPrevisto Then
             If rigaS1.IsNull.KCalcoloOreStandard Then
-                KUtile = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
+                KFatt = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard
             Else
-                KUtile = rigaS1.TypedItems.KCalcoloOreStandard
+                KFatt = rigaS1.TypedItems.KCalcoloOreStandard
             End If
             If rigaS1.IsNull.ModCalcoloOreStandard Then
-                KFatt = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard
+                KUtile = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard
             Else
-                KFatt = rigaS1.TypedItems.ModCalcoloOreStandard
+                KUtile = rigaS1.TypedItems.ModCalcoloOreStandard
             End If
             If rigaS1.IsNull.CUModCalcoloOreStandard Then
                 CostoUMO = _dsProgetto.TypedTables.Progetto.TypedRows(0).TypedItems.CUModCalcoloOreStandard
@@ -87,11 +87,11 @@ Public Class RigaBudgetLivello1Control
                 CostoUMO = rigaS1.TypedItems.CUModCalcoloOreStandard
             End If
 
-            If KUtile = 0 Or CostoUMO = 0 Then Return "Non calcolabile"
-            ' The coefficients are read into swapped names here, but the result equals the formula
-            ' in the loop: Costo / K / 100 * Mod / CU = Costo / K * (Mod / 100) / CU. Example:
+            If KFatt = 0 Or CostoUMO = 0 Then Return "Non calcolabile"
+            ' This equals the formula in the loop: Costo / K / 100 * Mod / CU = Costo / K *
+            ' (Mod / 100) / CU. Example:
             ' 10000 / 2 / 100 * 50 / 25 = 100 hours.
-            Totale += rigaS1.TypedItems.CostoPrevisto / KUtile / 100 * KFatt / CostoUMO
+            Totale += rigaS1.TypedItems.CostoPrevisto / KFatt / 100 * KUtile / CostoUMO
         End If
 
         ' The total is rounded to whole hours and grouped with the current culture's separators.
