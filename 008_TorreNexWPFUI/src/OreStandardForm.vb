@@ -1,8 +1,8 @@
 Imports System.ComponentModel
 
 Public Class OreStandardForm
-    Private _x As Integer
-    Private _y As Integer
+    Private _Top As Integer
+    Private _Left As Integer
     Private _dsProgetto As Data.ProgettoDataSet
     Private _IDItem As Integer
     Private _IDSubitem1 As Integer
@@ -13,11 +13,11 @@ Public Class OreStandardForm
     ''' IDSubitem2 = 0 means the dialog edits an activity (Subitem1). Otherwise it edits that
     ''' sub-activity, and IDSubitem1 may be left 0 to be looked up from the Subitem2 row.
     ''' </summary>
-    Public Sub New(ByVal x As Integer, ByVal y As Integer, ByVal dsProgetto As Data.ProgettoDataSet, Optional ByVal IDSubitem1 As Integer = 0, Optional ByVal IDSubitem2 As Integer = 0)
+    Public Sub New(ByVal Top As Integer, ByVal Left As Integer, ByVal dsProgetto As Data.ProgettoDataSet, Optional ByVal IDSubitem1 As Integer = 0, Optional ByVal IDSubitem2 As Integer = 0)
         InitializeComponent()
 
-        _x = x
-        _y = y
+        _Top = Top
+        _Left = Left
         _dsProgetto = dsProgetto
         _IDSubitem2 = IDSubitem2
         If IDSubitem1 = 0 Then
@@ -32,9 +32,8 @@ Public Class OreStandardForm
     End Sub
 
     Private Sub ModificaImprevistoForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' x goes to Top and y to Left, so the vertical position is the first constructor argument.
-        Me.Top = _x
-        Me.Left = _y
+        Me.Top = _Top
+        Me.Left = _Left
 
         ' Caricamento form
         Call CaricaDati()
