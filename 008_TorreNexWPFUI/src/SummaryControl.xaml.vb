@@ -151,19 +151,19 @@ Public Class SummaryControl
             ' than merging it.
             _sysSummary = New SummaryBusiness(New SummaryLoadByIDProgettoDatasetParameter(_IDProgetto))
             _sysSummary.Fill()
-            Dim BCWPCumulato As Object
+            Dim TotaleBudget As Object
             ' The column name is written as a literal here, not taken from TypedColumns, so
             ' renaming Budget_A will not be caught at compile time.
-            BCWPCumulato = _sysSummary.Data.TypedTables.ViewDettaglioSummary.Compute("SUM(Budget_A)", "")
+            TotaleBudget = _sysSummary.Data.TypedTables.ViewDettaglioSummary.Compute("SUM(Budget_A)", "")
             _sysSummary.Data.TypedTables.ViewSummary.Columns("PercentoE").ReadOnly = False
             ' PercentoE is left null when the budget sum is missing or zero, which avoids dividing
             ' by zero, and also when BCWP is null.
-            If IsDBNull(BCWPCumulato) OrElse IsNothing(BCWPCumulato) OrElse BCWPCumulato = 0 OrElse IsDBNull(_sysSummary.Data.TypedTables.ViewSummary.Rows(0)("BCWP")) Then
+            If IsDBNull(TotaleBudget) OrElse IsNothing(TotaleBudget) OrElse TotaleBudget = 0 OrElse IsDBNull(_sysSummary.Data.TypedTables.ViewSummary.Rows(0)("BCWP")) Then
                 _sysSummary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE") = DBNull.Value
             Else
                 ' PercentoE is BCWP divided by SUM(Budget_A) over all detail rows, stored as a
                 ' fraction. Example: BCWP=250 and a budget sum of 1000 gives 0.25.
-                _sysSummary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE") = _sysSummary.Data.TypedTables.ViewSummary.Rows(0)("BCWP") / BCWPCumulato
+                _sysSummary.Data.TypedTables.ViewSummary.Rows(0)("PercentoE") = _sysSummary.Data.TypedTables.ViewSummary.Rows(0)("BCWP") / TotaleBudget
             End If
             _sysSummary.Data.TypedTables.ViewSummary.Columns("PercentoE").ReadOnly = True
             cnvsHeader.DataContext = _sysSummary.Data.TypedTables.ViewSummary
