@@ -29,22 +29,22 @@ Partial Public Class SalMisuraWindow
 
     ''' <summary>
     ''' Returns current progress for one order from its SIL production rows up to the month of Data.
-    ''' SAL here holds only the net order value used as the ceiling. It expects one Ordine row and
-    ''' one MacroOrdine row for the id, and a missing one raises IndexOutOfRangeException at (0).
+    ''' The net order value is the ceiling. It expects one Ordine row and one MacroOrdine row for
+    ''' the id, and a missing one raises IndexOutOfRangeException at (0).
     ''' </summary>
     Private Function CalcolaSALdaSIL(ByVal IDOrdine As Integer, ByVal Data As DateTime) As Double
-        Dim SAL As Double = 0
-        Dim ValoreVariazione As Double
+        Dim ValoreNettoOrdine As Double = 0
+        Dim ValoreProduzione As Double
         Dim dtrwSIL As SILTypedRow
         With CType(_dsCertificato.TypedTables.Ordine.Select _
                        (_dsCertificato.TypedTables.Ordine.TypedColumns.IDOrdine.ColumnName & " = " & IDOrdine)(0), OrdineTypedRow)
             'valore ordine:
-            SAL = .TypedItems.ValoreOrdine
-            If Not .IsNull.ValoreVariante() Then SAL = SAL + .TypedItems.ValoreVariante
-            If Not .IsNull.ValoreScorporo() Then SAL = SAL - .TypedItems.ValoreScorporo
+            ValoreNettoOrdine = .TypedItems.ValoreOrdine
+            If Not .IsNull.ValoreVariante() Then ValoreNettoOrdine = ValoreNettoOrdine + .TypedItems.ValoreVariante
+            If Not .IsNull.ValoreScorporo() Then ValoreNettoOrdine = ValoreNettoOrdine - .TypedItems.ValoreScorporo
         End With
         'valore produzione a SIL:
-        ValoreVariazione = 0
+        ValoreProduzione = 0
         'considera le sole produzioni fino al mese selezionato compreso
         For Each dtrwSIL In _dsCertificato.TypedTables.SIL.Select( _
             _dsCertificato.TypedTables.SIL.TypedColumns.IDOrdine.ColumnName & " = " & IDOrdine, _
@@ -53,7 +53,7 @@ Partial Public Class SalMisuraWindow
             ' is the first day of the month after the certificate date: a date of 15 March gives 1
             ' April, so all of March counts.
             If dtrwSIL.TypedItems.Data < Microsoft.VisualBasic.DateSerial(Data.Year, Data.Month, 1).AddMonths(1) Then
-                ValoreVariazione = ValoreVariazione + dtrwSIL.TypedItems.Valore
+                ValoreProduzione = ValoreProduzione + dtrwSIL.TypedItems.Valore
             Else
                 Exit For
             End If
@@ -62,15 +62,15 @@ Partial Public Class SalMisuraWindow
         ' value. At or above it, the raw production total is returned. Example: order 100,000 +
         ' variante 10,000 - scorporo 5,000 = 105,000. Production of 60,000 with ratio 0.9 gives
         ' 54,000, while production of 110,000 is returned as 110,000.
-        If ValoreVariazione < SAL Then
+        If ValoreProduzione < ValoreNettoOrdine Then
             'abbattimento di spese generali e utili:
-            ValoreVariazione = ValoreVariazione * _
+            ValoreProduzione = ValoreProduzione * _
                 CType(_dsCertificato.TypedTables.MacroOrdine.Select(_dsCertificato.TypedTables.MacroOrdine.TypedColumns.IDMacroOrdine.ColumnName & " = " & _
                                                         CType(_dsCertificato.TypedTables.Ordine.Select(_dsCertificato.TypedTables.Ordine.TypedColumns.IDOrdine.ColumnName & " = " & _
                                                                                            IDOrdine)(0), OrdineTypedRow).TypedItems.IDMacroOrdine)(0), _
                   MacroOrdineTypedRow).TypedItems.RapportoSALSIL
         End If
-        Return ValoreVariazione
+        Return ValoreProduzione
     End Function
 
     ''' <summary>
