@@ -125,17 +125,17 @@ Public Class NonOrdinatoLivello1Form
 
         'sizing
 
-        Dim Offset As Integer
-        Offset = 20
+        Dim AltezzaRiga As Integer
+        AltezzaRiga = 20
 
         ' Rows are added last to first because each new Dock.Top control takes the top slot. This
         ' leaves the first selected row at the top, and TabIndex i keeps tab order top to bottom.
         For i As Integer = _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length - 1 To 0 Step -1
 
             Dim r As New RigaNonOrdinatoLivello1Control(_dsProgetto, _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)(i).Item(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDSubitem1), _IsReadOnly)
-            ' Offset ends as the height of the last row built. The panel height assumes every row
-            ' is that tall, so 5 rows of 22 give 110. With no rows the panel height is 0.
-            Offset = r.Height
+            ' AltezzaRiga ends as the height of the last row built. The panel height assumes every
+            ' row is that tall, so 5 rows of 22 give 110. With no rows the panel height is 0.
+            AltezzaRiga = r.Height
 
             pnlRighe.Controls.Add(r)
             r.Dock = DockStyle.Top
@@ -152,7 +152,7 @@ Public Class NonOrdinatoLivello1Form
         'non ordinato
         txtTotaleNonOrdinato.Text = (Me.CalcolaTotaleFormNonOrdinato).ToString("#,##0.00")
 
-        pnlRighe.Height = Offset * _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length
+        pnlRighe.Height = AltezzaRiga * _dsProgetto.TypedTables.Subitem1.Select(_dsProgetto.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem).Length
 
 
         ' The form height follows the sum of the toolbar, header, totals and rows panels.

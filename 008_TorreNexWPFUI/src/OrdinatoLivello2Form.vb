@@ -90,7 +90,7 @@ Public Class OrdinatoLivello2Form
             ctlRiga = Nothing
         Next
 
-        Dim intTotaleAltezzaRighe As Integer = 20
+        Dim intAltezzaRiga As Integer = 20
         ' Rows are added from the last match to the first. With Dock Top, the last one added sits
         ' at the top, so the rows read top-down in the order Select returns them.
         For i As Integer = _dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1).Length - 1 To 0 Step -1
@@ -98,7 +98,7 @@ Public Class OrdinatoLivello2Form
 
             ' Each row overwrites this value, so it ends as the height of the last row built. The
             ' sizing below assumes every row has the same height.
-            intTotaleAltezzaRighe = newRigaOrdinatoLivello2Control.Height
+            intAltezzaRiga = newRigaOrdinatoLivello2Control.Height
 
             pnlRighe.Controls.Add(newRigaOrdinatoLivello2Control)
             newRigaOrdinatoLivello2Control.Dock = DockStyle.Top
@@ -116,7 +116,7 @@ Public Class OrdinatoLivello2Form
 
         ' For example, 12 rows of 22 px give 264 px. With no matching rows the panel gets height
         ' 0.
-        pnlRighe.Height = intTotaleAltezzaRighe * _dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1).Length
+        pnlRighe.Height = intAltezzaRiga * _dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & _IDSubitem1).Length
 
         ' Height is the outer window size, so 26 px are added on top of the three panel heights,
         ' e.g. 66 + 51 + 264 + 26 = 407.

@@ -30,21 +30,21 @@ Public Class OrdinatoMacroForm
     ''' count as zero. For example, a Subitem1 row of 100 with children of 30 and 20 adds 150.
     ''' </summary>
     Private Function CalcolaTotaleRigaBudget(ByVal _IDItem As Integer) As Double
-        Dim totSub2 As Double = 0
+        Dim totaleRiga As Double = 0
 
         For Each row As Subitem1TypedRow In _
         _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName + " = " + CStr(_IDItem))
             If Not row.IsNull.CostoPrevisto Then
-                totSub2 += row.TypedItems.CostoPrevisto
+                totaleRiga += row.TypedItems.CostoPrevisto
             End If
             For Each row2 As Subitem2TypedRow In _
               _sysProgetto.Data.TypedTables.Subitem2.Select(_sysProgetto.Data.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName + " = " + CStr(row.TypedItems.IDSubitem1))
                 If Not row2.IsNull.CostoPrevisto Then
-                    totSub2 += row2.TypedItems.CostoPrevisto
+                    totaleRiga += row2.TypedItems.CostoPrevisto
                 End If
             Next
         Next
-        Return totSub2
+        Return totaleRiga
 
     End Function
 
@@ -61,15 +61,15 @@ Public Class OrdinatoMacroForm
     ''' Only Subitem1 rows count here; Subitem2 values are not included.
     ''' </summary>
     Private Function CalcolaTotaleRigaOrdinato(ByVal _IDItem As Integer) As Double
-        Dim totSub2 As Double = 0
+        Dim totaleRiga As Double = 0
 
         For Each row As Subitem1TypedRow In _
         _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName + " = " + CStr(_IDItem))
             If Not row.IsNull.Ordinato Then
-                totSub2 += row.TypedItems.Ordinato
+                totaleRiga += row.TypedItems.Ordinato
             End If
         Next
-        Return totSub2
+        Return totaleRiga
 
     End Function
 
@@ -82,15 +82,15 @@ Public Class OrdinatoMacroForm
     End Function
 
     Private Function CalcolaTotaleRigaVariante(ByVal _IDItem As Integer) As Double
-        Dim totSub2 As Double = 0
+        Dim totaleRiga As Double = 0
 
         For Each row As Subitem1TypedRow In _
         _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName + " = " + CStr(_IDItem))
             If Not row.IsNull.Variante Then
-                totSub2 += row.TypedItems.Variante
+                totaleRiga += row.TypedItems.Variante
             End If
         Next
-        Return totSub2
+        Return totaleRiga
 
     End Function
 
@@ -103,15 +103,15 @@ Public Class OrdinatoMacroForm
     End Function
 
     Private Function CalcolaTotaleRigaScorporo(ByVal _IDItem As Integer) As Double
-        Dim totSub2 As Double = 0
+        Dim totaleRiga As Double = 0
 
         For Each row As Subitem1TypedRow In _
         _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName + " = " + CStr(_IDItem))
             If Not row.IsNull.Scorporo Then
-                totSub2 += row.TypedItems.Scorporo
+                totaleRiga += row.TypedItems.Scorporo
             End If
         Next
-        Return totSub2
+        Return totaleRiga
 
     End Function
 
@@ -124,7 +124,7 @@ Public Class OrdinatoMacroForm
     End Function
 
     Private Sub BudgetForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim m As Integer
+        Dim AltezzaRiga As Integer
         _sysProgetto = New ProgettoBusiness(New ProgettoLoadByIDProgettoDatasetParameter(_IDProgetto))
         ' carica tutto il progetto
         If Not _sysProgetto.Fill Then
@@ -145,14 +145,14 @@ Public Class OrdinatoMacroForm
                 pnlRighe.Controls.Remove(ctrl)
                 ctrl = Nothing
             Next
-            m = 20
+            AltezzaRiga = 20
             Dim rowMacroCtrl As RigaOrdinatoMacroControl
             ' Controls docked Top stack so that the last one added sits highest. Adding rows from
             ' last to first therefore shows row 0 at the top. A forward loop would show them
             ' upside down.
             For k As Integer = _sysProgetto.Data.TypedTables.Item.Rows.Count - 1 To 0 Step -1
                 rowMacroCtrl = New RigaOrdinatoMacroControl(_sysProgetto.Data, CType(_sysProgetto.Data.TypedTables.Item.Rows(k), ItemTypedRow).TypedItems.IDItem)
-                m = rowMacroCtrl.Height
+                AltezzaRiga = rowMacroCtrl.Height
                 pnlRighe.Controls.Add(rowMacroCtrl)
                 rowMacroCtrl.Dock = DockStyle.Top
                 ' Tab order follows the table order, not the order the controls were added.
@@ -166,10 +166,10 @@ Public Class OrdinatoMacroForm
             txtTotaleOrdinato.Text = CalcolaTotaleFormOrdinato().ToString("#,##0.00")
             txtTotaleVarianti.Text = CalcolaTotaleFormVariante().ToString("#,##0.00")
             txtTotaleScorpori.Text = CalcolaTotaleFormScorporo().ToString("#,##0.00")
-            ' Each row control overwrites m, so the height comes from the last one created, with
-            ' 20 only if there are no rows. With no rows, pnlRighe gets height 0. For example, 12
-            ' rows of 25 px give 300 px.
-            pnlRighe.Height = m * _sysProgetto.Data.TypedTables.Item.Rows.Count
+            ' Each row control overwrites AltezzaRiga, so the height comes from the last one
+            ' created, with 20 only if there are no rows. With no rows, pnlRighe gets height 0. For
+            ' example, 12 rows of 25 px give 300 px.
+            pnlRighe.Height = AltezzaRiga * _sysProgetto.Data.TypedTables.Item.Rows.Count
             Me.Height = 26 + ToolStrip1.Height + pnlIntestazione.Height + pnlTotali.Height + pnlRighe.Height
             Me.ResumeLayout()
         End If
