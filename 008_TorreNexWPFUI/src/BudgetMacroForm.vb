@@ -21,11 +21,11 @@ Public Class BudgetMacroForm
         Dim totale As Double = 0
 
         ' Subitem2 costs are added even when their Subitem1 has a null cost.
-        For Each dr1 As Data.Subitem1TypedRow In CType(_sysProgetto.Data.TypedTables.Subitem1, System.Data.DataTable).Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)
+        For Each dr1 As Data.Subitem1TypedRow In _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & _IDItem)
             If Not dr1.IsNull.CostoPrevisto Then
                 totale += dr1.TypedItems.CostoPrevisto
             End If
-            For Each dr2 As Data.Subitem2TypedRow In CType(_sysProgetto.Data.TypedTables.Subitem2, System.Data.DataTable).Select(_sysProgetto.Data.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & dr1.TypedItems.IDSubitem1)
+            For Each dr2 As Data.Subitem2TypedRow In _sysProgetto.Data.TypedTables.Subitem2.Select(_sysProgetto.Data.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & dr1.TypedItems.IDSubitem1)
                 If Not dr2.IsNull.CostoPrevisto Then totale += dr2.TypedItems.CostoPrevisto
             Next
         Next
@@ -36,8 +36,8 @@ Public Class BudgetMacroForm
     Private Function CalcolaTotaleForm() As Double
         Dim totale As Double = 0
 
-        For i As Integer = CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows.Count - 1 To 0 Step -1
-            totale += CalcolaTotaleRiga(CType(CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows(i), Data.ItemTypedRow).TypedItems.IDItem)
+        For i As Integer = _sysProgetto.Data.TypedTables.Item.Rows.Count - 1 To 0 Step -1
+            totale += CalcolaTotaleRiga(CType(_sysProgetto.Data.TypedTables.Item.Rows(i), Data.ItemTypedRow).TypedItems.IDItem)
         Next
 
         Return totale
@@ -51,8 +51,8 @@ Public Class BudgetMacroForm
         Dim totale As Double = 0
         Dim KCalcoloOreStandard, ModCalcoloOreStandard, CUModCalcoloOreStandard As Double
 
-        For Each dri As Data.ItemTypedRow In CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows
-            For Each dr1 As Data.Subitem1TypedRow In CType(_sysProgetto.Data.TypedTables.Subitem1, System.Data.DataTable).Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & dri.TypedItems.IDItem)
+        For Each dri As Data.ItemTypedRow In _sysProgetto.Data.TypedTables.Item.Rows
+            For Each dr1 As Data.Subitem1TypedRow In _sysProgetto.Data.TypedTables.Subitem1.Select(_sysProgetto.Data.TypedTables.Subitem1.TypedColumns.IDItem.ColumnName & " = " & dri.TypedItems.IDItem)
                 If Not dr1.IsNull.CostoPrevisto Then
                     ' A null per-row rate falls back to the project's value, so the Progetto table
                     ' must hold at least one row.
@@ -68,7 +68,7 @@ Public Class BudgetMacroForm
                     ' with K 2, Mod 50 and CU 25 gives 500 * 0.5 / 25 = 10 hours.
                     totale += (dr1.TypedItems.CostoPrevisto / KCalcoloOreStandard) * (ModCalcoloOreStandard / 100) / CUModCalcoloOreStandard
                 End If
-                For Each dr2 As Data.Subitem2TypedRow In CType(_sysProgetto.Data.TypedTables.Subitem2, System.Data.DataTable).Select(_sysProgetto.Data.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & dr1.TypedItems.IDSubitem1)
+                For Each dr2 As Data.Subitem2TypedRow In _sysProgetto.Data.TypedTables.Subitem2.Select(_sysProgetto.Data.TypedTables.Subitem2.TypedColumns.IDSubitem1.ColumnName & " = " & dr1.TypedItems.IDSubitem1)
                     If Not dr2.IsNull.CostoPrevisto Then
                         If dr2.IsNull.KCalcoloOreStandard Then KCalcoloOreStandard = _sysProgetto.Data.TypedTables.Progetto.TypedRows(0).TypedItems.KCalcoloOreStandard Else KCalcoloOreStandard = dr2.TypedItems.KCalcoloOreStandard
                         If dr2.IsNull.ModCalcoloOreStandard Then ModCalcoloOreStandard = _sysProgetto.Data.TypedTables.Progetto.TypedRows(0).TypedItems.ModCalcoloOreStandard Else ModCalcoloOreStandard = dr2.TypedItems.ModCalcoloOreStandard
@@ -116,9 +116,8 @@ Public Class BudgetMacroForm
         Dim altezzariga As Integer = 20
         ' Rows are added in reverse and docked to the top, so the row at index 0 ends up first on
         ' screen.
-        For i As Integer = CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows.Count - 1 To 0 Step -1
-            Dim rig As New RigaBudgetMacroControl(_sysProgetto.Data, CType(CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows(i), Data.ItemTypedRow).TypedItems.IDItem, _IsReadOnly)
-            r = rig
+        For i As Integer = _sysProgetto.Data.TypedTables.Item.Rows.Count - 1 To 0 Step -1
+            r = New RigaBudgetMacroControl(_sysProgetto.Data, CType(_sysProgetto.Data.TypedTables.Item.Rows(i), Data.ItemTypedRow).TypedItems.IDItem, _IsReadOnly)
             altezzariga = r.Height
             Me.pnlRighe.Controls.Add(r)
             r.Dock = DockStyle.Top
@@ -129,7 +128,7 @@ Public Class BudgetMacroForm
         Me.txtTotaleOreStandard.Text = CalcolaTotaleFormOreStandard()
         ' Every row is assumed to be as tall as the last one built. With no rows the panel height
         ' is 0.
-        Me.pnlRighe.Height = altezzariga * CType(_sysProgetto.Data.TypedTables.Item, System.Data.DataTable).Rows.Count
+        Me.pnlRighe.Height = altezzariga * _sysProgetto.Data.TypedTables.Item.Rows.Count
         Me.Height = 3 * 5 + ToolStrip1.Height + Me.pnlIntestazione.Height + Me.pnlTotali.Height + Me.pnlRighe.Height
 
         Me.ResumeLayout()

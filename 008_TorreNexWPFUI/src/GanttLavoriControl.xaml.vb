@@ -602,7 +602,7 @@ Public Class GanttLavoriControl
                 Dim Predecessore() As PredecessoreTypedRow = _sysProgetto.Data.TypedTables.Predecessore.Select(sWhere)
                 If Predecessore.Length > 0 Then
                     ' se sì allora controllo i campi
-                    CType(Predecessore(0), DataRow).Item("Found") = True
+                    Predecessore(0).Item("Found") = True
                     ' Flags the row so the deletion pass after the loop keeps it.
                     If Predecessore(0).IsNull.Ritardo OrElse Predecessore(0).TypedItems.Ritardo <> Ritardo Then
                         Predecessore(0).TypedItems.Ritardo = Ritardo
@@ -640,7 +640,7 @@ Public Class GanttLavoriControl
                     MyNewRowPredecessore.TypedItems.Ritardo = Ritardo
                     MyNewRowPredecessore.TypedItems.Relazione = Relazione
                     ' New rows are flagged as well, so the deletion pass never removes them.
-                    CType(MyNewRowPredecessore, DataRow).Item("Found") = True
+                    MyNewRowPredecessore.Item("Found") = True
                     MyNewRowPredecessore.EndEdit()
                     _sysProgetto.Data.TypedTables.Predecessore.Rows.Add(MyNewRowPredecessore)
                     Modificato = True

@@ -387,9 +387,7 @@ Partial Public Class GraficoWindow
 
 
     Private Function CalcoloACWP(ByVal OSM As Double, ByVal K As Double, ByVal ModPer As Double, ByVal CuMod As Double) As Double
-        Dim xx As Double
-        xx = OSM * K * 100 * CuMod / ModPer
-        Return xx
+        Return OSM * K * 100 * CuMod / ModPer
     End Function
 
     Private Sub CreaGrafico()
@@ -578,13 +576,11 @@ Partial Public Class GraficoWindow
     End Function
 
     Private Function CalcoloOSMDaSIL(ByVal SIL As Double, ByVal K As Double, ByVal ModPer As Double, ByVal CuMod As Double) As Double
-        Dim xx As Double = SIL / K * (ModPer / 100) * (1 / CuMod)
-        Return xx
+        Return SIL / K * (ModPer / 100) * (1 / CuMod)
     End Function
 
     Private Function CalcoloOSM(ByVal SIL As Double, ByVal K As Double, ByVal ModPer As Double, ByVal CuMod As Double) As Double
-        Dim xx As Double = SIL / K * (ModPer / 100) * (1 / CuMod)
-        Return xx
+        Return SIL / K * (ModPer / 100) * (1 / CuMod)
     End Function
 
     Public Sub CreaProduzioneMensile()

@@ -131,8 +131,7 @@ Public Class GridItemControl
 
         ' Type is not used, so every sub-item gets the same light grey. Each call creates a
         ' new brush.
-        Dim gc = New SolidColorBrush(Color.FromRgb(224, 224, 224))
-        Return gc
+        Return New SolidColorBrush(Color.FromRgb(224, 224, 224))
 
     End Function
 

@@ -1344,8 +1344,7 @@ Partial Public Class GridSubItemControl
         If _dati.Datasource.TypedTables.OSM.Select(Filtro).Count > 0 Then
             TotOSMIntero = CType(_dati.Datasource.TypedTables.OSM.Select(Filtro)(0), OSMTypedRow).TypedItems.ACWPPersonale / CType(_dati.Datasource.TypedTables.OSM.Select(Filtro)(0), OSMTypedRow).TypedItems.CUMODCalcoloOreStandard       'Il valore con la correzione della RAF viene messo direttamente in riga
         End If
-        Dim TotOSM As Double = TotOSMIntero + TotOsmDaSIL
-        Return TotOSM
+        Return TotOSMIntero + TotOsmDaSIL
 
 
 

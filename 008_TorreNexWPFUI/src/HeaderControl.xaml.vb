@@ -29,8 +29,8 @@ Partial Public Class HeaderControl
             lblDataChiusuraConti.Content = value.TypedTables.Progetto.TypedRows(0).TypedItems.Consegna.ToString("dd/MM/yyyy")
 
             ' Logo may be null. Without one the image is collapsed rather than left empty.
-            If Not IsDBNull(CType(_Data.TypedTables.Progetto, DataTable).Rows(0)("Logo")) Then
-                Dim imagerawdata() As Byte = CType(CType(_Data.TypedTables.Progetto, DataTable).Rows(0)("Logo"), Byte())
+            If Not IsDBNull(_Data.TypedTables.Progetto.Rows(0)("Logo")) Then
+                Dim imagerawdata() As Byte = CType(_Data.TypedTables.Progetto.Rows(0)("Logo"), Byte())
                 'convert to image
                 Dim myBitmapImage As New System.Windows.Media.Imaging.BitmapImage()
                 Dim ms As New System.IO.MemoryStream(imagerawdata)

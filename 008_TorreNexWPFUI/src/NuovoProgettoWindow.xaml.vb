@@ -102,10 +102,9 @@ Partial Public Class NuovoProgettoWindow
         Next
         nuovoRow = Nothing
 
-        Dim nuovoPB As ProgettoBusiness = DirectCast(nuovoBS, ProgettoBusiness)
-        If nuovoPB.Update() Then
+        If nuovoBS.Update() Then
             ' The id is set only when Update succeeds.
-            Me._IDProgetto = nuovoPB.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto
+            Me._IDProgetto = nuovoBS.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto
             Me.DialogResult = True
             Me.Close()
         Else

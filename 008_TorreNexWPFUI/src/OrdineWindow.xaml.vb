@@ -229,7 +229,7 @@ Partial Public Class OrdineWindow
 
   Private Sub btnStampa_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
 
-    Dim pF As New ReportForm(ReportForm.enumReports.Ordine, _IDProgetto, CInt(_IDMacroOrdine))
+    Dim pF As New ReportForm(ReportForm.enumReports.Ordine, _IDProgetto, _IDMacroOrdine)
 
     pF.ShowDialog()
     pF.Dispose()

@@ -79,13 +79,11 @@ Public Partial Class PianoLavoriControl
 
     Private Sub btnIntestazione_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
         Dim frm As New IntestazioneWindow(Me._IDProgetto)
-        Dim DateModificate As Boolean
 
         ' A Nothing result from a WPF ShowDialog counts as False. Changed dates take the full
         ' DataBind path; other edits only reload the data through DatasourceRefresh.
         If frm.ShowDialog Then
-            DateModificate = frm.DateModificate
-            If DateModificate Then
+            If frm.DateModificate Then
                 DataBind()
             Else
                 Refresh()

@@ -26,14 +26,14 @@ Public Class RigaImprevistiLivello2Control
         ' Each field looks up again the row whose IDSubitem2 equals _IDSubitem2. Indexing (0)
         ' throws IndexOutOfRangeException when no row matches, so the row must exist before Load
         ' runs or dsProgetto is set.
-        txtOrdine.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Ordine
-        txtCodice.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Codice
+        txtOrdine.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Ordine
+        txtCodice.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Codice
         ' A null CodiceCliente clears the textbox.
-        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CodiceCliente Else txtCodiceCliente.Text = ""
-        txtDescrizione.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Descrizione
+        If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CodiceCliente Then txtCodiceCliente.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CodiceCliente Else txtCodiceCliente.Text = ""
+        txtDescrizione.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.Descrizione
         ' "#,##0.00" follows the current culture, e.g. 1234.5 shows as "1,234.50" under en-US.
-        txtBudget.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
-        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CostoImprevisto Then txtImprevisto.Text = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto.ToString("#,##0.00") Else txtImprevisto.Text = ""
+        txtBudget.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoPrevisto.ToString("#,##0.00")
+        If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CostoImprevisto Then txtImprevisto.Text = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto.ToString("#,##0.00") Else txtImprevisto.Text = ""
 
         ToolTip1.SetToolTip(txtImprevisto, "Doppio click per visualizzare le informazioni sull'imprevisto")
 
@@ -54,15 +54,15 @@ Public Class RigaImprevistiLivello2Control
         Dim imp As Double = 0
         Dim note As String = ""
 
-        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CostoImprevisto Then imp = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto
-        If Not CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.NoteImprevisto Then note = CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto
+        If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.CostoImprevisto Then imp = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto
+        If Not CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).IsNull.NoteImprevisto Then note = CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto
 
         Dim frm As New ModificaImprevistoForm(imp, note, Me.FindForm.Top + Me.Top + 76 + 38 + Me.Height, Me.FindForm.Left + 6 + Me.Left + txtOrdine.Width + txtDescrizione.Width + txtBudget.Width + 116)
         ' Only OK writes the values back and raises Changed. txtImprevisto is not redrawn here,
         ' only when PopolaCampi runs again.
         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto = frm.Valore
-            CType(CType(_dsProgetto.TypedTables.Subitem2, DataTable).Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto = frm.Note
+            CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.CostoImprevisto = frm.Valore
+            CType(_dsProgetto.TypedTables.Subitem2.Select(_dsProgetto.TypedTables.Subitem2.TypedColumns.IDSubitem2.ColumnName & " = " & _IDSubitem2)(0), Subitem2TypedRow).TypedItems.NoteImprevisto = frm.Note
             RaiseEvent Changed(Me, _dsProgetto)
         End If
         frm.Dispose()

@@ -25,7 +25,6 @@ Public Class RigaNonOrdinatoMacroControl
     ''' </summary>
     Private Function CalcolaTotaleBudget() As Double
 
-        Dim Risultato As Double
         Dim Totale As Double = 0
 
         Dim Subitem1 As Data.Subitem1TypedRow
@@ -44,9 +43,7 @@ Public Class RigaNonOrdinatoMacroControl
 
         Next
 
-        Risultato = Totale
-
-        Return Risultato
+        Return Totale
 
     End Function
 
@@ -55,7 +52,6 @@ Public Class RigaNonOrdinatoMacroControl
     ''' </summary>
     Private Function CalcolaTotaleNonOrdinato() As Double
 
-        Dim Risultato As Double
         Dim Totale As Double = 0
 
         Dim Subitem1 As Data.Subitem1TypedRow
@@ -74,9 +70,7 @@ Public Class RigaNonOrdinatoMacroControl
 
         Next
 
-        Risultato = Totale
-
-        Return Risultato
+        Return Totale
 
     End Function
 

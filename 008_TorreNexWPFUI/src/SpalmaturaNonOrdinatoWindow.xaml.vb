@@ -45,7 +45,7 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
         End If
         ' Fill must run before any TypedRows(0) read below. Item and Subitem1, plus Subitem2
         ' at the second level, each need at least one row, or indexing throws.
-        _sysSpalmaturaNonOrdinato.Fill(CType(0, BusinessLoadEnum), "", True, 0)
+        _sysSpalmaturaNonOrdinato.Fill(BusinessLoadEnum.Standard, "", True, 0)
 
         txtAttivita.Text = "[" & _sysSpalmaturaNonOrdinato.Data.TypedTables.Item.TypedRows(0).TypedItems.Codice _
                                 & If(_sysSpalmaturaNonOrdinato.Data.TypedTables.Item.TypedRows(0).IsNull.CodiceCliente, "", " - " & _sysSpalmaturaNonOrdinato.Data.TypedTables.Item.TypedRows(0).TypedItems.CodiceCliente) _
@@ -67,14 +67,14 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
             txtNonOrdinato.Text = _sysSpalmaturaNonOrdinato.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.NonOrdinato.ToString("#,##0.00")
             ' SUM over a table with no rows returns DBNull, hence the check. Without rows, the
             ' remainder equals the whole not-yet-ordered amount.
-            If Not IsDBNull(CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato, DataTable).Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", "")) Then
-                tmpNonOrdinato = CType(CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato, DataTable).Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", ""), Double)
+            If Not IsDBNull(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", "")) Then
+                tmpNonOrdinato = CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", ""), Double)
             End If
             txtResto.Text = (_sysSpalmaturaNonOrdinato.Data.TypedTables.Subitem1.TypedRows(0).TypedItems.NonOrdinato - tmpNonOrdinato).ToString("#,##0.00")
         Else
             txtNonOrdinato.Text = _sysSpalmaturaNonOrdinato.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.NonOrdinato.ToString("#,##0.00")
-            If Not IsDBNull(CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato, DataTable).Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", "")) Then
-                tmpNonOrdinato = CType(CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato, DataTable).Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", ""), Double)
+            If Not IsDBNull(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", "")) Then
+                tmpNonOrdinato = CType(_sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.Compute("SUM(" & _sysSpalmaturaNonOrdinato.Data.TypedTables.NonOrdinato.TypedColumns.Valore.ColumnName & ")", ""), Double)
             End If
             txtResto.Text = (_sysSpalmaturaNonOrdinato.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.NonOrdinato - tmpNonOrdinato).ToString("#,##0.00")
         End If
@@ -174,7 +174,7 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
         Next
 
         ' All deletions and additions for every month are sent in this single Update.
-        If _sysSpalmaturaNonOrdinato.Update(CType(0, BusinessLoadEnum), "") Then
+        If _sysSpalmaturaNonOrdinato.Update(BusinessLoadEnum.Standard, "") Then
             ' The caller's table is emptied first so that it holds only the rows reloaded for
             ' the project.
             _dsLavoriFinanzioario.TypedTables.NonOrdinato.Clear()
@@ -182,7 +182,7 @@ Partial Public Class SpalmaturaNonOrdinatoWindow
             ' The caller's dataset is passed in so the reload fills the same object the caller
             ' reads through dsLavoriFinanzioario.
             _sysLavori.Data = _dsLavoriFinanzioario
-            _sysLavori.Fill(CType(0, BusinessLoadEnum), "", True, 0)
+            _sysLavori.Fill(BusinessLoadEnum.Standard, "", True, 0)
             DialogResult = True
             Close()
         Else

@@ -395,7 +395,7 @@ Public Class StrutturaWindow
                 End If
                 .EndEdit()
 
-                _sysProgetto.Data.TypedTables.Item.Rows.Add(DirectCast(NuovaRiga, System.Data.DataRow))
+                _sysProgetto.Data.TypedTables.Item.Rows.Add(NuovaRiga)
 
                 _Modificato = True
 
@@ -526,7 +526,7 @@ Public Class StrutturaWindow
                     .TypedItems.NonOrdinato = 0
                     .EndEdit()
 
-                    _sysProgetto.Data.TypedTables.Subitem1.Rows.Add(DirectCast(NuovaRiga, System.Data.DataRow))
+                    _sysProgetto.Data.TypedTables.Subitem1.Rows.Add(NuovaRiga)
 
                     _Modificato = True
 
@@ -651,7 +651,7 @@ Public Class StrutturaWindow
                     .TypedItems.NonOrdinato = 0
                     .EndEdit()
 
-                    _sysProgetto.Data.TypedTables.Subitem2.Rows.Add(DirectCast(NuovaRiga, System.Data.DataRow))
+                    _sysProgetto.Data.TypedTables.Subitem2.Rows.Add(NuovaRiga)
 
                     _Modificato = True
 
