@@ -79,7 +79,7 @@ Namespace DlhSoft.Windows.Controls
         ''' <summary>
         ''' Left indent, in pixels, for each Indentation level in the Attività column.
         ''' </summary>
-        Private Const RIENTRO_LIVELLO As Double = 16
+        Friend Const RIENTRO_LIVELLO As Double = 16
 
         Private ReadOnly _Scales As New ObservableCollection(Of GanttChartViewScale)
         Private ReadOnly _GanttChartView As New GanttChartView
@@ -421,7 +421,7 @@ Namespace DlhSoft.Windows.Controls
                 While Prossimo < Elementi.Count AndAlso Riga <= RighePerPagina
                     Dim Elemento As TaskItem = Elementi(Prossimo)
                     Dim Y As Double = Riga * ALTEZZA_RIGA
-                    AggiungiTesto(Pagina, Elemento.ToString(), Elemento.Indentation * 16, Y, FontWeights.Normal)
+                    AggiungiTesto(Pagina, Elemento.ToString(), Elemento.Indentation * GanttChartTaskListView.RIENTRO_LIVELLO, Y, FontWeights.Normal)
                     AggiungiTesto(Pagina, Elemento.Start.ToString("d", CultureInfo.CurrentCulture), 440, Y, FontWeights.Normal)
                     AggiungiTesto(Pagina, Elemento.Finish.ToString("d", CultureInfo.CurrentCulture), 560, Y, FontWeights.Normal)
                     Prossimo += 1

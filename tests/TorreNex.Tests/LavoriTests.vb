@@ -395,8 +395,8 @@ Public Class LavoriTests
         ' remainder for 2 months.
         Dim maggio As Date = #5/1/2024#
         Dim spalmaNor As New SpalmaturaNonOrdinatoBusiness(New SpalmaturaNonOrdinatoLoadByIDSubitem2DatasetParameter(idS2))
-        Assert.True(spalmaNor.Fill(CType(0, BusinessLoadEnum), "", True, 0), Messaggio(spalmaNor))
-        Dim speso As Object = CType(spalmaNor.Data.TypedTables.NonOrdinato, DataTable).Compute("SUM(Valore)", "")
+        Assert.True(spalmaNor.Fill(BusinessLoadEnum.Standard, "", True, 0), Messaggio(spalmaNor))
+        Dim speso As Object = spalmaNor.Data.TypedTables.NonOrdinato.Compute("SUM(Valore)", "")
         Dim resto As Double = spalmaNor.Data.TypedTables.Subitem2.TypedRows(0).TypedItems.NonOrdinato - If(IsDBNull(speso), 0, CDbl(speso))
         For i As Integer = 0 To 1
             For Each row As NonOrdinatoTypedRow In spalmaNor.Data.TypedTables.NonOrdinato.Rows
@@ -414,11 +414,11 @@ Public Class LavoriTests
             nor.EndEdit()
             spalmaNor.Data.TypedTables.NonOrdinato.Rows.Add(nor)
         Next
-        Assert.True(spalmaNor.Update(CType(0, BusinessLoadEnum), ""), Messaggio(spalmaNor))
+        Assert.True(spalmaNor.Update(BusinessLoadEnum.Standard, ""), Messaggio(spalmaNor))
         dsPiano.TypedTables.NonOrdinato.Clear()
         Dim ricaricaNor As New LavoriFinanziarioBusiness(New LavoriFinanziarioReloadNonOrdinatoByIDProgettoDatasetParameter(dsPiano.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto))
         ricaricaNor.Data = dsPiano
-        Assert.True(ricaricaNor.Fill(CType(0, BusinessLoadEnum), "", True, 0), Messaggio(ricaricaNor))
+        Assert.True(ricaricaNor.Fill(BusinessLoadEnum.Standard, "", True, 0), Messaggio(ricaricaNor))
 
         Assert.Equal(4, dsPiano.TypedTables.NonOrdinato.Rows.Count)
         Assert.Equal(500.0, CDbl(dsPiano.TypedTables.NonOrdinato.Compute("SUM(Valore)", "IDSubitem2 = " & idS2)), 6)

@@ -373,7 +373,7 @@ Public Class OrdiniTests
         Assert.Equal(15500.0, elenco.Data.TypedTables.MacroOrdine.TypedRows(0).TypedItems.Totale)
 
         ' btnElimina_Click: the macro order goes, and its lines and steps with it.
-        CType(elenco.Data.TypedTables.MacroOrdine.Select(filtro)(0), MacroOrdineTypedRow).Delete()
+        elenco.Data.TypedTables.MacroOrdine.Select(filtro)(0).Delete()
         Assert.True(elenco.Update(), Messaggio(elenco.DBException))
         Assert.Equal(0, elenco.Data.TypedTables.MacroOrdine.Rows.Count)
         Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Ordine")))
@@ -435,7 +435,7 @@ Public Class OrdiniTests
         elenco.Data.Clear()
         Assert.True(elenco.Fill())
         Assert.Equal("Sì", elenco.Data.TypedTables.Certificato.TypedRows(0).TypedItems.strChiuso)
-        CType(elenco.Data.TypedTables.Certificato.Select("IDCertificato = " & IDCertificato)(0), CertificatoTypedRow).Delete()
+        elenco.Data.TypedTables.Certificato.Select("IDCertificato = " & IDCertificato)(0).Delete()
         Assert.True(elenco.Update(), Messaggio(elenco.DBException))
         Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Certificato")))
         Assert.Equal(0, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Misurato")))
@@ -466,7 +466,7 @@ Public Class OrdiniTests
         legame.TypedItems.IDItemPredecessore = item.TypedItems.IDItem
         legame.TypedItems.Ritardo = 2
         legame.TypedItems.Relazione = 0
-        CType(legame, DataRow).Item("Found") = True
+        legame.Item("Found") = True
         legame.EndEdit()
         sysProgetto.Data.TypedTables.Predecessore.Rows.Add(legame)
         sysProgetto.Data.TypedTables.Predecessore.Columns.Remove("Found")
@@ -491,7 +491,7 @@ Public Class OrdiniTests
                 End If
             End If
         Next
-        CType(sysProgetto.Data.TypedTables.Festivo.Select("Data=#04/07/2024#"), FestivoTypedRow())(0).Delete()
+        sysProgetto.Data.TypedTables.Festivo.Select("Data=#04/07/2024#")(0).Delete()
         Assert.True(sysProgetto.Update(), Messaggio(sysProgetto.DBException))
 
         ' Reloaded as the Gantt does.
