@@ -58,7 +58,7 @@ Public Class FrameworkErrorLogTable
     dtclmnCreaColonna(FLD_IDFRAMEWORKERRORLOG, Type.GetType("System.Int32"), False, True, 0, 1, System.DBNull.Value, -1, True, True) 
     dtclmnCreaColonna(FLD_DATETIME, Type.GetType("System.DateTime"), False, False, 0, 1, System.DBNull.Value, -1, False, False) 
     dtclmnCreaColonna(FLD_USERNAME, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 255, False, False) 
-    dtclmnCreaColonna(FLD_IP, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 15, False, False) 
+    dtclmnCreaColonna(FLD_IP, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 45, False, False) 
     dtclmnCreaColonna(FLD_REQUESTFORM, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 1073741823, False, False) 
     dtclmnCreaColonna(FLD_QUERYSTRING, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 1073741823, False, False) 
     dtclmnCreaColonna(FLD_MESSAGE, Type.GetType("System.String"), True, False, 0, 1, System.DBNull.Value, 1073741823, False, False) 

@@ -155,7 +155,7 @@ Public MustInherit Class CommandDataAccess
                 .CommandText = "INSERT INTO FrameworkErrorLog([DateTime], UserName, IP, RequestForm, QueryString, Message, Source, StackTrace, DataSetXML, SQLLineNumber, SQLErrorNumber, SQLProcedure, SQLState, SQLServer, SQLErrors, SQLParameters, UserAgent, Referrer) VALUES (@DateTime, @UserName, @IP, @RequestForm, @QueryString, @Message, @Source, @StackTrace, @DataSetXML, @SQLLineNumber, @SQLErrorNumber, @SQLProcedure, @SQLState, @SQLServer, @SQLErrors, @SQLParameters, @UserAgent, @Referrer)"
                 .Parameters.Add(New OleDbParameter("@DateTime", OleDbType.Date, 8, "DateTime"))
                 .Parameters.Add(New OleDbParameter("@UserName", OleDbType.Variant, 255, "UserName"))
-                .Parameters.Add(New OleDbParameter("@IP", CType(22, OleDbType), 15, "IP"))
+                .Parameters.Add(New OleDbParameter("@IP", CType(22, OleDbType), 45, "IP"))
                 .Parameters.Add(New OleDbParameter("@RequestForm", OleDbType.Variant, 1073741823, "RequestForm"))
                 .Parameters.Add(New OleDbParameter("@QueryString", OleDbType.Variant, 1073741823, "QueryString"))
                 .Parameters.Add(New OleDbParameter("@Message", OleDbType.Variant, 1073741823, "Message"))

@@ -200,7 +200,7 @@ Public Class ConnectionDataAccess
 
                 .Parameters.Add(New OleDbParameter("@DateTime", System.Data.OleDb.OleDbType.Date, 8, "DateTime"))
                 .Parameters.Add(New OleDbParameter("@UserName", System.Data.OleDb.OleDbType.Variant, 255, "UserName"))
-                .Parameters.Add(New OleDbParameter("@IP", System.Data.OleDb.OleDbType.VarChar, 15, "IP"))
+                .Parameters.Add(New OleDbParameter("@IP", System.Data.OleDb.OleDbType.VarChar, 45, "IP"))
                 .Parameters.Add(New OleDbParameter("@RequestForm", System.Data.OleDb.OleDbType.Variant, 1073741823, "RequestForm"))
                 .Parameters.Add(New OleDbParameter("@QueryString", System.Data.OleDb.OleDbType.Variant, 1073741823, "QueryString"))
                 .Parameters.Add(New OleDbParameter("@Message", System.Data.OleDb.OleDbType.Variant, 1073741823, "Message"))

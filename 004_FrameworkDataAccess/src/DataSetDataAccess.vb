@@ -66,6 +66,7 @@ Public MustInherit Class DataSetDataAccess
                 If _CommandTimeout <> 0 Then F_DataAdapter.SelectCommand.CommandTimeout = _CommandTimeout
                 F_DataAdapter.SelectCommand.Connection = F_DatabaseConnection
                 Dim i As Integer = 0
+                F_DataAdapter.TableMappings.Clear()
                 For Each Table As System.Data.DataTable In F_Data.Tables
                     ' One command returning several result sets names them "Table", "Table1",
                     ' "Table2" and so on. They are mapped to the data set tables by position,
@@ -172,10 +173,11 @@ Public MustInherit Class DataSetDataAccess
                         F_DataAdapter.DeleteCommand = tmpTableDataAccess.DeleteCommand
 
                         If F_DataAdapter.DeleteCommand Is Nothing Then
-                            ' The command builder reads the table layout by running
-                            ' SelectCommand. That command must use the same connection and be
-                            ' enlisted in the open transaction, or OLE DB refuses to run it.
-                            If F_DataAdapter.SelectCommand Is Nothing Then F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
+                            ' The command builder reads the table layout by running a new
+                            ' SelectCommand, so the one a Fill used keeps its text. That command
+                            ' must use the same connection and be enlisted in the open
+                            ' transaction, or OLE DB refuses to run it.
+                            F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
                             F_DataAdapter.SelectCommand.Connection = con
                             F_DataAdapter.SelectCommand.Transaction = objTransaction
                             F_DataAdapter.SelectCommand.CommandText = tmpTableDataAccess.SqlPerGenerareUpdate
@@ -193,7 +195,7 @@ Public MustInherit Class DataSetDataAccess
                         If Not tmpTableDataAccess.Parameter Is Nothing Then NomeParametro = tmpTableDataAccess.Parameter.GetParameterName
                         ' The text kept for the error log is the adapter's SelectCommand text,
                         ' not the statement that failed.
-                        SQL = F_DataAdapter.SelectCommand.CommandText
+                        SQL = F_DataAdapter.SelectCommand?.CommandText
                         F_DataAdapter.Update(aDeletedRows)
                     End If
                 End If
@@ -212,7 +214,7 @@ Public MustInherit Class DataSetDataAccess
                         F_DataAdapter.InsertCommand = tmpTableDataAccess.InsertCommand
 
                         If F_DataAdapter.InsertCommand Is Nothing Then
-                            If F_DataAdapter.SelectCommand Is Nothing Then F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
+                            F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
                             F_DataAdapter.SelectCommand.Connection = con
                             F_DataAdapter.SelectCommand.Transaction = objTransaction
                             F_DataAdapter.SelectCommand.CommandText = tmpTableDataAccess.SqlPerGenerareUpdate
@@ -228,7 +230,7 @@ Public MustInherit Class DataSetDataAccess
 
                         NomeTabella = F_Data.Tables(nCur).TableName
                         If Not tmpTableDataAccess.Parameter Is Nothing Then NomeParametro = tmpTableDataAccess.Parameter.GetParameterName
-                        SQL = F_DataAdapter.SelectCommand.CommandText
+                        SQL = F_DataAdapter.SelectCommand?.CommandText
                         F_DataAdapter.Update(aAddedRows)
                     End If
 
@@ -239,7 +241,7 @@ Public MustInherit Class DataSetDataAccess
                         F_DataAdapter.UpdateCommand = tmpTableDataAccess.UpdateCommand
 
                         If F_DataAdapter.UpdateCommand Is Nothing Then
-                            If F_DataAdapter.SelectCommand Is Nothing Then F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
+                            F_DataAdapter.SelectCommand = New OleDb.OleDbCommand
                             F_DataAdapter.SelectCommand.Connection = con
                             F_DataAdapter.SelectCommand.Transaction = objTransaction
                             F_DataAdapter.SelectCommand.CommandText = tmpTableDataAccess.SqlPerGenerareUpdate
@@ -255,7 +257,7 @@ Public MustInherit Class DataSetDataAccess
 
                         NomeTabella = F_Data.Tables(nCur).TableName
                         If Not tmpTableDataAccess.Parameter Is Nothing Then NomeParametro = tmpTableDataAccess.Parameter.GetParameterName
-                        SQL = F_DataAdapter.SelectCommand.CommandText
+                        SQL = F_DataAdapter.SelectCommand?.CommandText
                         F_DataAdapter.Update(aModifiedRows)
                     End If
                 End If
@@ -442,8 +444,8 @@ Public MustInherit Class DataSetDataAccess
                 .CommandText = "INSERT INTO FrameworkErrorLog([DateTime], UserName, IP, RequestForm, QueryString, Message, Source, StackTrace, DataSetXML, SQLLineNumber, SQLErrorNumber, SQLProcedure, SQLState, SQLServer, SQLErrors, SQLParameters, UserAgent, Referrer) VALUES (@DateTime, @UserName, @IP, @RequestForm, @QueryString, @Message, @Source, @StackTrace, @DataSetXML, @SQLLineNumber, @SQLErrorNumber, @SQLProcedure, @SQLState, @SQLServer, @SQLErrors, @SQLParameters, @UserAgent, @Referrer)"
                 .Parameters.Add(New System.Data.OleDb.OleDbParameter("@DateTime", System.Data.OleDb.OleDbType.Date, 8, "DateTime"))
                 .Parameters.Add(New System.Data.OleDb.OleDbParameter("@UserName", System.Data.OleDb.OleDbType.VarChar, 255, "UserName"))
-                ' 15 characters holds the longest dotted IPv4 address, 255.255.255.255.
-                .Parameters.Add(New System.Data.OleDb.OleDbParameter("@IP", System.Data.OleDb.OleDbType.VarChar, 15, "IP"))
+                ' 45 characters holds the longest IPv6 text, ffff:ffff:ffff:ffff:ffff:ffff:255.255.255.255.
+                .Parameters.Add(New System.Data.OleDb.OleDbParameter("@IP", System.Data.OleDb.OleDbType.VarChar, 45, "IP"))
                 .Parameters.Add(New System.Data.OleDb.OleDbParameter("@RequestForm", System.Data.OleDb.OleDbType.VarChar, 1073741823, "RequestForm"))
                 .Parameters.Add(New System.Data.OleDb.OleDbParameter("@QueryString", System.Data.OleDb.OleDbType.VarChar, 1073741823, "QueryString"))
                 .Parameters.Add(New System.Data.OleDb.OleDbParameter("@Message", System.Data.OleDb.OleDbType.VarChar, 1073741823, "Message"))
@@ -563,6 +565,7 @@ Public MustInherit Class DataSetDataAccess
             e.Row.Item(dttbColonna) = objIdentity
         Catch exIdentity As Exception
             LogErrori(exIdentity)
+            Throw
         End Try
 
     End Sub

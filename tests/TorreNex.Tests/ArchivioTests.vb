@@ -101,6 +101,16 @@ Public Class ArchivioTests
         Assert.False(aFestiviBusiness.Fill())
         Assert.NotNull(aFestiviBusiness.DBException)
         Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM FrameworkErrorLog WHERE Message LIKE '%Festivo%'")))
+        ' Within a web request the client's address goes in too, an IPv6 one at full length.
+        System.Web.HttpContext.Current = New System.Web.HttpContext With {.User = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity(""), Nothing)}
+        System.Web.HttpContext.Current.Request.UserHostAddress = "2001:0db8:85a3:0000:0000:8a2e:0370:7334"
+        System.Web.HttpContext.Current.Request.Url = New Uri("http://localhost/")
+        Try
+            Assert.False(New FestiviBusiness(New FestiviLoadByIDProgettoDatasetParameter(1)).Fill())
+        Finally
+            System.Web.HttpContext.Current = Nothing
+        End Try
+        Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM FrameworkErrorLog WHERE IP = '2001:0db8:85a3:0000:0000:8a2e:0370:7334'")))
         ' Without the log table the entry goes to the text file.
         Archivio.Scalare("DROP TABLE FrameworkErrorLog")
         BaseProjectSettings.TextLogPath = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), "log.txt")
@@ -135,6 +145,68 @@ Public Class ArchivioTests
         Dim voce As String() = righe(2).Split(vbTab)
         Assert.Equal(aFestiviBusinessSalva.DBException.Message, voce(1))
         Assert.Equal(aFestiviBusinessSalva.DBException.Source, voce(2))
+    End Sub
+
+
+    ''' <summary>
+    ''' A data set access with its own select, and a table access with its own insert, as the
+    ''' framework lets them be supplied: project 1's holidays.
+    ''' </summary>
+    Private Class FestiviDelProgettoUnoDA
+        Inherits TorreNex.DataAccess.FestiviDataSetDA
+
+        Public Sub New(ByVal Data As FestiviDataSet)
+            MyBase.New(Data, New FestiviLoadByIDProgettoDatasetParameter(1))
+        End Sub
+
+        Protected Overrides Function GetSelectCommand() As OleDb.OleDbCommand
+            Return cmdGeneraCommand("SELECT * FROM Festivo WHERE IDProgetto = 1", CommandType.Text)
+        End Function
+
+        Protected Overrides Function TableDA(ByVal Table As BaseDataTable) As Framework.DataAccess.TableDataAccess
+            Return New FestivoConInsertDA()
+        End Function
+    End Class
+
+    Private Class FestivoConInsertDA
+        Inherits TorreNex.DataAccess.FestivoTableDA
+
+        Public Sub New()
+            MyBase.New(Nothing)
+        End Sub
+
+        Protected Overrides Function GetInsertCommand() As OleDb.OleDbCommand
+            Dim cmdInsert As OleDb.OleDbCommand = cmdGeneraCommand("INSERT INTO Festivo (IDProgetto, Data) VALUES (?, ?)", CommandType.Text)
+            cmdInsert.Parameters.Add(New OleDb.OleDbParameter("@IDProgetto", OleDb.OleDbType.Integer, 4, "IDProgetto"))
+            cmdInsert.Parameters.Add(New OleDb.OleDbParameter("@Data", OleDb.OleDbType.Date, 8, "Data"))
+            Return cmdInsert
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub OwnSelectAndInsertCommandsSaveBeforeAFillAndFillAgainAfterAnUpdate()
+        Archivio.Nuovo()
+        Dim altro As Integer = Archivio.NuovoProgetto("Altro")
+        Dim ds As New FestiviDataSet()
+        Dim da As New FestiviDelProgettoUnoDA(ds)
+        For Each IDProgetto As Integer In {1, altro}
+            Dim festivo As FestivoTypedRow = ds.TypedTables.Festivo.NewRow()
+            festivo.TypedItems.Data = Today
+            festivo.TypedItems.IDProgetto = IDProgetto
+            ds.TypedTables.Festivo.Rows.Add(festivo)
+        Next
+        ' Saved through the own insert, with no Fill before.
+        Assert.True(da.Update(), If(da.DBException Is Nothing, "", da.DBException.Message))
+        ds.Clear()
+        Assert.True(da.Fill())
+        ' An edit is saved through the command the builder makes from the table's own SQL.
+        ds.TypedTables.Festivo.TypedRows(0).TypedItems.Data = Today.AddDays(1)
+        Assert.True(da.Update(), If(da.DBException Is Nothing, "", da.DBException.Message))
+        ' The same object fills again, still with its own select.
+        ds.Clear()
+        Assert.True(da.Fill(), If(da.DBException Is Nothing, "", da.DBException.Message))
+        Assert.Equal(1, ds.TypedTables.Festivo.Rows.Count)
+        Assert.Equal(Today.AddDays(1), ds.TypedTables.Festivo.TypedRows(0).TypedItems.Data)
     End Sub
 
 End Class

@@ -311,7 +311,7 @@ CREATE TABLE FrameworkErrorLog (
 IDFrameworkErrorLog AutoIncrement CONSTRAINT PK_FrameworkErrorLog PRIMARY KEY,
 [DateTime] DATETIME NOT NULL,
 UserName TEXT(255),
-IP TEXT(15),
+IP TEXT(45),
 RequestForm MEMO,
 QueryString MEMO,
 Message MEMO,
