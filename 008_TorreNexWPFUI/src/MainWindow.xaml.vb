@@ -267,9 +267,11 @@ Partial Public Class MainWindow
                     Next
                 Next
 
-                ' The old project is deleted before the imported rows are saved, so the two never
-                ' exist side by side under the same name. A failed deletion stops the import
-                ' before any insert.
+                ' The old project is deleted and the imported rows are saved in one transaction, so
+                ' the two never exist side by side under the same name and a failed save keeps the
+                ' old project. A failed deletion stops the import before any insert.
+                Dim aConnessione As New Framework.Business.BusinessConnection
+                aConnessione.BeginTransaction()
                 If aIDProgettoEsistente <> 0 Then
                     '----------------------
                     'eliminazione progetto
@@ -286,15 +288,16 @@ Partial Public Class MainWindow
                     aProgettoBusinessDelete.Data.TypedTables.Item.Rows.Clear()
                     aProgettoBusinessDelete.Data.TypedTables.Progetto.TypedRows(0).Delete()
 
-                    If aProgettoBusinessDelete.Update() = False Then
+                    If aProgettoBusinessDelete.Update(aConnessione) = False Then
+                        aConnessione.Rollback()
                         MessageBox.Show("Eliminazione del vecchio progetto non riuscita:" & vbCr & aProgettoBusinessDelete.DBException.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
                         Exit Sub
                     End If
                 End If
 
                 'salvare
-                If aProgettoImportExportBusiness.Update = False Then
-                    MessageBox.Show("Importazione del progetto non riuscita:" & vbCr & aProgettoImportExportBusiness.DBException.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
+                If aProgettoImportExportBusiness.Update(aConnessione) = False Or aConnessione.Commit() = False Then
+                    MessageBox.Show("Importazione del progetto non riuscita:" & vbCr & aConnessione.DBException.Message, "Importazione progetto", MessageBoxButton.OK, MessageBoxImage.Error)
                     Exit Sub
                 End If
 

@@ -40,24 +40,14 @@ Public Class ArchivioTests
     Public Sub ExportedProjectImportsBackWithTheSameStructure()
         Archivio.Nuovo()
         Dim id As Integer = Archivio.NuovoProgetto("Scuola")
+        Archivio.Scalare("INSERT INTO Incasso (IDProgetto, ValorePrevisto) VALUES (" & id & ", 100)")
         Dim file As String = IO.Path.GetTempFileName()
         ' MainWindow.menuEsportaProgetto_Click
         Dim esporta As New ProgettoImportExportBusiness(New ProgettoImportExportLoadByIDProgettoDatasetParameter(id))
         Assert.True(esporta.Fill())
         esporta.Data.WriteXml(file, XmlWriteMode.DiffGram)
-        ' MainWindow.menuImportaProgetto_Click: read, mark added, delete the same-name project, save.
-        Dim importa As New ProgettoImportExportBusiness(New ProgettoImportExportLoadNuovoDatasetParameter)
-        Assert.True(importa.Fill())
-        Using lettore As System.Xml.XmlReader = System.Xml.XmlReader.Create(file)
-            importa.Data.ReadXml(lettore, XmlReadMode.IgnoreSchema)
-        End Using
-        For Each tabella As DataTable In importa.Data.Tables
-            For Each riga As DataRow In tabella.Rows
-                If riga.RowState = DataRowState.Unchanged Then riga.SetAdded()
-            Next
-        Next
-        EliminaProgetto(id)
-        Assert.True(importa.Update(), If(importa.DBException Is Nothing, "", importa.DBException.Message))
+        Dim importa As ProgettoImportExportBusiness = Nothing
+        Assert.True(ImportaProgetto(file, id, importa), If(importa.DBException Is Nothing, "", importa.DBException.Message))
         Dim nuovoId As Integer = importa.Data.TypedTables.Progetto.TypedRows(0).TypedItems.IDProgetto
         Assert.NotEqual(id, nuovoId)
         Dim prima As DataSet = esporta.Data
@@ -67,7 +57,38 @@ Public Class ArchivioTests
         Assert.Equal(prima.Tables("Subitem1").Rows.Count, dopo.TypedTables.Subitem1.Rows.Count)
         Assert.Equal(prima.Tables("Subitem2").Rows.Count, dopo.TypedTables.Subitem2.Rows.Count)
         Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Progetto WHERE Progetto = 'Scuola'")))
+        ' When the imported rows cannot be saved, the project of the same name is kept whole.
+        Archivio.Scalare("DROP TABLE Incasso")
+        Assert.False(ImportaProgetto(file, nuovoId, importa))
+        Assert.Equal(prima.Tables("Item").Rows.Count, Archivio.CaricaProgetto(nuovoId).Data.TypedTables.Item.Rows.Count)
+        Assert.Equal(1, CInt(Archivio.Scalare("SELECT COUNT(*) FROM Progetto WHERE Progetto = 'Scuola'")))
     End Sub
+
+    ''' <summary>
+    ''' MainWindow.menuImportaProgetto_Click: read, mark added, then delete the same-name project
+    ''' and save in one transaction.
+    ''' </summary>
+    Private Shared Function ImportaProgetto(ByVal file As String, ByVal IDProgettoEsistente As Integer, ByRef importa As ProgettoImportExportBusiness) As Boolean
+        importa = New ProgettoImportExportBusiness(New ProgettoImportExportLoadNuovoDatasetParameter)
+        Assert.True(importa.Fill())
+        Using lettore As System.Xml.XmlReader = System.Xml.XmlReader.Create(file)
+            importa.Data.ReadXml(lettore, XmlReadMode.IgnoreSchema)
+        End Using
+        For Each tabella As DataTable In importa.Data.Tables
+            For Each riga As DataRow In tabella.Rows
+                If riga.RowState = DataRowState.Unchanged Then riga.SetAdded()
+            Next
+        Next
+        Dim aConnessione As New Framework.Business.BusinessConnection
+        aConnessione.BeginTransaction()
+        Dim elimina As ProgettoBusiness = Archivio.CaricaProgetto(IDProgettoEsistente)
+        elimina.Data.TypedTables.Subitem2.Rows.Clear()
+        elimina.Data.TypedTables.Subitem1.Rows.Clear()
+        elimina.Data.TypedTables.Item.Rows.Clear()
+        elimina.Data.TypedTables.Progetto.TypedRows(0).Delete()
+        Assert.True(elimina.Update(aConnessione))
+        Return Not (importa.Update(aConnessione) = False Or aConnessione.Commit() = False)
+    End Function
 
     ''' <summary>
     ''' MainWindow.menuEliminaProgetto_Click: the children are cleared from the set, the archive
