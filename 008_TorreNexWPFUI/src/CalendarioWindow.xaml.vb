@@ -125,8 +125,6 @@ Public Class CalendarioWindow
             Close()
         Else
             MessageBox.Show("Errore durante l'aggiornamento dati nel database:" & ControlChars.Cr & _Dati.DBException.Message & ControlChars.Cr & _Dati.DBException.Source & ControlChars.Cr, "Errore", MessageBoxButton.OK, MessageBoxImage.Error)
-
-            End
         End If
     End Sub
 

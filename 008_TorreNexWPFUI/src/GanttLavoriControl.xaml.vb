@@ -663,12 +663,10 @@ Public Class GanttLavoriControl
 
         ' Aggiornamento DB
         If Modificato AndAlso Not _sysProgetto.Update() Then
-            ' After the message, End stops the whole application at once. Nothing after it in this
-            ' control or in its callers runs.
+            ' After the message the control goes on, with the edits still unsaved in the data set.
             MessageBox.Show( _
                     "Errore durante l'aggiornamento dati nel database:" & Chr(13) & _sysProgetto.DBException.Message & Chr(13) & _sysProgetto.DBException.Source & Chr(13), _
                     "Errore", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
-            End
         End If
 
         Return Modificato

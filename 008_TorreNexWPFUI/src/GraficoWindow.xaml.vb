@@ -365,13 +365,13 @@ Partial Public Class GraficoWindow
             Next
             Dim varSPI As Object
             ' BCWPCumulato is the cumulative internal SIL and BCWSCumulato the cumulative Budget;
-            ' the cell shows BCWSCumulato divided by BCWPCumulato, for example 150 over 120 gives
-            ' 1.25. While no SIL has been recorded the cell is 0 rather than a division by
+            ' the cell shows BCWPCumulato divided by BCWSCumulato, for example 120 over 150 gives
+            ' 0.8. While no Budget has been spread the cell is 0 rather than a division by
             ' zero.
-            If BCWPCumulato = 0 Then
+            If BCWSCumulato = 0 Then
                 varSPI = 0
             Else
-                varSPI = BCWSCumulato / BCWPCumulato
+                varSPI = BCWPCumulato / BCWSCumulato
             End If
 
             SPI = IIf(IsDBNull(varSPI), 0, varSPI)
@@ -725,12 +725,12 @@ Partial Public Class GraficoWindow
                     BCWSCumulato = BCWSCumulato + r.TypedItems.Valore
                 Next
                 Dim SPI As Object
-                ' Plots the cumulative Budget over the cumulative internal SIL, 0 until some
-                ' SIL has been recorded, as in the SPI export row.
-                If BCWPCumulato = 0 Then
+                ' Plots the cumulative internal SIL over the cumulative Budget, 0 until some
+                ' Budget has been spread, as in the SPI export row.
+                If BCWSCumulato = 0 Then
                     SPI = 0
                 Else
-                    SPI = BCWSCumulato / BCWPCumulato
+                    SPI = BCWPCumulato / BCWSCumulato
                 End If
 
                 SPI2 = IIf(IsDBNull(SPI), 0, SPI)

@@ -344,6 +344,9 @@ Public Class SummaryControl
             stkpnlMain.Arrange(New System.Windows.Rect(New System.Windows.Point(capabilities.PageImageableArea.OriginWidth, capabilities.PageImageableArea.OriginHeight), sz))
             'Now print the visual to printer to fit on the one page.
             PD.PrintVisual(stkpnlMain, "Stampa")
+            ' The panel goes back to its own scale and place on screen.
+            stkpnlMain.LayoutTransform = Nothing
+            CType(stkpnlMain.Parent, System.Windows.UIElement).InvalidateMeasure()
 
             Dim bmpCopy As New System.Windows.Media.Imaging.RenderTargetBitmap(CInt(stkpnlMain.ActualWidth), CInt(stkpnlMain.ActualHeight), 96, 96, System.Windows.Media.PixelFormats.Pbgra32)
 
