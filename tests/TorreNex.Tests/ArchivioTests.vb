@@ -81,26 +81,21 @@ Public Class ArchivioTests
         Next
         Dim aConnessione As New Framework.Business.BusinessConnection
         aConnessione.BeginTransaction()
-        Dim elimina As ProgettoBusiness = Archivio.CaricaProgetto(IDProgettoEsistente)
-        elimina.Data.TypedTables.Subitem2.Rows.Clear()
-        elimina.Data.TypedTables.Subitem1.Rows.Clear()
-        elimina.Data.TypedTables.Item.Rows.Clear()
-        elimina.Data.TypedTables.Progetto.TypedRows(0).Delete()
-        Assert.True(elimina.Update(aConnessione))
+        EliminaProgetto(IDProgettoEsistente, aConnessione)
         Return Not (importa.Update(aConnessione) = False Or aConnessione.Commit() = False)
     End Function
 
     ''' <summary>
     ''' MainWindow.menuEliminaProgetto_Click: the children are cleared from the set, the archive
-    ''' removes them with the project.
+    ''' removes them with the project; within the given transaction, if any.
     ''' </summary>
-    Private Shared Sub EliminaProgetto(ByVal id As Integer)
+    Private Shared Sub EliminaProgetto(ByVal id As Integer, Optional ByVal aConnessione As Framework.Business.BusinessConnection = Nothing)
         Dim aProgettoBusiness As ProgettoBusiness = Archivio.CaricaProgetto(id)
         aProgettoBusiness.Data.TypedTables.Subitem2.Rows.Clear()
         aProgettoBusiness.Data.TypedTables.Subitem1.Rows.Clear()
         aProgettoBusiness.Data.TypedTables.Item.Rows.Clear()
         aProgettoBusiness.Data.TypedTables.Progetto.TypedRows(0).Delete()
-        Assert.True(aProgettoBusiness.Update(), If(aProgettoBusiness.DBException Is Nothing, "", aProgettoBusiness.DBException.Message))
+        Assert.True(If(aConnessione Is Nothing, aProgettoBusiness.Update(), aProgettoBusiness.Update(aConnessione)), If(aProgettoBusiness.DBException Is Nothing, "", aProgettoBusiness.DBException.Message))
     End Sub
 
     <Fact>
